@@ -1,0 +1,56 @@
+Partial Class frmHDF5ImportRegime
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents CommonDialog1Open As System.Windows.Forms.OpenFileDialog
+    Public WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Public WithEvents lblDescription As System.Windows.Forms.Label
+    Friend WithEvents gbFlowRegimesInput As System.Windows.Forms.GroupBox
+    Friend WithEvents chkTimeLinkMultHDFFiles As System.Windows.Forms.CheckBox
+    Public WithEvents txtFlowRegimeInputFileName As System.Windows.Forms.TextBox
+    Friend WithEvents cmdHDFFileManager As System.Windows.Forms.Button
+    Friend WithEvents cmdHDFbrowse As System.Windows.Forms.Button
+    Friend WithEvents gbDateAndTime As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents optSpecifyDateTime As System.Windows.Forms.RadioButton
+    Friend WithEvents lblFrom As System.Windows.Forms.Label
+    Friend WithEvents lblTo As System.Windows.Forms.Label
+    Friend WithEvents txtTimeFrom As System.Windows.Forms.TextBox
+    Friend WithEvents txtTimeTo As System.Windows.Forms.TextBox
+    Friend WithEvents optUseTableInHDF As System.Windows.Forms.RadioButton
+    Friend WithEvents lblInterval As System.Windows.Forms.Label
+    Friend WithEvents cboInterval As System.Windows.Forms.ComboBox
+    Friend WithEvents chkDateTimeEndColRow As System.Windows.Forms.CheckBox
+    Friend WithEvents chkDateTimeStartOnColRow As System.Windows.Forms.CheckBox
+    Friend WithEvents gbTimeSeriesTables As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanel3 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tlpTable2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents txtDataTypeTable2 As System.Windows.Forms.TextBox
+    Friend WithEvents lblTable2 As System.Windows.Forms.Label
+    Friend WithEvents lblData2 As System.Windows.Forms.Label
+    Friend WithEvents cmdHDF_TSTable_2 As System.Windows.Forms.Button
+    Friend WithEvents gbTimeSeriesValues As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanel4 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents gbFlowRegimeNaming As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanel5 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tlpTable1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents txtUnitsTable1 As System.Windows.Forms.TextBox
+    Friend WithEvents txtDataTypeTable1 As System.Windows.Forms.TextBox
+    Friend WithEvents lblTable1 As System.Windows.Forms.Label
+    Friend WithEvents lblData1 As System.Windows.Forms.Label
+    Friend WithEvents cmdHDF_TSTable_1 As System.Windows.Forms.Button
+    Friend WithEvents cboTimeSeriesTables As System.Windows.Forms.ComboBox
+    Friend WithEvents tlpUsAllSelection As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tlpTSVColsRows As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents optTSVColumns As System.Windows.Forms.RadioButton
+    Friend WithEvents optTSVRows As System.Windows.Forms.RadioButton
+    Friend WithEvents tlpTSVInstPer As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents optTSVInstantaneous As System.Windows.Forms.RadioButton
+    Friend WithEvents optTSVPeriodAverage As System.Windows.Forms.RadioButton
+    Friend WithEvents optTSVSelection As System.Windows.Forms.RadioButton
+    Friend WithEvents optTSVUseAll As System.Windows.Forms.RadioButton
+    Friend WithEvents lblNumberUseAll As System.Windows.Forms.Label
+    Friend WithEvents cmdPicker As System.Windows.Forms.Button
+    Friend WithEvents lblNumberSelectionPicker As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel11 As System.Windows.Forms.TableLayoutPanel
+End Class

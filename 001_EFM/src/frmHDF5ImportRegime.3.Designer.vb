@@ -1,0 +1,52 @@
+Partial Class frmHDF5ImportRegime
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblUseDaily As System.Windows.Forms.Label
+    Friend WithEvents cboUseDaily As System.Windows.Forms.ComboBox
+    Friend WithEvents TableLayoutPanel12 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents txtTSVStartOn As System.Windows.Forms.TextBox
+    Friend WithEvents chkTSVStartOn As System.Windows.Forms.CheckBox
+    Friend WithEvents chkTSVMissingValueScreening As System.Windows.Forms.CheckBox
+    Friend WithEvents txtMissingValueList As System.Windows.Forms.TextBox
+    Friend WithEvents cmdMissingValueManager As System.Windows.Forms.Button
+    Friend WithEvents lblIdentifier As System.Windows.Forms.Label
+    Friend WithEvents lblPrefix As System.Windows.Forms.Label
+    Friend WithEvents lblSuffix As System.Windows.Forms.Label
+    Friend WithEvents txtFlowRegimeNamingIdentifier As System.Windows.Forms.TextBox
+    Friend WithEvents txtFlowRegimeNamingPrefix As System.Windows.Forms.TextBox
+    Friend WithEvents optFlowRegimeNamingHDFInteger As System.Windows.Forms.RadioButton
+    Friend WithEvents optFlowRegimeNamingHDFLabel As System.Windows.Forms.RadioButton
+    Friend WithEvents txtFlowRegimeNamingInteger As System.Windows.Forms.TextBox
+    Friend WithEvents TableLayoutPanel13 As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents cmdCancel As System.Windows.Forms.Button
+    Public WithEvents cmdApply As System.Windows.Forms.Button
+    Public WithEvents cmdOK As System.Windows.Forms.Button
+    Friend WithEvents dtFrom As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtTo As System.Windows.Forms.DateTimePicker
+    Friend WithEvents txtUnitsTable2 As System.Windows.Forms.TextBox
+    Friend WithEvents gbActivateAddedFlowRegimes As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanel8 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents chkMakeActive As System.Windows.Forms.CheckBox
+    Friend WithEvents gbAssociateWithGroup As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanel7 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents cboExistingGroupsAndNew As System.Windows.Forms.ComboBox
+    Friend WithEvents txtGroupName As System.Windows.Forms.TextBox
+    Friend WithEvents chkAssociateWithGroup As System.Windows.Forms.CheckBox
+    Friend WithEvents gbSetPeriodOfRecord As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanel6 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lblEnding As System.Windows.Forms.Label
+    Friend WithEvents dtStart As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtEnd As System.Windows.Forms.DateTimePicker
+    Friend WithEvents lblStarting As System.Windows.Forms.Label
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdUseTableHDF As System.Windows.Forms.Button
+    Friend WithEvents txtDateTimeEndOnColRow As System.Windows.Forms.TextBox
+    Friend WithEvents txtDateTimeStartOnColRow As System.Windows.Forms.TextBox
+    Friend WithEvents chkTransitions As System.Windows.Forms.CheckBox
+    Friend WithEvents cboFirstLast As ComboBox
+    Friend WithEvents TableLayoutPanel9 As TableLayoutPanel
+    Friend WithEvents txtNumberTimeStepToSkip As TextBox
+    Friend WithEvents lblSkipNumberOfSteps As Label
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmHDF5ProcessData
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents CommonDialog1Open As System.Windows.Forms.OpenFileDialog
+    Public WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Public WithEvents lblTags As System.Windows.Forms.Label
+    Friend WithEvents gbFlowRegimeFiles As System.Windows.Forms.GroupBox
+    Friend WithEvents chkTimeLinkMultHDFFiles As System.Windows.Forms.CheckBox
+    Public WithEvents txtFlowRegimeInputFileName As System.Windows.Forms.TextBox
+    Friend WithEvents cmdHDFFileManager As System.Windows.Forms.Button
+    Friend WithEvents cmdHDFbrowse As System.Windows.Forms.Button
+    Friend WithEvents gbDateAndTime As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents optSpecifyDateTime As System.Windows.Forms.RadioButton
+    Friend WithEvents lblFrom As System.Windows.Forms.Label
+    Friend WithEvents lblTo As System.Windows.Forms.Label
+    Friend WithEvents txtTimeFrom As System.Windows.Forms.TextBox
+    Friend WithEvents txtTimeTo As System.Windows.Forms.TextBox
+    Friend WithEvents optUseTableInHDF As System.Windows.Forms.RadioButton
+    Friend WithEvents lblInterval As System.Windows.Forms.Label
+    Friend WithEvents cboInterval As System.Windows.Forms.ComboBox
+    Friend WithEvents chkDateTimeEndColRow As System.Windows.Forms.CheckBox
+    Friend WithEvents chkDateTimeStartOnColRow As System.Windows.Forms.CheckBox
+    Friend WithEvents gbTimeSeriesTables As System.Windows.Forms.GroupBox
+    Friend WithEvents gbTimeSeriesValues As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanel4 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents gbFlowRegimeNaming As System.Windows.Forms.GroupBox
+    Friend WithEvents TableLayoutPanel5 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tlpTSVColsRows As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents optTSVColumns As System.Windows.Forms.RadioButton
+    Friend WithEvents optTSVRows As System.Windows.Forms.RadioButton
+    Friend WithEvents tlpTSVInstPer As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents optTSVInstantaneous As System.Windows.Forms.RadioButton
+    Friend WithEvents optTSVPeriodAverage As System.Windows.Forms.RadioButton
+    Friend WithEvents TableLayoutPanel11 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lblUseDaily As System.Windows.Forms.Label
+    Friend WithEvents cboUseDaily As System.Windows.Forms.ComboBox
+    Friend WithEvents TableLayoutPanel12 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents chkTSVMissingValueScreening As System.Windows.Forms.CheckBox
+    Friend WithEvents txtMissingValueList As System.Windows.Forms.TextBox
+    Friend WithEvents cmdMissingValueManager As System.Windows.Forms.Button
+    Friend WithEvents lblHDFOutputFileName As System.Windows.Forms.Label
+    Friend WithEvents lblDestinationFolder As System.Windows.Forms.Label
+    Friend WithEvents txtOutputFileName As System.Windows.Forms.TextBox
+    Friend WithEvents txtOutputFolder As System.Windows.Forms.TextBox
+    Friend WithEvents TableLayoutPanel13 As System.Windows.Forms.TableLayoutPanel
+    Public WithEvents cmdCancel As System.Windows.Forms.Button
+    Public WithEvents cmdApply As System.Windows.Forms.Button
+    Public WithEvents cmdOK As System.Windows.Forms.Button
+    Friend WithEvents dtFrom As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtTo As System.Windows.Forms.DateTimePicker
+    Friend WithEvents TableLayoutPanel7 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents cmdUseTableHDF As System.Windows.Forms.Button
+End Class

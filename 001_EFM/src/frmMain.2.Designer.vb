@@ -1,0 +1,56 @@
+Partial Class frmMain
+	Inherits System.Windows.Forms.Form
+
+    Public WithEvents mnuEditGeoqueryTags As System.Windows.Forms.ToolStripMenuItem
+	Public WithEvents mnuEditDiv6a As System.Windows.Forms.ToolStripSeparator
+	Private WithEvents _mnuPPff_0 As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuPPff_1 As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuPPff_2 As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuPPff_3 As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuPPff_4 As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuPPff_5 As System.Windows.Forms.ToolStripMenuItem
+	Public WithEvents mnuPPffx As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuPPfd_0 As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuPPfd_1 As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuPPfd_2 As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuPPfdx_0 As System.Windows.Forms.ToolStripMenuItem
+	Public WithEvents mnuPP As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuArrays_0 As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuArrays_1 As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuArrays_2 As System.Windows.Forms.ToolStripMenuItem
+	Public WithEvents mnuArraysFormat As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuUnits_0 As System.Windows.Forms.ToolStripMenuItem
+	Private WithEvents _mnuUnits_1 As System.Windows.Forms.ToolStripMenuItem
+	Public WithEvents mnuEditUnitSystem As System.Windows.Forms.ToolStripMenuItem
+	Public WithEvents mnuDiv6b As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuHandleMissingData As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuEditMissingDataIdentifiers As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuEditDiv7 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuEditRefresh As System.Windows.Forms.ToolStripMenuItem
+	Public WithEvents mnuEdit As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuActivatePlotter As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuPlot As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuHelpQuickStart As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuHelpDiv1 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuHelpInstallDemo As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuHelpDiv2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuViewTerms As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuHelpDiv3 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents mnuHelpAbout As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuHelp As System.Windows.Forms.ToolStripMenuItem
+	Public WithEvents MainMenu1 As System.Windows.Forms.MenuStrip
+	Public WithEvents tmrFlashCancel As System.Windows.Forms.Timer
+    Public WithEvents msg As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents refresh_Renamed As System.Windows.Forms.ToolStripStatusLabel
+    Public WithEvents StatusBar1 As System.Windows.Forms.StatusStrip
+    Public WithEvents cmdOpenDSS As System.Windows.Forms.Button
+    Public WithEvents fgTSGrid As FlexCell.Grid
+    Public WithEvents gbFlowRegime As System.Windows.Forms.GroupBox
+    Private WithEvents _txtInfo_3 As System.Windows.Forms.TextBox
+    Public WithEvents txtWorkingFolder As System.Windows.Forms.TextBox
+    Public WithEvents txtEFMPathname As System.Windows.Forms.TextBox
+    Public WithEvents cmdBrowseWorkingFolder As System.Windows.Forms.Button
+    Private WithEvents _txtInfo_2 As System.Windows.Forms.TextBox
+    Private WithEvents _txtInfo_0 As System.Windows.Forms.TextBox
+    Private WithEvents _txtInfo_1 As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,61 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+    Public WithEvents cmdIndex As System.Windows.Forms.Button
+    Private WithEvents ckIndexE As System.Windows.Forms.CheckBox
+    Private WithEvents lblOptionsEcoHealth As System.Windows.Forms.Label
+    Private WithEvents _lblStar_1 As System.Windows.Forms.Label
+    Private WithEvents _lblStar_2 As System.Windows.Forms.Label
+    Private WithEvents _lblStar_3 As System.Windows.Forms.Label
+    Private WithEvents _lblStar_4 As System.Windows.Forms.Label
+    Private WithEvents _lblStar_5 As System.Windows.Forms.Label
+    Public WithEvents fraOptions As System.Windows.Forms.GroupBox
+    Private WithEvents _SSTab1_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents brwReports As System.Windows.Forms.WebBrowser
+    Private WithEvents _SSTab1_TabPage2 As System.Windows.Forms.TabPage
+    Private WithEvents _cboAction_10 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_10 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_11 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_11 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_12 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_12 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_13 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_13 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_14 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_14 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_5 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_5 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_6 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_6 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_7 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_7 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_8 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_8 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_9 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_9 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_4 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_4 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_3 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_3 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_2 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_2 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_1 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_1 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboConnectedLayer_0 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboAction_0 As System.Windows.Forms.ComboBox
+    Private WithEvents _cboPrimaryLayer_0 As System.Windows.Forms.ComboBox
+    Public WithEvents cboCombo As System.Windows.Forms.ComboBox
+    Public WithEvents lblConnectedLayer As System.Windows.Forms.Label
+    Public WithEvents lblAction As System.Windows.Forms.Label
+    Public WithEvents lblPrimaryLayer As System.Windows.Forms.Label
+    Public WithEvents lblCombo As System.Windows.Forms.Label
+    Public WithEvents fraCombo As System.Windows.Forms.GroupBox
+    Public WithEvents fraBoundingBox24 As System.Windows.Forms.Panel
+    Private WithEvents _SSTab1_TabPage3 As System.Windows.Forms.TabPage
+    Public WithEvents SSTab1 As System.Windows.Forms.TabControl
+    Public WithEvents Line1 As System.Windows.Forms.Label
+    Public WithEvents lblFromtheFileMenu As System.Windows.Forms.Label
+    Public WithEvents lblGettingStarted As System.Windows.Forms.Label
+    Public WithEvents fraIntroHelp As System.Windows.Forms.Panel
+#End Region
+End Class
