@@ -1717,7 +1717,7 @@ Public Class H5Reader
     ''' <param name="spaceId"></param>
     ''' <param name="ex"></param>
     ''' <remarks>Will throw exception, previously defined exception or nothing.  Will close all resources in failure or success mode to prevent memory/resource leaks.</remarks>
-    Protected Sub Clean(ByVal datasetId As H5DataSetId, ByVal typeId As H5DataTypeId, ByVal spaceId As H5DataSpaceId, ByVal ex As Exception)
+    Protected Sub Clean(ByVal datasetId As H5DataSetId, ByVal typeId As H5DataTypeId, ByVal spaceId As H5DataSpaceId, Optional ByVal ex As Exception = Nothing)
         H5D.close(datasetId)
         H5T.close(typeId)
         H5S.close(spaceId)
@@ -1729,7 +1729,7 @@ Public Class H5Reader
         End If
     End Sub
 
-    Protected Sub Clean(ByVal attributeId As H5AttributeId, ByVal typeId As H5DataTypeId, ByVal spaceId As H5DataSpaceId, ByVal ex As Exception)
+    Protected Sub Clean(ByVal attributeId As H5AttributeId, ByVal typeId As H5DataTypeId, ByVal spaceId As H5DataSpaceId, Optional ByVal ex As Exception = Nothing)
         H5A.close(attributeId)
         H5T.close(typeId)
         H5S.close(spaceId)
@@ -1750,7 +1750,7 @@ Public Class H5Reader
     ''' <remarks>
     ''' Preserves memory on both success and failure.
     ''' </remarks>
-    Protected Sub Clean(ByVal datasetId As H5DataSetId, ByVal spaceId As H5DataSpaceId, ByVal typeId As H5DataTypeId, ByVal hyperslabId As H5DataSpaceId, ByVal xferId As H5PropertyListId, ByVal ex As Exception)
+    Protected Sub Clean(ByVal datasetId As H5DataSetId, ByVal spaceId As H5DataSpaceId, ByVal typeId As H5DataTypeId, ByVal hyperslabId As H5DataSpaceId, ByVal xferId As H5PropertyListId, Optional ByVal ex As Exception = Nothing)
         H5D.close(datasetId)
         H5S.close(spaceId)
         H5T.close(typeId)
@@ -1761,7 +1761,7 @@ Public Class H5Reader
             Throw ex
         End If
     End Sub
-    Protected Sub Clean(ByVal datasetId As H5DataSetId, ByVal spaceId As H5DataSpaceId, ByVal typeId As H5DataTypeId, ByVal p1 As H5PropertyListId, ByVal p2 As H5PropertyListId, ByVal p3 As H5PropertyListId, ByVal ex As Exception)
+    Protected Sub Clean(ByVal datasetId As H5DataSetId, ByVal spaceId As H5DataSpaceId, ByVal typeId As H5DataTypeId, ByVal p1 As H5PropertyListId, ByVal p2 As H5PropertyListId, ByVal p3 As H5PropertyListId, Optional ByVal ex As Exception = Nothing)
         H5D.close(datasetId)
         H5S.close(spaceId)
         H5T.close(typeId)
@@ -1774,7 +1774,7 @@ Public Class H5Reader
         End If
     End Sub
 
-    Protected Sub Clean(ByVal datasetId As H5DataSetId, ByVal hyperslabId As H5DataSpaceId, ByVal oldSpaceId As H5DataSpaceId, ByVal newSpaceId As H5DataSpaceId, ByVal typeId As H5DataTypeId, ByVal xfer As H5PropertyListId, ByVal ex As Exception)
+    Protected Sub Clean(ByVal datasetId As H5DataSetId, ByVal hyperslabId As H5DataSpaceId, ByVal oldSpaceId As H5DataSpaceId, ByVal newSpaceId As H5DataSpaceId, ByVal typeId As H5DataTypeId, ByVal xfer As H5PropertyListId, Optional ByVal ex As Exception = Nothing)
         H5D.close(datasetId)
         H5S.close(hyperslabId)
         H5S.close(oldSpaceId)
