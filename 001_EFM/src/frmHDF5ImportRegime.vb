@@ -20,23 +20,8 @@ Partial Public Class frmHDF5ImportRegime
     Private mInitDir As String
     Private mfrmParent As frmMain
 
-    ''' <summary>
-    ''' Auto-implemented, so this is Nothing until a list is assigned, and any Add or Count before
-    ''' then throws NullReferenceException. Missing values are held as text, so comparing them with
-    ''' numeric data needs a conversion first.
-    ''' </summary>
-    Private Property lstMissingValues As List(Of String)
     Private mxmlDOMHDF As Xml.XmlDocument
 
     Private mQZData As QZData
-
-    ''' <summary>
-    ''' Like every auto-implemented property here, this and the lists below are Nothing until
-    ''' assigned. Create or check them before use.
-    ''' </summary>
-    Private Property ModelData As ModelData
-    Private Property SelectedColRows As List(Of Long)
-    Private Property LimitArraySelectedColRows As List(Of Long)
-    Private Property MlstFilesHDF1 As List(Of String)
 
 End Class

@@ -42,7 +42,6 @@ Partial Public Class frmHDF5ProcessData
 
     Private mInitDir As String
     Private mfrmParent As frmMain
-    Public Property lstMissingValues As List(Of String)
     Private mxmlDOMHDF As XmlDocument
     Private mstatuswriter As System.IO.StreamWriter
     ''' <summary>
