@@ -86,7 +86,7 @@ Partial Public Class EFMCom
         End Get
     End Property
 
-    Public Property LoadedModelData() As ModelData
+    Public Property LoadedModelData() As ModelData Implements IEFM.LoadedModelData
         Get
             LoadedModelData = mModelData
         End Get
