@@ -513,7 +513,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub cmdPairedDatasetTables_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPairedDatasetTables.Click
-        Dim pairedDatasets As New frmManagePairedData(mobjEFM.CurrentCriterion.ID)
+        Dim pairedDatasets As New FrmMultivariateAnalysisSettings With {.ModelData = mobjEFM.LoadedModelData, .CurrentCriterion = mobjEFM.CurrentCriterion}
         pairedDatasets.ShowDialog(Me)
 
     End Sub
