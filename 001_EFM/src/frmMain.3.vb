@@ -311,15 +311,15 @@ Partial Public Class frmMain
                 ' header cell.
                 .AutoRedraw = False
 
-                .Cell(0, iCol_BaseFile).Text = EFM_RM.GetString("00014")
-                .Cell(0, iCol_CompFile).Text = EFM_RM.GetString("00015")
-                .Cell(0, iCol_TW1).Text = EFM_RM.GetString("00016")
-                .Cell(0, iCol_TW2).Text = EFM_RM.GetString("00017")
-                .Cell(0, iCol_Ecosel).Text = EFM_RM.GetString("00018")
-                .Cell(0, iCol_EcoVal).Text = EFM_RM.GetString("00019")
-                .Cell(0, iCol_StartDate).Text = EFM_RM.GetString("00022")
-                .Cell(0, iCol_EndDate).Text = EFM_RM.GetString("00023")
-                .Cell(0, mintDS_COL_IDCOL).Text = EFM_RM.GetString("00024")
+                .Cell(0, cGridColRef).Text = EFM_RM.GetString("00014") '<ID = 00014/>Ref.
+                .Cell(0, cGridColActive).Text = EFM_RM.GetString("00015") '<ID = 00015/>Active
+                .Cell(0, cGridColIdentifier).Text = EFM_RM.GetString("00016") '<ID = 00016/>Flow regime
+                .Cell(0, cGridColFileName).Text = EFM_RM.GetString("00017") '<ID = 00017/>Input file
+                .Cell(0, cGridColRatingCurve).Text = EFM_RM.GetString("00018") '<ID = 00018/>Rating curve
+                .Cell(0, cGridColFullPath).Text = EFM_RM.GetString("00019") '<ID = 00019/>Full path
+                .Cell(0, cGridColStart).Text = EFM_RM.GetString("00022")
+                .Cell(0, cGridColEnd).Text = EFM_RM.GetString("00023")
+                .Cell(0, cGridColID).Text = EFM_RM.GetString("00024")
 
 
                 .AutoRedraw = True
@@ -393,24 +393,24 @@ Partial Public Class frmMain
                 Value = 1
             End If
 
-            ' Sync is suppressed while column 1 is inspected and possibly changed, then run once
-            ' below after the flag is cleared.
+            ' Sync is suppressed while the active column is inspected and possibly changed, then
+            ' run once below after the flag is cleared.
             mblnDontSync = True
 
-            ' At least one data row must exist, so that Cell(1, 1) below refers to a real file
+            ' At least one data row must exist, so that row 1 below refers to a real file
             ' row.
             If fgTSGrid.Rows > 1 Then
                 Dim anyVisible As Boolean = False
-                ' Column 1 holds "1" for a visible file. Every data row is checked before
-                ' deciding.
+                ' The active column holds "1" for a visible file. Every data row is checked
+                ' before deciding.
                 For i = 1 To fgTSGrid.Rows - 1
-                    anyVisible = anyVisible Or fgTSGrid.Cell(i, 1).Text = "1"
+                    anyVisible = anyVisible Or fgTSGrid.Cell(i, cGridColActive).Text = "1"
                 Next
 
                 ' When no row is marked visible, the first data row is forced visible, so the grid
                 ' never ends up with every file hidden.
                 If Not anyVisible Then
-                    fgTSGrid.Cell(1, 1).Text = "1"
+                    fgTSGrid.Cell(1, cGridColActive).Text = "1"
                 End If
             End If
 
