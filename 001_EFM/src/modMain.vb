@@ -1970,7 +1970,7 @@ Public Module modMain
 
             retStreamResult = New IO.MemoryStream()
             Dim memstrmSource As New IO.MemoryStream(System.Text.Encoding.ASCII.GetBytes(strXsl))
-            Dim xmlRead As New XmlTextReader(memstrmSource) ' create an XML reader for this file
+            Dim xmlRead As New XmlTextReader(xlsFilePath, memstrmSource) ' create an XML reader for this file
             xslt.Load(xmlRead)
 
             ' Transform the file and send the output to a file.

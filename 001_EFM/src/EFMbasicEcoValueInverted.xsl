@@ -1,0 +1,11 @@
+<?xml version="1.0"?>
+<!-- Results: one table of flow regimes by relationships, eco values. -->
+<xsl:stylesheet version="1.0" xmlns:xsl="http://www.w3.org/1999/XSL/Transform">
+  <xsl:import href="EFMcommon.xsl"/>
+  <xsl:variable name="lang"/>
+  <xsl:variable name="decimal_separator"/>
+  <xsl:variable name="group_separator"/>
+  <xsl:variable name="layout" select="'basic'"/>
+  <xsl:variable name="show" select="'ecovalue'"/>
+  <xsl:variable name="inverted" select="'yes'"/>
+</xsl:stylesheet>

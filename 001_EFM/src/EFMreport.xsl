@@ -1,0 +1,10 @@
+<?xml version="1.0"?>
+<!-- Report: the hypothesis and change of each relationship and flow regime, and the confidence indexes. -->
+<xsl:stylesheet version="1.0" xmlns:xsl="http://www.w3.org/1999/XSL/Transform">
+  <xsl:import href="EFMcommon.xsl"/>
+  <xsl:variable name="lang"/>
+  <xsl:variable name="decimal_separator"/>
+  <xsl:variable name="group_separator"/>
+  <xsl:variable name="layout" select="'basic'"/>
+  <xsl:variable name="show" select="'hypothesis'"/>
+</xsl:stylesheet>

@@ -1,0 +1,8 @@
+<?xml version="1.0"?>
+<!-- The data summary (efmdatasummary.xml). -->
+<xsl:stylesheet version="1.0" xmlns:xsl="http://www.w3.org/1999/XSL/Transform">
+  <xsl:import href="EFMcommon.xsl"/>
+  <xsl:variable name="lang"/>
+  <xsl:variable name="decimal_separator"/>
+  <xsl:variable name="group_separator"/>
+</xsl:stylesheet>

@@ -1,0 +1,190 @@
+Imports System.Globalization
+Imports System.Threading
+Imports EFMEngine
+
+Public Class ComputeTests
+    Implements IDisposable
+
+    Private ReadOnly mFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ComputeTests" & Guid.NewGuid().ToString("N"))).FullName
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(mFolder, True)
+    End Sub
+
+    ' The reference regime "Base" flows 20 every day but 1-5 March and, in water years 2002 and
+    ' 2003, 30 December - 2 January; its stage is flow / 10. "Alt" flows twice as much and takes
+    ' its stage from a rating curve, also flow / 10.
+    Private Shared ReadOnly March As New Dictionary(Of Integer, Single()) From {{2001, {5, 7, 9, 8, 6}}, {2002, {10, 12, 11, 15, 13}}, {2003, {3, 4, 6, 5, 2}}}
+    Private Shared ReadOnly YearEnd As New Dictionary(Of Integer, Single()) From {{2002, {4, 6, 8, 10}}, {2003, {2, 2, 2, 2}}}
+
+    Private Shared Function BaseFlow(ByVal d As Date) As Single
+        If d.Month = 3 AndAlso d.Day <= 5 Then Return March(d.Year)(d.Day - 1)
+        Dim wy As Integer = If(d.Month >= 10, d.Year + 1, d.Year)
+        Dim i As Integer = (d - New Date(wy - 1, 12, 30)).Days
+        If YearEnd.ContainsKey(wy) AndAlso i >= 0 AndAlso i < 4 Then Return YearEnd(wy)(i)
+        Return 20
+    End Function
+
+    Private Function WriteInput() As String
+        Dim l_File As String = Path.Combine(mFolder, "input.dss")
+        Dim l_Days As Integer = (#9/30/2003# - #10/1/2000#).Days + 1
+        Dim l_Base() As Single = Enumerable.Range(0, l_Days).Select(Function(i) BaseFlow(#10/1/2000#.AddDays(i))).ToArray
+        Dim l_Status As Integer
+        Using l_Dss As New HecDssFile
+            l_Dss.ZOPEN(l_File)
+            l_Dss.ZSRTS("/BASIN/SITE/FLOW//1DAY/BASE/", #10/1/2000#, l_Base, "CFS", "PER-AVG", 0, l_Status)
+            l_Dss.ZSRTS("/BASIN/SITE/STAGE//1DAY/BASE/", #10/1/2000#, l_Base.Select(Function(v) v / 10.0F).ToArray, "FT", "INST-VAL", 0, l_Status)
+            l_Dss.ZSRTS("/BASIN/SITE/FLOW//1DAY/ALT/", #10/1/2000#, l_Base.Select(Function(v) v * 2).ToArray, "CFS", "PER-AVG", 0, l_Status)
+            l_Dss.ZSPD("/BASIN/SITE/FLOW-STAGE///ALT/", 2, 1, 1, "CFS", "UNT", "FT", "UNT", New Single() {0, 100, 0, 10}, {"RATING"}, 0, l_Status)
+        End Using
+        Return l_File
+    End Function
+
+    Private Function BuildProject(ByVal inputFile As String) As ModelData
+        Dim l_Model As New ModelData With {.WorkingFolder = Path.Combine(mFolder, "out"), .ArraysFormat = QZData.enuArraysFormat.eXMLAndETabDat}
+        l_Model.AddTimeSeriesRecord("Alt")
+        l_Model.AddTimeSeriesRecord("Base")
+        l_Model.set_TimeSeriesRecordFile(1, inputFile)
+        l_Model.set_TimeSeriesRecordFile(2, inputFile)
+        l_Model.QZData(1).SetDSSInfo("BASIN", "BASIN", "SITE", "SITE", "FLOW", "FLOW-STAGE", "ALT", "ALT", "", "", #10/1/2000#, #9/30/2003#, "1")
+        l_Model.QZData(2).SetDSSInfo("BASIN", "BASIN", "SITE", "SITE", "FLOW", "STAGE", "BASE", "BASE", "", "1DAY", #10/1/2000#, #9/30/2003#, "0")
+        l_Model.ReferenceTimeSeriesRecord = 2
+
+        ' Each relationship looks at 1-5 March and uses one statistic.
+        With Relationship(l_Model, "FQ").TimeSeriesSpec
+            .Wanted(0) = True : .ExceedancePct = 50 : .AnalysisType = 0
+        End With
+        With Relationship(l_Model, "FD").TimeSeriesSpec
+            .Wanted(0) = True : .ExceedancePct = 25 : .AnalysisType = 1
+        End With
+        With Relationship(l_Model, "Duration")
+            .StatisticalQueryWanted(Criterion.QueryOptions.AsInteger) = True
+            .DurationDays = 3 : .DurationType = 1 : .DurationCompute = -1 : .DurationSelect = 2
+        End With
+        With Relationship(l_Model, "Rate")
+            .StatisticalQueryWanted(Criterion.QueryOptions.Detailed) = True
+            .RateOfChangeDays = 1 : .RateOfChangeValue = 2 : .RateOfChangeParam = 1 : .RateOfChangeCalcType = 1
+        End With
+        With Relationship(l_Model, "Lookup").TimeSeriesSpec
+            .Wanted(4) = True : .LookupParam = 0 : .LookupType = 0 : .LookupValue = 8 : .AnalysisType = 0
+        End With
+        ' Over the year end, in water years 2002 and 2003, with hypothesis and confidence tracking.
+        With Relationship(l_Model, "Eco")
+            .SeasonStart = "12/30" : .SeasonEnd = "01/02"
+            .TimeSeriesSpec.Wanted(1) = True : .TimeSeriesSpec.WaterYearStart = 2002 : .TimeSeriesSpec.WaterYearEnd = 2003
+            .Options(Criterion.Processing.Arrays) = True
+            .Options(Criterion.Processing.EcoValue) = True
+            .Options(Criterion.Processing.Confidence) = True
+            .ConfidenceLevel = 4 : .IndexesSelected = "A"
+            .EcoHealthOption = Criterion.enuEcoHealthDelta.eDeltaPositive
+            For Each l_Point As Integer() In {New Integer() {0, 0}, New Integer() {20, 1}}
+                Dim l_Item As XmlElement = .HypoCurve.OwnerDocument.CreateElement("item")
+                l_Item.SetAttribute("flowfreq", CStr(l_Point(0)))
+                l_Item.SetAttribute("value", CStr(l_Point(1)))
+                .HypoCurve.AppendChild(l_Item)
+            Next
+        End With
+        Return l_Model
+    End Function
+
+    Private Shared Function Relationship(ByVal model As ModelData, ByVal name As String) As Criterion
+        model.AddCriterion(name)
+        Dim l_Crit As Criterion = model.CriterionByIndex(model.CriterionCount)
+        l_Crit.SeasonalLimitWanted = True
+        l_Crit.SeasonStart = "03/01"
+        l_Crit.SeasonEnd = "03/05"
+        Return l_Crit
+    End Function
+
+    ' Runs the compute with the calls FrmCancellerNew makes, waiting for Close.
+    Private Shared Function RunCompute(ByVal model As ModelData, ByRef yoImDone As Boolean) As EFMCompute
+        Dim l_Compute As New EFMCompute With {.WriteInputToDSS = False, .MaxQZJobSize = 1, .EnablePerformanceLogging = True, .WriteRatingCurvesToDSS = False, .WriteRatingsToArraysHDF = False}
+        Dim l_Closed As New ManualResetEventSlim(False)
+        Dim l_Done As Boolean = False
+        AddHandler l_Compute.YoImDone, Sub() l_Done = True
+        AddHandler l_Compute.Close, Sub() l_Closed.Set()
+        l_Compute.BackgroundImageFileName = ""
+        l_Compute.OutputDSSFile = ""
+        l_Compute.ProjectName = "Test"
+        l_Compute.ModelData = model
+        l_Compute.Init_Now()
+        Assert.True(l_Closed.Wait(TimeSpan.FromMinutes(2)))
+        yoImDone = l_Done
+        Return l_Compute
+    End Function
+
+    Private Shared Function Attr(ByVal doc As XmlDocument, ByVal xpath As String) As Double
+        Dim l_Node As XmlNode = doc.SelectSingleNode(xpath)
+        Assert.True(l_Node IsNot Nothing, xpath)
+        Return Double.Parse(l_Node.Value, CultureInfo.InvariantCulture)
+    End Function
+
+    <Fact>
+    Public Sub ComputeWritesTheStatisticsOfEachRelationship()
+        Dim l_Done As Boolean
+        Dim l_Compute As EFMCompute = RunCompute(BuildProject(WriteInput()), l_Done)
+        Assert.Equal("", l_Compute.ErrorMessage)
+        Assert.True(l_Done AndAlso l_Compute.AllOK)
+        Assert.True(File.Exists(l_Compute.LastSummaryDataXMLFilename))
+        Assert.True(File.Exists(l_Compute.PerformanceLogFileName))
+        Dim l_Doc As New XmlDocument
+        l_Doc.Load(l_Compute.LastOutputXMLFilename)
+
+        ' expected(relationship) = {Q, Z, Freq, WY} of Base, then Q, Z, Freq of Alt.
+        ' FQ: season means 7, 12.2, 4; Weibull 50 % of 3 years is rank 2, 7 (WY 2001).
+        ' FD: the 15 days; Weibull m/16 = 25 % is rank 4, 11.
+        ' Duration: 3-day means, highest a year 8, 13, 5; the maximum 13 (WY 2002).
+        ' Rate: falls over a day, means a year 2.8, 1.4, 3.6, mean 2.6; 6 of 15 falls reach 2 (Alt 9 of 15).
+        ' Lookup: 8 between 12.2 (p 1/4) and 7 (p 2/4): 0.25 + 0.25 * 4.2 / 5.2; Alt's lowest year is 8 (p 3/4).
+        ' Eco: 30 December - 2 January means 7 and 2, mean 4.5.
+        Dim l_Expected As New Dictionary(Of String, Double()) From {
+            {"FQrelationship[@name='FQ']", {7, 0.7, 0.5, 2001, 14, 1.4, 0.5}},
+            {"FDrelationship[@name='FD']", {11, 1.1, 0.25, 0, 22, 2.2, 0.25}},
+            {"TSrelationship[@name='Duration']", {13, 1.3, -901, 2002, 26, 2.6, -901}},
+            {"TSrelationship[@name='Rate']", {2.6, 0.26, 0.4, 0, 5.2, 0.52, 0.6}},
+            {"TSrelationship[@name='Lookup']", {8, 0.8, 0.25 + 0.25 * 4.2 / 5.2, 0, 8, 0.8, 0.75}},
+            {"TSrelationship[@name='Eco']", {4.5, 0.45, -901, 0, 9, 0.9, -901}}}
+        For Each l_Rel As KeyValuePair(Of String, Double()) In l_Expected
+            Dim l_Base As String = $"/output/finalresults/{l_Rel.Key}/dataset[@name='Base']"
+            Dim l_Alt As String = $"/output/finalresults/{l_Rel.Key}/dataset[@name='Alt']"
+            Assert.Equal("true", l_Doc.SelectSingleNode(l_Alt & "/@ok").Value)
+            Assert.Equal(l_Rel.Value(0), Attr(l_Doc, l_Base & "/QZ/@Q"), 4)
+            Assert.Equal(l_Rel.Value(1), Attr(l_Doc, l_Base & "/QZ/@Z"), 4)
+            Assert.Equal(l_Rel.Value(2), Attr(l_Doc, l_Base & "/QZ/@Freq"), 4)
+            Assert.Equal(l_Rel.Value(3), Attr(l_Doc, l_Base & "/QZ/@WY"))
+            Assert.Equal(l_Rel.Value(4), Attr(l_Doc, l_Alt & "/QZ/@Q"), 4)
+            Assert.Equal(l_Rel.Value(5), Attr(l_Doc, l_Alt & "/QZ/@Z"), 4)
+            Assert.Equal(l_Rel.Value(6), Attr(l_Doc, l_Alt & "/QZ/@Freq"), 4)
+        Next
+
+        ' Eco values 4.5 / 20 and 9 / 20; Alt doubles Base, a change of 100 % the hypothesis calls
+        ' good; its confidence index A is 100 × 4/5 × 1.
+        Dim l_Eco As String = "/output/finalresults/TSrelationship[@name='Eco']/dataset"
+        Assert.Equal(0.225, Attr(l_Doc, l_Eco & "[@name='Base']/@ecovalue"), 4)
+        Assert.Equal(0.45, Attr(l_Doc, l_Eco & "[@name='Alt']/@ecovalue"), 4)
+        Assert.Equal(100, Attr(l_Doc, l_Eco & "[@name='Alt']/@deltapercent"), 4)
+        Assert.Equal("1", l_Doc.SelectSingleNode(l_Eco & "[@name='Alt']/@deltafactor").Value)
+        Assert.Equal("Pos", l_Doc.SelectSingleNode(l_Eco & "[@name='Alt']/@hypothesis").Value)
+        Assert.Equal("80.0", l_Doc.SelectSingleNode("/output/finalresults/datasetinfo/dataset[@name='Alt']/item[@index='A']/@value").Value)
+        Assert.Equal("n/a", l_Doc.SelectSingleNode("/output/finalresults/datasetinfo/dataset[@name='Alt']/item[@index='B']/@value").Value)
+        Assert.Null(l_Doc.SelectSingleNode("/output/finalresults/datasetinfo/dataset[@name='Base']/item"))
+
+        ' The arrays of Eco: per step the eco value against the reference's of the same day.
+        Dim l_Arrays As New XmlDocument
+        l_Arrays.Load(Path.Combine(mFolder, "out", "Arrays", "Eco_Alt.xml"))
+        Assert.Equal(0.4, Attr(l_Arrays, "/arrays/steps/step[@date='12/30/2001']/@ecovalue"), 4)
+        Assert.Equal(0.2, Attr(l_Arrays, "/arrays/steps/step[@date='12/30/2001']/@delta"), 4)
+        Assert.True(File.Exists(Path.Combine(mFolder, "out", "Arrays", "arrays.dss")))
+    End Sub
+
+    <Fact>
+    Public Sub MissingInputFileEndsTheRunWithItsName()
+        Dim l_Model As ModelData = BuildProject(Path.Combine(mFolder, "nowhere.dss"))
+        Dim l_Done As Boolean
+        Dim l_Compute As EFMCompute = RunCompute(l_Model, l_Done)
+        Assert.False(l_Done)
+        Assert.False(l_Compute.AllOK)
+        Assert.Contains(Path.Combine(mFolder, "nowhere.dss"), l_Compute.ErrorMessage)
+        Assert.False(File.Exists(Path.Combine(mFolder, "out", "efmoutput.xml")))
+    End Sub
+End Class
