@@ -153,4 +153,9 @@ Public Class FrmCancellerNew
         Me.mfrmParent = CType(sender.Owner, frmMain)
         CenterForm(Me, mfrmParent)
     End Sub
+
+    ''' <summary>The run starts once the form is on screen.</summary>
+    Private Sub FrmCancellerNew_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        Init_Now()
+    End Sub
 End Class

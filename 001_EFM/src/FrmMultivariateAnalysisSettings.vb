@@ -72,11 +72,10 @@ Public Class FrmMultivariateAnalysisSettings
     End Sub
 
     Private Sub InitGrid()
-        Dim MulivariantCurrent As New MultivariateAnalysis
         MulivariantCurrent.AsXML(CurrentCriterion.EcoValueSummation)
 
-        ' Index 0 is never visited, and only HDF5-imported series get a row.
-        For tsn = 1 To ModelData.TimeSeriesRecordFileCount - 1
+        ' Flow regimes are numbered from 1, and only HDF5-imported series get a row.
+        For tsn = 1 To ModelData.TimeSeriesRecordFileCount
             If ModelData.QZData(tsn).IsHDF5Import Then
                 Me.fgTags.Rows += 1
                 Me.fgTags.Cell(Me.fgTags.Rows - 1, cGridCol1).Text = ModelData.TimeSeriesIdentifier(tsn)
@@ -87,7 +86,7 @@ Public Class FrmMultivariateAnalysisSettings
                 If MulivariantCurrent.Pairings.FlowRegimes.ContainsKey(CInt(ModelData.TimeSeriesID(tsn))) Then
                     Dim clearPairings As New Dictionary(Of Integer, Integer)
 
-                    GetPairingText(MulivariantCurrent.Pairings.FlowRegimes(CInt(ModelData.TimeSeriesID(tsn))), clearPairings)
+                    Me.fgTags.Cell(Me.fgTags.Rows - 1, cGridCol2).Text = GetPairingText(MulivariantCurrent.Pairings.FlowRegimes(CInt(ModelData.TimeSeriesID(tsn))), clearPairings)
                     ' Only pairings whose flow regime and criterion names both resolve are kept,
                     ' so entries whose series or criterion lookup comes back empty are dropped.
                     MulivariantCurrent.Pairings.FlowRegimes(CInt(ModelData.TimeSeriesID(tsn))) = clearPairings
@@ -140,9 +139,9 @@ Public Class FrmMultivariateAnalysisSettings
     End Sub
 
     Private Sub FrmMultivariateAnalysisSettings_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        SetupCombo(CInt(MulivariantCurrent.NumricalMethod))
-
         setupGrid()
+        InitGrid()
+        SetupCombo(CInt(MulivariantCurrent.NumricalMethod))
 
     End Sub
 End Class

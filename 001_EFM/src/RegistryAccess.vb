@@ -154,9 +154,9 @@ Public Class RegistryAccess
                                             Case "LanguageCulture"
                                                 language.LanguageCulture = LanguageKey.GetValue(KeyName)
                                             ' A flag is set by the mere presence of a value with
-                                            ' this name. The stored content is never read. The Set
-                                            ' methods in this class write only the five text
-                                            ' values, never these flag values.
+                                            ' this name. The stored content is never read.
+                                            ' SetLanguageRegistryValues writes IsAssociated for an
+                                            ' associated language.
                                             Case "IsAssociated"
                                                 language.IsAssociated = True
                                             Case "IsSelected"
@@ -692,6 +692,7 @@ Public Class RegistryAccess
                                     LanguageKey.SetValue("DemonstrationProject", LanguageIn.DemonstrationProject)
                                     LanguageKey.SetValue("QuickStartGuideFile", LanguageIn.QuickStartGuideFile)
                                     LanguageKey.SetValue("LanguageCulture", LanguageIn.LanguageCulture)
+                                    If LanguageIn.IsAssociated Then LanguageKey.SetValue("IsAssociated", "True")
                                 End If
                             End If
                         End If

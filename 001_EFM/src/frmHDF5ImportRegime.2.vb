@@ -134,16 +134,13 @@ Partial Public Class frmHDF5ImportRegime
     End Sub
 
     ''' <summary>
-    ''' Only this constructor calls InitControls. The other two leave the groups, defaults and
-    ''' combos as the designer set them.
+    ''' Load fills the controls (InitControls), once the caller has set ModelData.
     ''' </summary>
     Public Sub New()
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
         SetUIChanges()
-        InitControls()
-        ' Runs after InitControls, so nothing during initialization sees mInitDir set.
         mInitDir = ""
     End Sub
 

@@ -201,8 +201,8 @@ Partial Public Class frmHDF5ProcessData
                     .InitialDirectory = Path.GetDirectoryName(CStr(txtFlowRegimeInputFileName.Tag))
                 Else
                     If mInitDir = "" Then
-                        If Directory.Exists(frmMain.WorkingFolder) = True Then
-                            .InitialDirectory = frmMain.WorkingFolder
+                        If Directory.Exists(mfrmParent.WorkingFolder) = True Then
+                            .InitialDirectory = mfrmParent.WorkingFolder
                         Else
                             .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
                         End If
@@ -212,8 +212,8 @@ Partial Public Class frmHDF5ProcessData
                 End If
             Else
                 If mInitDir = "" Then
-                    If Directory.Exists(frmMain.WorkingFolder) = True Then
-                        .InitialDirectory = frmMain.WorkingFolder
+                    If Directory.Exists(mfrmParent.WorkingFolder) = True Then
+                        .InitialDirectory = mfrmParent.WorkingFolder
                     Else
                         .InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
                     End If

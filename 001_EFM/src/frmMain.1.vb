@@ -113,7 +113,7 @@ Partial Public Class frmMain
 
 #Region "Form events"
     Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        mLanguages = RegistryAccess.GetLanguagesFromRegistry()
+        LoadLanguages()
         ' A project handed over before the window was shown is already on the pages.
         ShowModelPages(Not IsNothing(mobjEFM.LoadedModelData))
         frmMain_Resize(Me, EventArgs.Empty)
@@ -230,7 +230,11 @@ Partial Public Class frmMain
 
         TSGridUpdate(False)
         FillRelationshipSelectors()
+        SyncRelationshipPageLists()
+        InitializeCustomSheets()
         ShowModelPages(True)
+        ' The project's own languages join the Languages menu once the window has its list.
+        If Not IsNothing(mLanguages) Then LoadLanguages()
     End Sub
 
     ''' <summary>
@@ -560,6 +564,7 @@ Partial Public Class frmMain
         End If
         For i As Integer = 0 To txtTag.Length - 1
             If i < intCount Then txtTag(i).Text = objCriterion.GeoQueryTags(i + 1).Name
+            If i < intCount Then txtTagLabel(i).Text = GeoTagLabel(objCriterion, objCriterion.GeoQueryTags(i + 1).Name)
             txtTag(i).Visible = (i < intCount)
             txtTagLabel(i).Visible = (i < intCount)
             cmdDots(i).Visible = (i < intCount)

@@ -19,7 +19,7 @@ Partial Public Class frmMain
 
 #Region "Page Navigation Event Handlers"
 
-    Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click
 
         ' Focus moves to the full-path column before copying, so the copied text comes from that
         ' column rather than from the displayed file name. Focus then returns to the HDF5 column.
@@ -33,7 +33,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub PastToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PastToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PastToolStripMenuItem.Click
         Dim strTemp As String
 
         ' Pastes into the full-path column and restores the previous path if modMain.FilenameIsOK
@@ -74,7 +74,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DeleteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem.Click
         ' The full-path column is cleared too, so no hidden path is left behind a blank HDF5 cell.
         If fgTSGrid.Selection.FirstCol = cGridColHDF5 Then
             fgTSGrid.Selection.ClearText()
@@ -87,7 +87,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    Private Sub CutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CutToolStripMenuItem.Click
         If fgTSGrid.Selection.FirstCol = cGridColHDF5 Then
             fgTSGrid.Cell(fgTSGrid.Selection.FirstRow, cGridColFullPath).SetFocus()
             fgTSGrid.Selection.CopyData()
@@ -116,7 +116,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub contextMenuStripGrid_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub contextMenuStripGrid_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles contextMenuStripGrid.Opening
         ' The menu opens only over the three columns the edit handlers act on; elsewhere those
         ' handlers would do nothing.
         If ((fgTSGrid.Selection.FirstCol <> cGridColHDF5) And (fgTSGrid.Selection.FirstCol <> cGridColTWClose) And (fgTSGrid.Selection.FirstCol <> cGridColTWOpen)) Then
@@ -252,7 +252,7 @@ Partial Public Class frmMain
                     ' The old key is removed from both collections here, so the Add calls further
                     ' down do not collide when the name is unchanged.
                     mLanguages.Languages.Remove(existingLang.Name.ToUpper)
-                    If mobjEFM.LoadedModelData.LanguagesCustom.Languages.ContainsKey(existingLang.Name.ToUpper) Then
+                    If Not IsNothing(mobjEFM.LoadedModelData) AndAlso mobjEFM.LoadedModelData.LanguagesCustom.Languages.ContainsKey(existingLang.Name.ToUpper) Then
                         mobjEFM.LoadedModelData.LanguagesCustom.Languages.Remove(existingLang.Name.ToUpper)
                     End If
 
@@ -524,14 +524,14 @@ Partial Public Class frmMain
         LoadCurrentResultWithStyleSheet(True, False, "ResultsToolStripMenuItem")
     End Sub
 
-    Private Sub SelectAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SelectAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectAllToolStripMenuItemBrowser.Click
         If Not IsNothing(brwReports) Then
             Dim objArguments As New Object
             brwReports.Document.ExecCommand("SelectAll", False, objArguments)
         End If
     End Sub
 
-    Private Sub CopyToolStripMenuItemBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CopyToolStripMenuItemBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItemBrowser.Click
 
         If Not IsNothing(brwReports) Then
             Dim objArguments As New Object
@@ -539,7 +539,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub ContextMenuBrowser_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub ContextMenuBrowser_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ContextMenuBrowser.Opening
         If IsNothing(brwReports) Then
             e.Cancel = True
         Else
@@ -549,11 +549,11 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub RefreshResultsToolStripMenuItemBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RefreshResultsToolStripMenuItemBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RefreshResultsToolStripMenuItemBrowser.Click
         LoadCurrentResultWithStyleSheet(True, False, "ResultsToolStripMenuItem")
     End Sub
 
-    Private Sub PrintToolStripMenuItemBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PrintToolStripMenuItemBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintToolStripMenuItemBrowser.Click, mnuFilePrint.Click
 
         If Not IsNothing(brwReports) Then
             Dim objArguments As New Object
@@ -561,7 +561,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub PrintPreviewToolStripMenuItemBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub PrintPreviewToolStripMenuItemBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItemBrowser.Click, mnuFilePrintPreview.Click
         If Not IsNothing(brwReports) Then
             Dim objArguments As New Object
             brwReports.ShowPrintPreviewDialog()
@@ -586,7 +586,7 @@ Partial Public Class frmMain
         optReportPartsNo.Enabled = chkOutputTotalsForWholeFlowRegime.Checked
     End Sub
 
-    Private Sub mnuSpecifyHECEFMPlotterLocation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSpecifyHECEFMPlotterLocation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSpecifyHECEFMPlotterLocation.Click
         Dim strFileLoc As String = ""
         strFileLoc = GetPlotterDialog(Me)
         ' An empty result from the dialog leaves the registry unchanged.
@@ -596,7 +596,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub ManageVersionSpecificLocationsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ManageVersionSpecificLocationsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ManageVersionSpecificLocationsToolStripMenuItem.Click
         Dim dictBitPlotterFiles As Dictionary(Of String, String) = RegistryAccess.GetPlottersRegistry
         Dim frmMngr As New frmManagerPlotter(dictBitPlotterFiles, mInitDir)
         If frmMngr.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -652,7 +652,7 @@ Partial Public Class frmMain
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub txtFlowDurationOption_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtFlowDurationOption_Validating(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtFlowDurationOption.Validating
         Dim dblTest As Double
         ' Starts from the incoming e.Cancel, so a cancel set earlier is kept.
         Dim blnCancel As Boolean = e.Cancel

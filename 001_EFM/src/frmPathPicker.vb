@@ -1051,9 +1051,8 @@ Friend Class frmPathPicker
                 fraSelection.Enabled = True
                 ' this shouldn't be needed but added as precaution
                 mblnHasNext = True
-                'continue with the refresh
-                'VB6 supported changing the state in the Call, VBA doesn't
-                Call RefreshCatalog(mlngState = 2 And Not (mstrDSSFilenameLast = ""))
+                'continue with the refresh: a non-zero substate reads the catalog made in state 1
+                Call RefreshCatalog(mlngState)
                 SetNextState()
 
             Case 3
@@ -1346,6 +1345,27 @@ CatalogErrHandler:
         Next
 
 
+    End Sub
+
+    ''' <summary>
+    ''' The pathname the next Select fills, flow or stage, is shown in bold.
+    ''' </summary>
+    Private Sub optFlow_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optFlow.CheckedChanged, optStage.CheckedChanged
+        lblPathnameFlow.Font = New Font(lblPathnameFlow.Font, If(optFlow.Checked, FontStyle.Bold, FontStyle.Regular))
+        lblPathnameStage.Font = New Font(lblPathnameStage.Font, If(optStage.Checked, FontStyle.Bold, FontStyle.Regular))
+    End Sub
+
+    ''' <summary>
+    ''' The user changed the kind of the second series, stage series or rating curve: the stage
+    ''' pathname chosen before is not of that kind, so it is cleared and the period follows the
+    ''' flow alone. With the flow chosen, the next Select fills the stage.
+    ''' </summary>
+    Private Sub chkRatingCurve_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkRatingCurve.Click
+        lblPathnameStage.Text = "/////1DAY//"
+        datFirstStage = Nothing
+        datLastStage = Nothing
+        If lblPathnameFlow.Text <> "/////1DAY//" Then optStage.Checked = True
+        CheckConcurrentDates()
     End Sub
 
 End Class

@@ -35,6 +35,13 @@ Public Class frmPathPickerBatchAdd
         End Set
     End Property
 
+    ''' <summary>The copy of the DSSinfo given, holding the parts and dates chosen once closed with OK.</summary>
+    Public ReadOnly Property DssInfo() As Xml.XmlElement
+        Get
+            Return mDssInfo
+        End Get
+    End Property
+
     Public ReadOnly Property AnalysisVariable() As String
         Get
             ' Set only by a flow selection: the C part up to the first "-", e.g. "flow" for
@@ -471,8 +478,9 @@ Public Class frmPathPickerBatchAdd
 
     Private Sub frmPathPicker_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If Me.DialogResult = Windows.Forms.DialogResult.OK Then
-            ' Only an OK close is checked, and an invalid selection keeps the dialog open.
-            If Not IsValid() Then e.Cancel = True
+            ' Only an OK close is checked: an invalid selection keeps the dialog open, a valid one
+            ' is written to the DSSinfo.
+            If Not IsValid() Then e.Cancel = True Else UpdateDSSInfo()
         End If
     End Sub
 
@@ -847,4 +855,26 @@ ErrorHandler:
     Private Sub SetFocusElsewhere()
         myControl.Focus()
     End Sub
+
+    ''' <summary>
+    ''' The pathname the next Select fills, flow or stage, is shown in bold.
+    ''' </summary>
+    Private Sub optFlow_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optFlow.CheckedChanged, optStage.CheckedChanged
+        lblPathnameFlow.Font = New Font(lblPathnameFlow.Font, If(optFlow.Checked, FontStyle.Bold, FontStyle.Regular))
+        lblPathnameStage.Font = New Font(lblPathnameStage.Font, If(optStage.Checked, FontStyle.Bold, FontStyle.Regular))
+    End Sub
+
+    ''' <summary>
+    ''' The user changed the kind of the second series, stage series or rating curve: the stage
+    ''' pathname chosen before is not of that kind, so it is cleared and the period follows the
+    ''' flow alone. With the flow chosen, the next Select fills the stage.
+    ''' </summary>
+    Private Sub chkRatingCurve_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkRatingCurve.Click
+        lblPathnameStage.Text = "/////1DAY//"
+        datFirstStage = Nothing
+        datLastStage = Nothing
+        If lblPathnameFlow.Text <> "/////1DAY//" Then optStage.Checked = True
+        CheckConcurrentDates()
+    End Sub
+
 End Class

@@ -481,7 +481,7 @@ Partial Public Class EFMCom
                     .ModelData = mModelData
                     .ProjectName = mProjectName
                     .OutputDSSFile = mOutputDssFile
-                    .BackgroundImageFileName = frmMain.DefInstance.BackgroundImageFilename("efm_arrays_background", "")
+                    .BackgroundImageFileName = frmMain.DefInstance.BackgroundImageFilename("efm_arrays_background", mModelData.WorkingFolder)
                     .Init_Now()
                 End With
             Else
@@ -494,7 +494,7 @@ Partial Public Class EFMCom
                     ' Reading Handle creates the window handle, so the form can be brought forward
                     ' before Show.
                     SetForegroundWindow(.Handle.ToInt32())
-                    .Show()
+                    .Show(frmMain.DefInstance)
                 End With
 
             End If
@@ -588,6 +588,7 @@ Partial Public Class EFMCom
 
             RaiseEvent StatusMessage(String.Format("{0}", EFM_RM.GetString("01192")), False)
             .mobjEFM = Me
+            frmMain.DefInstance = frm
             .SetModelData(mModelData, mstrSourcePathname)
 
             'Get a handle to efmeditor
@@ -612,14 +613,14 @@ Partial Public Class EFMCom
                         ' page.
                         frm.brwReports.Navigate(New System.Uri("about:blank"))
                     Else
-                        frm.brwReports.Navigate(New System.Uri("file:" + mobjEFMCompute.LastOutputXMLFilename))
+                        frm.brwReports.Navigate(New System.Uri(mobjEFMCompute.LastOutputXMLFilename))
                     End If
                 Else
                     If IsNothing(mobjfrmCanceller) Then
                         frm.brwReports.Navigate(New System.Uri("about:blank"))
 
                     Else
-                        frm.brwReports.Navigate(New System.Uri("file:" + mobjfrmCanceller.LastOutputXMLFilename))
+                        frm.brwReports.Navigate(New System.Uri(mobjfrmCanceller.LastOutputXMLFilename))
                     End If
                 End If
 
@@ -657,10 +658,9 @@ Exit_Here:
         ' The resource manager is shared, so the language is loaded only by the first instance in
         ' the process; the default is en-US when the registry has no value.
         If IsNothing(EFM_RM) Then
-            strResourcePath = Application.StartupPath
-
-            strCulture = RegistryAccess.GetStringRegistryValue("Language", "en-US")
-            SetLanguage(strCulture)
+            ' The language file is the program's own, beside EFM.exe (where it was loaded from, also
+            ' when shadow-copied), not in the host's folder.
+            SetGUILanguage(New clsLanguage With {.Name = "English (GARNEMEX)", .LanguageFile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(New Uri(GetType(frmMain).Assembly.CodeBase).LocalPath), "EFMLanguage_GARNEMEX.txt"), .LanguageCulture = RegistryAccess.GetStringRegistryValue("Language", "en-US")})
         End If
 
 

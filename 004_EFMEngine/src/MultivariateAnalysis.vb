@@ -9,14 +9,14 @@ Public Class MultivariateAnalysis
     Public Property Pairings As New MultivariatePairings
 
     ''' <summary>
-    ''' Takes the settings from the element; a relationship that has none (Nothing) leaves the
-    ''' defaults.
+    ''' Takes the settings from the element; a relationship that has none (Nothing, or a new one's
+    ''' empty element) leaves the defaults.
     ''' </summary>
     Public Sub AsXML(elt As XmlElement)
         NumricalMethod = 0
         Pairings = New MultivariatePairings
         If elt Is Nothing Then Exit Sub
-        NumricalMethod = XmlConvert.ToInt32(elt.GetAttribute("method"))
+        If elt.HasAttribute("method") Then NumricalMethod = XmlConvert.ToInt32(elt.GetAttribute("method"))
         For Each regimeElt As XmlElement In elt.SelectNodes("FlowRegime")
             Dim pairs As New Dictionary(Of Integer, Integer)
             For Each pairElt As XmlElement In regimeElt.SelectNodes("Pairing")
