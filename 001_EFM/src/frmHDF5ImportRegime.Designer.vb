@@ -1274,7 +1274,7 @@ Partial Class frmHDF5ImportRegime
         Me.TableLayoutPanel13.Controls.Add(Me.cmdCancel, 0, 0)
         Me.TableLayoutPanel13.Controls.Add(Me.cmdApply, 0, 0)
         Me.TableLayoutPanel13.Controls.Add(Me.cmdOK, 0, 0)
-        Me.TableLayoutPanel13.Location = New System.Drawing.Point(228, 653)
+        Me.TableLayoutPanel13.Location = New System.Drawing.Point(228, 697)
         Me.TableLayoutPanel13.Name = "TableLayoutPanel13"
         Me.TableLayoutPanel13.RowCount = 1
         Me.TableLayoutPanel13.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
@@ -1373,7 +1373,7 @@ Partial Class frmHDF5ImportRegime
         'gbAssociateWithGroup
         '
         Me.gbAssociateWithGroup.Controls.Add(Me.TableLayoutPanel7)
-        Me.gbAssociateWithGroup.Location = New System.Drawing.Point(4, 5666)
+        Me.gbAssociateWithGroup.Location = New System.Drawing.Point(4, 648)
         Me.gbAssociateWithGroup.Name = "gbAssociateWithGroup"
         Me.gbAssociateWithGroup.Size = New System.Drawing.Size(482, 45)
         Me.gbAssociateWithGroup.TabIndex = 29
@@ -1514,7 +1514,7 @@ Partial Class frmHDF5ImportRegime
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.cmdCancel
-        Me.ClientSize = New System.Drawing.Size(489, 691)
+        Me.ClientSize = New System.Drawing.Size(489, 735)
         Me.Controls.Add(Me.gbActivateAddedFlowRegimes)
         Me.Controls.Add(Me.TableLayoutPanel13)
         Me.Controls.Add(Me.gbAssociateWithGroup)
