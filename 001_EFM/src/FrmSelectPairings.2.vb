@@ -35,6 +35,16 @@ Partial Public Class FrmSelectPairings
         WasCancelled = (Me.DialogResult <> System.Windows.Forms.DialogResult.OK)
     End Sub
 
+    ''' <summary>Both lists are drawn by the form: each item as its text.</summary>
+    Private Sub lstTags_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles lstTags.DrawItem, lstSelectedTags.DrawItem
+        e.DrawBackground()
+        If e.Index >= 0 Then
+            Dim lst As System.Windows.Forms.ListBox = CType(sender, System.Windows.Forms.ListBox)
+            System.Windows.Forms.TextRenderer.DrawText(e.Graphics, lst.GetItemText(lst.Items(e.Index)), e.Font, e.Bounds, e.ForeColor, System.Windows.Forms.TextFormatFlags.Left Or System.Windows.Forms.TextFormatFlags.VerticalCenter)
+        End If
+        e.DrawFocusRectangle()
+    End Sub
+
     ''' <summary>Moves the selected (or all) items of lstFrom to the end of lstTo.</summary>
     Private Sub MoveItems(ByVal lstFrom As System.Windows.Forms.ListBox, ByVal lstTo As System.Windows.Forms.ListBox, ByVal blnAll As Boolean)
         Dim items As List(Of Object) = If(blnAll, lstFrom.Items.Cast(Of Object), lstFrom.SelectedItems.Cast(Of Object)).ToList()

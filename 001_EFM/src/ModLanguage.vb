@@ -16,6 +16,11 @@ Module ModLanguage
     Private strDefaultDemoProject As String = "Rolling River.exe"
     Private cultureDefaultOS As System.Globalization.CultureInfo = System.Globalization.CultureInfo.CreateSpecificCulture("en-US")
     Private MyProcessID As Integer = Process.GetCurrentProcess.Id
+    ''' <summary>
+    ''' The folder of EFM.exe, where the language file ships. Application.StartupPath is the folder
+    ''' of the process's program, which is another one when a host drives EFMCom.
+    ''' </summary>
+    Private ReadOnly StartupPath As String = Path.GetDirectoryName(New Uri(GetType(ModLanguage).Assembly.CodeBase).LocalPath)
 
     Public Property LanguageResoucePath() As String
         Get

@@ -293,6 +293,13 @@ Partial Public Class frmMain
             Exit Sub
         End Try
 
+        ' The output shown is the current one, which the browser's Refresh shows again.
+        If strMenuName = "DataSummaryToolStripMenuItem" Then
+            mstrSummaryDataXmlFilename = strXmlFile
+        ElseIf strMenuName <> "ArraysToolStripMenuItem" Then
+            mstrOutputXmlFilename = strXmlFile
+        End If
+
         Dim strHtmlFile As String = Path.ChangeExtension(strXmlFile, ".html")
         File.WriteAllBytes(strHtmlFile, stmHtml.ToArray)
         _mcolFilesToDelete(strHtmlFile.ToUpper) = strHtmlFile

@@ -98,16 +98,21 @@ Partial Public Class frmMain
         UpdateDSSCommands(e.Row)
     End Sub
 
-    ''' <summary>Over an input file the tooltip shows its full path.</summary>
+    ''' <summary>
+    ''' Over an input file the tooltip shows its full path for a while. It is shown at once: a tip
+    ''' set while the mouse is over the grid would wait for the mouse to come in again.
+    ''' </summary>
     Private Sub fgTSGrid_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles fgTSGrid.MouseMove
         If e.X = previousX AndAlso e.Y = previousY Then Exit Sub
         previousX = e.X
         previousY = e.Y
-        Dim strTip As String = ""
         With fgTSGrid
-            If .MouseRow >= 1 AndAlso .MouseCol = cGridColHDF5 Then strTip = .Cell(.MouseRow, cGridColFullPath).Text
+            If .MouseRow >= 1 AndAlso .MouseCol = cGridColHDF5 AndAlso .Cell(.MouseRow, cGridColFullPath).Text.Length > 0 Then
+                ToolTipMain.Show(.Cell(.MouseRow, cGridColFullPath).Text, fgTSGrid, e.X, e.Y + Cursor.Size.Height, ToolTipMain.AutoPopDelay)
+            Else
+                ToolTipMain.Hide(fgTSGrid)
+            End If
         End With
-        If ToolTipMain.GetToolTip(fgTSGrid) <> strTip Then ToolTipMain.SetToolTip(fgTSGrid, strTip)
     End Sub
 
     Private Sub fgTSGrid_ColWidthChange(ByVal Sender As Object, ByVal e As Grid.ColWidthChangeEventArgs) Handles fgTSGrid.ColWidthChange

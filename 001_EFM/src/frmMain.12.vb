@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 
 Imports System.Globalization
-Imports System.IO
 Imports System.Xml
 Imports EFMEngine
 
@@ -26,7 +25,8 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Refills the percent-exceedance list with the values of the analysis the page shows (flow
-    ''' frequency or flow duration), in the user's number format; the value typed stays.
+    ''' frequency or flow duration), in the user's number format, and shows the current
+    ''' relationship's value.
     ''' </summary>
     Private Sub SyncExceedance()
         Dim strText As String = cmbExceedancePct.Text

@@ -429,6 +429,7 @@ Partial Public Class frmMain
         frm.ShowDialog(Me)
         If frm.DialogResult = Windows.Forms.DialogResult.OK Then
             Dim lang As clsLanguage = mLanguages.Languages(frm.cboLanguages.SelectedItem.Name.ToUpper)
+            If Not IsNothing(mobjEFM.LoadedModelData) Then mobjEFM.LoadedModelData.LanguagesCustom.Languages.Remove(lang.Name.ToUpper)
             If lang.IsSelected Then
                 RegistryAccess.DeleteCurrentLanguage()
                 If lang.IsAssociated Then
@@ -485,7 +486,8 @@ Partial Public Class frmMain
                 SyncComboRelationships()
             Else
                 ' Removing a language that is not selected leaves the UI language and the registry
-                ' slots unchanged.
+                ' slots unchanged; only its own registry entry goes.
+                If lang.IsAssociated Then RegistryAccess.DeleteLanguageFromRegistry(lang.Name)
                 mLanguages.Languages.Remove(frm.cboLanguages.SelectedItem.Name.ToUpper)
                 LoadLanguageMenuFromLanguageList(mLanguages)
             End If
@@ -525,7 +527,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub SelectAllToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectAllToolStripMenuItemBrowser.Click
-        If Not IsNothing(brwReports) Then
+        If Not IsNothing(brwReports.Document) Then
             Dim objArguments As New Object
             brwReports.Document.ExecCommand("SelectAll", False, objArguments)
         End If
@@ -533,7 +535,7 @@ Partial Public Class frmMain
 
     Private Sub CopyToolStripMenuItemBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItemBrowser.Click
 
-        If Not IsNothing(brwReports) Then
+        If Not IsNothing(brwReports.Document) Then
             Dim objArguments As New Object
             brwReports.Document.ExecCommand("Copy", False, objArguments)
         End If
@@ -557,14 +559,23 @@ Partial Public Class frmMain
 
         If Not IsNothing(brwReports) Then
             Dim objArguments As New Object
-            brwReports.ShowPrintDialog()
+            Try
+                brwReports.ShowPrintDialog()
+            Catch ex As NotImplementedException
+                ' A browser without a page engine cannot print; the user is told so.
+                MessageBox.Show(ex.Message, EFM_RM.GetString("00029"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End Try
         End If
     End Sub
 
     Private Sub PrintPreviewToolStripMenuItemBrowser_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewToolStripMenuItemBrowser.Click, mnuFilePrintPreview.Click
         If Not IsNothing(brwReports) Then
             Dim objArguments As New Object
-            brwReports.ShowPrintPreviewDialog()
+            Try
+                brwReports.ShowPrintPreviewDialog()
+            Catch ex As NotImplementedException
+                MessageBox.Show(ex.Message, EFM_RM.GetString("00029"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            End Try
         End If
     End Sub
 

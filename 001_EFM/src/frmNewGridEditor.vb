@@ -156,8 +156,8 @@ Friend Class frmNewGridEditor
 
                 'center text in ID column cells
                 For i = 0 To .Rows - 1
-                    ' The summed row heights are treated as twips below.
-                    iItemCount = iItemCount + .Row(i).Height
+                    ' Row heights are in pixels; the sum is kept in twips.
+                    iItemCount = iItemCount + VB6.PixelsToTwipsY(.Row(i).Height)
                 Next
                 .Height = 0
                 For i = 1 To .Rows - 1
@@ -242,7 +242,8 @@ Friend Class frmNewGridEditor
             ' 3000-twip grid at 15 twips per pixel gives (3000 - 435) / 15 / 2 = 85.5, which
             ' CShort rounds to 86.
             .Column(1).Width = CShort((VB6.PixelsToTwipsX(.Width) - 435) / VB6.TwipsPerPixelX / 2)
-            .Column(2).Width = .Column(1).Width
+            ' The index descriptions have no second data column.
+            If .Cols > 2 Then .Column(2).Width = .Column(1).Width
         End With
     End Sub
 
@@ -254,8 +255,10 @@ Friend Class frmNewGridEditor
         Dim tmpSngTest1, tmpSngTest2 As Double
         strMsg = "There are missing data in the hypothesis curve table.  Unpaired values and blank rows (and any data that follow) will be cleared when that table is closed.  Proceed with Ok?"
         ' The scan stops at the first half-filled row or the first fully blank row. Only rows 1 to
-        ' lastRow are written back, and everything from that row on is dropped.
-        For row = 1 To Me.FlexGrid1.Rows - 1
+        ' lastRow are written back, and everything from that row on is dropped. Only the hypothesis
+        ' curve pairs two values in a row; the five index descriptions are all kept as typed.
+        lastRow = Me.FlexGrid1.Rows - 1
+        For row = 1 To If(eltBoundData.Name = "HypoCurve", Me.FlexGrid1.Rows - 1, 0)
             If Len(Me.FlexGrid1.Cell(row, 1).Text) > 0 Then
                 If Len(Me.FlexGrid1.Cell(row, 2).Text) = 0 Then
                     'flow filled, but value blank
