@@ -120,6 +120,7 @@ Public Class FrmCancellerNew
 
     Private Sub efmcomputer_StatusMessage(Message As String, Flash As Boolean) Handles efmcomputer.StatusMessage
         mfrmParent.SetMessage(Message, Flash)
+        RaiseEvent StatusMessage(Message, Flash)
     End Sub
 
     Private Sub efmcomputer_YoImDone() Handles efmcomputer.YoImDone

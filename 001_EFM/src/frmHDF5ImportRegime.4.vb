@@ -176,6 +176,7 @@ Partial Public Class frmHDF5ImportRegime
         If IsNothing(hdf) Then Exit Sub
 
         chkTimeLinkMultHDFFiles.Checked = hdf.UseTimeLinkMultipleHDFFiles
+        chkLimitArrays.Checked = Not hdf.WriteArrays
         chkTransitions.Checked = hdf.UseFlowRegimeInputFilesTransitionSkip
         txtNumberTimeStepToSkip.Text = CStr(hdf.FlowRegimeInputFilesNumberOfTimeStepsToSkip)
         SelectComboValue(cboFirstLast, CInt(hdf.FlowRegimeInputFilesTransitionType))
@@ -269,7 +270,7 @@ Partial Public Class frmHDF5ImportRegime
         cmdMissingValueManager.Enabled = chkTSVMissingValueScreening.Checked
         txtMissingValueList.Enabled = chkTSVMissingValueScreening.Checked
 
-        ' Editing one flow regime keeps its name free of a suffix and limits no arrays.
+        ' Editing one flow regime keeps its name free of a suffix and its choice of arrays.
         Dim blnAdding As Boolean = IsNothing(mQZData)
         optFlowRegimeNamingHDFLabel.Enabled = blnAdding
         optFlowRegimeNamingHDFInteger.Enabled = blnAdding
@@ -507,6 +508,7 @@ Partial Public Class frmHDF5ImportRegime
         q.IsHDF5Import = True
         q.HDF5ImportObj = hdf.Clone()
         q.HDF5ImportObj.InputTimeSeriesValues.ColumnRowsStartOnColumnRowValue = colRow
+        q.HDF5ImportObj.WriteArrays = Not chkLimitArrays.Checked OrElse LimitArraySelectedColRows.Contains(colRow)
         q.SetDSSInfo("", "", "", "", "", "", "", "", "", "",
                      If(dtStart.Checked, dtStart.Value.Date, Date.MinValue), If(dtEnd.Checked, dtEnd.Value.Date, Date.MinValue), "0")
         If Not IsNothing(grp) Then grp.AddMember(BaseEnums.GroupKind.FlowRegimes, q.TSID)

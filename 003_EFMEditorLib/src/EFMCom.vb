@@ -799,8 +799,8 @@ Exit_Here:
 
     Private Sub SetFileLocationDates(ByRef elemFileLocation As XmlElement, ByRef strStartDate As Date, ByRef strEndDate As Date)
         Dim objElement = CType(elemFileLocation.SelectSingleNode("DSSinfo"), XmlElement)
-        objElement.SetAttribute("starting", DateTimeHelper.ToString(strStartDate))
-        objElement.SetAttribute("ending", DateTimeHelper.ToString(strEndDate))
+        objElement.SetAttribute("starting", strStartDate.ToString("MM/dd/yyyy hh:mm:ss", Globalization.CultureInfo.InvariantCulture))
+        objElement.SetAttribute("ending", strEndDate.ToString("MM/dd/yyyy hh:mm:ss", Globalization.CultureInfo.InvariantCulture))
 
     End Sub
 

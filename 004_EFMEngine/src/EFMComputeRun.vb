@@ -229,7 +229,9 @@ Partial Public Class EFMCompute
             Status("Evaluating: " & crit.CriterionName)
             Dim dataset As XmlElement = CType(shell.AppendChild(doc.ImportNode(regime.NewOutputTSElt(regime.IsReference), True)), XmlElement)
             regime.ProjectName = ProjectName
-            If arrays Then regime.StartArrayDump(IsNetworkDrive(wf), wf, crit.CriterionName, BackgroundImageFileName, CheckedStyleSheet("ArraysToolStripMenuItem", "arrays.xsl"))
+            ' A regime imported from HDF5 writes its arrays only when its batch did not limit them to other rows or columns.
+            Dim regimeArrays As Boolean = arrays AndAlso (Not regime.IsHDF5Import OrElse regime.HDF5ImportObj.WriteArrays)
+            If regimeArrays Then regime.StartArrayDump(IsNetworkDrive(wf), wf, crit.CriterionName, BackgroundImageFileName, CheckedStyleSheet("ArraysToolStripMenuItem", "arrays.xsl"))
 
             Dim item As New Evaluated With {.Regime = regime, .Dataset = dataset, .Results = New List(Of QZ)}
             Dim errmsg As String = ""
@@ -240,7 +242,7 @@ Partial Public Class EFMCompute
             End Try
             Status("Writing computation arrays")
             Dim results As List(Of QZ) = item.Results
-            If arrays AndAlso results.Count > 0 Then
+            If regimeArrays AndAlso results.Count > 0 Then
                 item.Dump = CType(regime.XMLDump.CloneNode(True), XmlElement)
                 regime.CloseArrayDump(wf, crit.AnalysisCode, mModel.ArraysFormat, OutputDSSFile, Nothing)
             End If
@@ -486,7 +488,7 @@ Partial Public Class EFMCompute
     ''' folder when not there yet, for results on a network drive that name it relatively.</summary>
     Private Shared Sub CopyStyleSheet(ByVal folder As String, ByVal xslFile As String)
         If Path.IsPathRooted(xslFile) Then Return
-        Dim source As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, xslFile)
+        Dim source As String = Path.Combine(ModelData.ProgramFolder, xslFile)
         Dim target As String = Path.Combine(folder, xslFile)
         If Not File.Exists(source) OrElse File.Exists(target) Then Return
         File.Copy(source, target)

@@ -47,6 +47,8 @@ Public Class HDF5Import
 
     Public Property InputTimesSeriesTables As New List(Of HDF5TimeSeriesTable)
     Public Property InputTimeSeriesValues As New HDF5TimeSeriesValues
+    ''' <summary>False when the batch that made the flow regime limited the computation arrays to other rows or columns.</summary>
+    Public Property WriteArrays As Boolean = True
 
     Public Function Clone() As HDF5Import
         Dim copy As HDF5Import = CType(MemberwiseClone(), HDF5Import)
@@ -66,6 +68,7 @@ Public Class HDF5Import
         elt.SetAttribute("starting", XmlConvert.ToString(InputSpecifyStartAndEndStarting, XmlDateTimeSerializationMode.Unspecified))
         elt.SetAttribute("ending", XmlConvert.ToString(InputSpecifyStartAndEndEnding, XmlDateTimeSerializationMode.Unspecified))
         elt.SetAttribute("interval", XmlConvert.ToString(InputSpecifyStartAndEndInterval))
+        elt.SetAttribute("writeArrays", XmlConvert.ToString(WriteArrays))
         For Each file As String In FlowRegimeInputFiles
             Dim fileElt As XmlElement = doc.CreateElement("InputFile")
             fileElt.SetAttribute("path", file)
@@ -97,7 +100,8 @@ Public Class HDF5Import
             .InputDateAndTimeUseHDFTable = XmlConvert.ToBoolean(elt.GetAttribute("useDateTable")),
             .InputSpecifyStartAndEndStarting = XmlConvert.ToDateTime(elt.GetAttribute("starting"), XmlDateTimeSerializationMode.Unspecified),
             .InputSpecifyStartAndEndEnding = XmlConvert.ToDateTime(elt.GetAttribute("ending"), XmlDateTimeSerializationMode.Unspecified),
-            .InputSpecifyStartAndEndInterval = XmlConvert.ToInt32(elt.GetAttribute("interval"))}
+            .InputSpecifyStartAndEndInterval = XmlConvert.ToInt32(elt.GetAttribute("interval")),
+            .WriteArrays = elt.GetAttribute("writeArrays") <> "false"}
         For Each fileElt As XmlElement In elt.SelectNodes("InputFile")
             imp.FlowRegimeInputFiles.Add(fileElt.GetAttribute("path"))
         Next

@@ -398,10 +398,14 @@ Public Class ModelData
         Return doc
     End Function
 
+    ''' <summary>The folder of the engine's assembly, beside EFM.exe, where the style sheets are; CodeBase
+    ''' names the real folder when the assembly runs from a shadow copy.</summary>
+    Friend Shared ReadOnly ProgramFolder As String = Path.GetDirectoryName(New Uri(GetType(ModelData).Assembly.CodeBase).LocalPath)
+
     Private Shared Function NewOutputDocument(ByVal rootName As String, ByVal isNetworkDrive As Boolean, ByVal xslFile As String) As XmlDocument
         Dim href As String = xslFile
         If Not isNetworkDrive AndAlso Not Path.IsPathRooted(xslFile) AndAlso Not xslFile.Contains(":") Then
-            href = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, xslFile)
+            href = Path.Combine(ProgramFolder, xslFile)
         End If
         Dim doc As New XmlDocument
         doc.AppendChild(doc.CreateXmlDeclaration("1.0", "utf-8", Nothing))

@@ -517,12 +517,12 @@ Partial Public Class QZData
         Dim href As String = xslFilename
         If isNetworkDrive Then
             ' The arrays sit in the Arrays folder; a relative style sheet is copied there.
-            Dim source As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, xslFilename)
+            Dim source As String = Path.Combine(ModelData.ProgramFolder, xslFilename)
             Dim target As String = Path.Combine(workingFolder, "Arrays", Path.GetFileName(xslFilename))
             Directory.CreateDirectory(Path.GetDirectoryName(target))
             If Not Path.IsPathRooted(xslFilename) AndAlso File.Exists(source) AndAlso Not File.Exists(target) Then File.Copy(source, target)
         ElseIf Not Path.IsPathRooted(xslFilename) Then
-            href = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, xslFilename)
+            href = Path.Combine(ModelData.ProgramFolder, xslFilename)
         End If
         doc.AppendChild(doc.CreateXmlDeclaration("1.0", "utf-8", Nothing))
         doc.AppendChild(doc.CreateProcessingInstruction("xml-stylesheet", $"type=""text/xsl"" href=""{href}"""))

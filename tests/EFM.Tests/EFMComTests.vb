@@ -1,0 +1,137 @@
+Imports System.Threading
+Imports System.Windows.Forms
+Imports EFM
+Imports EFMEditorLib
+Imports EFMEngine
+
+' EFMCom driven as a host drives it. The compute posts its events to the windows of the thread
+' that started it, so each test gives its thread a window context and lets them through while it
+' waits for ComputeComplete; the program's texts are read in the thread's culture, so each test
+' thread takes the program's, as the thread that loaded them did.
+Public Class EFMComTests
+    Implements IDisposable
+
+    Private ReadOnly mFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "EFMComTests" & Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly mContext As SynchronizationContext = SynchronizationContext.Current
+    Private ReadOnly mUICulture As Globalization.CultureInfo = Thread.CurrentThread.CurrentUICulture
+    Private ReadOnly mMessages As New List(Of String)
+    Private ReadOnly mProgress As New List(Of Single)
+    Private mComplete As Boolean
+    Private WithEvents mEFM As EFMCom
+
+    Public Sub New()
+        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+        mEFM = New EFMCom
+        Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo(strCulture)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        SynchronizationContext.SetSynchronizationContext(mContext)
+        Thread.CurrentThread.CurrentUICulture = mUICulture
+        Directory.Delete(mFolder, True)
+    End Sub
+
+    Private Sub mEFM_StatusMessage(ByVal Message As String, ByVal Flash As Boolean) Handles mEFM.StatusMessage
+        mMessages.Add(Message)
+    End Sub
+
+    Private Sub mEFM_ComputeStatus(ByVal sngVal As Single) Handles mEFM.ComputeStatus
+        mProgress.Add(sngVal)
+    End Sub
+
+    Private Sub mEFM_ComputeComplete() Handles mEFM.ComputeComplete
+        mComplete = True
+    End Sub
+
+    Private Sub WaitForCompute()
+        Dim datUntil As Date = Date.Now.AddMinutes(2)
+        Do Until mComplete OrElse Date.Now > datUntil
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop
+        Assert.True(mComplete, String.Join(Environment.NewLine, mMessages))
+    End Sub
+
+    ' Daily flows from 1 October 1999 to 30 September 2001.
+    Private Shared ReadOnly First As Date = #10/1/1999#
+    Private Shared ReadOnly Flows() As Single = Enumerable.Range(0, (#9/30/2001# - #10/1/1999#).Days + 1).Select(Function(i) CSng(10 + i Mod 30)).ToArray
+
+    Private Sub WriteSeries(ByVal strFile As String, ByVal strF As String, ByVal sngFactor As Single)
+        Dim intStatus As Integer
+        Using objDss As New HecDssFile
+            objDss.ZOPEN(strFile)
+            objDss.ZSRTS($"/R/LOC/FLOW//1DAY/{strF}/", First, Flows.Select(Function(v) v * sngFactor).ToArray, "CFS", "PER-AVG", 0, intStatus)
+            objDss.ZSRTS($"/R/LOC/STAGE//1DAY/{strF}/", First, Flows.Select(Function(v) v * sngFactor / 10).ToArray, "FT", "INST-VAL", 0, intStatus)
+        End Using
+    End Sub
+
+    ' A project of one flow regime, Base, and the median flow of 1-5 March.
+    Private Function WriteProject() As String
+        Dim strInput As String = Path.Combine(mFolder, "input.dss")
+        WriteSeries(strInput, "OBS", 1)
+        Dim objModel As New ModelData With {.WorkingFolder = Path.Combine(mFolder, "out")}
+        objModel.AddTimeSeriesRecord("Base")
+        objModel.set_TimeSeriesRecordFile(1, strInput)
+        objModel.QZData(1).SetDSSInfo("R", "R", "LOC", "LOC", "FLOW", "STAGE", "OBS", "OBS", "", "1DAY", First, #9/30/2001#, "0")
+        objModel.ReferenceTimeSeriesRecord = 1
+        objModel.AddCriterion("Median")
+        With objModel.CriterionByIndex(1)
+            .SeasonalLimitWanted = True : .SeasonStart = "03/01" : .SeasonEnd = "03/05"
+            .TimeSeriesSpec.Wanted(0) = True : .TimeSeriesSpec.ExceedancePct = 50
+        End With
+        Dim strProject As String = Path.Combine(mFolder, "River.efm")
+        objModel.WriteTo(strProject)
+        Return strProject
+    End Function
+
+    Private Function Results() As XmlDocument
+        Dim objDoc As New XmlDocument
+        objDoc.Load(Path.Combine(mEFM.WorkingPath, "efmoutput.xml"))
+        Return objDoc
+    End Function
+
+    <Fact>
+    Public Sub ComputesAnOpenedProjectHidden()
+        mEFM.openProject(WriteProject())
+        mEFM.Compute(True)
+        WaitForCompute()
+        Assert.Equal(100, mProgress.Last)
+        Assert.NotNull(Results().SelectSingleNode("/output/finalresults/FQrelationship[@name='Median']/dataset[@name='Base']/QZ"))
+    End Sub
+
+    <Fact>
+    Public Sub ComputeWATPlanPutsTheDailySeriesInTheOutputFileAndComputesIt()
+        WriteProject()
+        Dim strPlan As String = Path.Combine(mFolder, "plan.dss")
+        Dim strOutput As String = Path.Combine(mFolder, "output.dss")
+        WriteSeries(strPlan, "PLAN", 2)
+        mEFM.Compute_WATPlan(mFolder, "River.efm", First, "10/1/2001", "Plan", strPlan, strOutput, "/R/LOC/FLOW/01JAN1999/1DAY/PLAN/", "/R/LOC/STAGE//1DAY/PLAN/", True)
+        WaitForCompute()
+
+        ' The output file holds the plan's daily flows from its start to the day before its end.
+        Dim sngRead(Flows.Length) As Single
+        Dim strUnits As String = "", strType As String = "", intStatus As Integer
+        Using objDss As New HecDssFile
+            objDss.ZOPEN(strOutput)
+            objDss.ZRRTS("/R/LOC/FLOW//1DAY/PLAN/", First, sngRead, strUnits, strType, 0, intStatus)
+        End Using
+        Assert.Equal(Flows.Select(Function(v) v * 2), sngRead.Take(Flows.Length))
+        Assert.Equal(-901, sngRead(Flows.Length))
+        Assert.Equal("PER-AVG", strType)
+
+        Assert.NotNull(Results().SelectSingleNode("/output/finalresults/FQrelationship[@name='Median']/dataset[@name='Plan']/QZ"))
+        ' The editor opens on the results as the program's main window.
+        Assert.True(frmMain.DefInstance.Visible)
+        Assert.Equal(2, frmMain.DefInstance.SSTab1.SelectedIndex)
+        frmMain.DefInstance.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AMissingProjectLeavesNothingToComputeAndSaysSo()
+        Assert.Throws(Of FileNotFoundException)(Sub() mEFM.openProject(Path.Combine(mFolder, "missing.efm")))
+        mEFM.Compute(True)
+        Assert.Contains(EFM_RM.GetString("01185") & ".", mMessages)
+        Assert.False(mComplete)
+    End Sub
+
+End Class

@@ -1,0 +1,203 @@
+Imports System.Globalization
+Imports System.Windows.Forms
+Imports EFM
+Imports EFMEngine
+
+' The HDF5 jobs on a file written here: a table of dates ("ddMMMyyyy HH:mm:ss") and a table of
+' three series, one per column. The batch add is driven through its window, the dataset picker
+' answered by a timer as a user answers it; pre-processing runs its worker window.
+Public Class HDF5ImportTests
+    Implements IDisposable
+
+    Private ReadOnly mFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "HDF5ImportTests" & Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly mFile As String = Path.Combine(mFolder, "run.hdf")
+    Private ReadOnly mEnUS As CultureInfo = CultureInfo.CreateSpecificCulture("en-US")
+    Private Const DatesPath As String = "/Results/Dates"
+    Private Const FlowPath As String = "/Results/Flow"
+
+    Public Sub New()
+        SetGUILanguage(New clsLanguage With {.Name = "English (GARNEMEX)", .LanguageCulture = "en-US", .IsAssociated = True, .IsDefault = True,
+                                             .LanguageFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EFMLanguage_GARNEMEX.txt")})
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(mFolder, True)
+    End Sub
+
+    ' Hourly from 1 Jan 2001 00:00 to 3 Jan 2001 00:00; series c flows c * 100 + the hours since
+    ' the start, so its instantaneous daily mean is c * 100 + 12 on day 0 and c * 100 + 36 on day 1.
+    Private Function WriteInput() As List(Of Date)
+        Dim dates As List(Of Date) = Enumerable.Range(0, 49).Select(Function(h) #1/1/2001#.AddHours(h)).ToList
+        Dim flows(dates.Count - 1, 2) As Single
+        For h As Integer = 0 To dates.Count - 1
+            For c As Integer = 0 To 2
+                flows(h, c) = c * 100 + h
+            Next
+        Next
+        Using w As New H5Assist.H5Writer(mFile)
+            w.WriteArray(DatesPath, dates.Select(Function(d) d.ToString("ddMMMyyyy HH:mm:ss", mEnUS)).ToArray)
+            w.WriteArray(FlowPath, flows)
+            w.WriteAttribute(FlowPath, "Units", "cfs")
+        End Using
+        Return dates
+    End Function
+
+    Private Shared Function Find(Of T As Control)(frm As Form, strName As String) As T
+        Return CType(frm.Controls.Find(strName, True)(0), T)
+    End Function
+
+    ' Clicks the button; while its job runs, a timer hands each window that opens to fill.
+    Private Shared Sub ClickWithDialogs(owner As Form, button As Button, fill As Action(Of Form))
+        Dim setDone As New HashSet(Of Form)
+        Using tmr As New Timer With {.Interval = 50}
+            AddHandler tmr.Tick, Sub()
+                                     For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                         If frm IsNot owner AndAlso frm.Visible AndAlso setDone.Add(frm) Then fill(frm)
+                                     Next
+                                 End Sub
+            tmr.Start()
+            button.PerformClick()
+        End Using
+    End Sub
+
+    ' The dataset picker: the dataset's node chosen, then Select.
+    Private Shared Sub PickDataset(owner As Form, button As String, datasetPath As String)
+        ClickWithDialogs(owner, Find(Of Button)(owner, button),
+            Sub(dlg)
+                Dim tv As TreeView = Find(Of TreeView)(dlg, "HDFView")
+                tv.SelectedNode = tv.Nodes.Find(datasetPath, True)(0)
+                Find(Of Button)(dlg, "cmdOK").PerformClick()
+            End Sub)
+    End Sub
+
+    ' The batch-add window with the file chosen, the date table and the series table picked.
+    Private Function ShowBatchAdd(model As ModelData) As frmHDF5ImportRegime
+        Dim frm As New frmHDF5ImportRegime(mFolder) With {.ModelData = model}
+        frm.Show()
+        Application.DoEvents()
+        frm.FilesHDF.Add(mFile)
+        frm.EnableGroupBoxes(True)
+        Find(Of TextBox)(frm, "txtFlowRegimeInputFileName").Tag = mFile
+        Find(Of TextBox)(frm, "txtFlowRegimeInputFileName").Text = Path.GetFileName(mFile)
+        Find(Of RadioButton)(frm, "optUseTableInHDF").Checked = True
+        PickDataset(frm, "cmdUseTableHDF", DatesPath)
+        PickDataset(frm, "cmdHDF_TSTable_1", FlowPath)
+        Find(Of TextBox)(frm, "txtFlowRegimeNamingIdentifier").Text = "Q"
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub BatchAddMakesAnActiveFlowRegimePerColumnOfTheTable()
+        Dim dates As List(Of Date) = WriteInput()
+        Dim model As New ModelData
+        Using frm As frmHDF5ImportRegime = ShowBatchAdd(model)
+            Find(Of CheckBox)(frm, "chkMakeActive").Checked = True
+            Assert.Equal("cfs", Find(Of TextBox)(frm, "txtUnitsTable1").Text)
+            Find(Of Button)(frm, "cmdApply").PerformClick()
+        End Using
+
+        Assert.Equal({"Q0", "Q1", "Q2"}, model.TimeSeriesRecords.Select(Function(q) q.TSIdentifier))
+        For c As Integer = 0 To 2
+            Dim q As QZData = model.QZData(c + 1)
+            Assert.True(q.IsHDF5Import AndAlso q.Active)
+            Assert.Equal(mFile, q.TimeSeriesRecordFile)
+            Assert.Equal(FlowPath, q.HDF5ImportObj.InputTimesSeriesTables(0).Name)
+            Assert.False(q.HDF5ImportObj.InputTimeSeriesValues.ColumnRowsUseRows)
+            Assert.Equal(CLng(c), q.HDF5ImportObj.InputTimeSeriesValues.ColumnRowsStartOnColumnRowValue)
+            Assert.Equal(dates, New HDF5Transform().GetDatesHDF5Import(q.HDF5ImportObj))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub BatchAddWithATakenNameAddsNothingAndSaysWhy()
+        WriteInput()
+        Dim model As New ModelData
+        model.AddTimeSeriesRecord("Q1")
+        Dim intMessages As Integer = 0
+        Using frm As frmHDF5ImportRegime = ShowBatchAdd(model)
+            ' The message box is answered OK.
+            ClickWithDialogs(frm, Find(Of Button)(frm, "cmdApply"),
+                Sub(dlg)
+                    intMessages += 1
+                    dlg.Controls.OfType(Of Button).First().PerformClick()
+                End Sub)
+        End Using
+
+        Assert.Equal(1, intMessages)
+        Assert.Equal({"Q1"}, model.TimeSeriesRecords.Select(Function(q) q.TSIdentifier))
+    End Sub
+
+    <Fact>
+    Public Sub PreProcessingWritesTheDailyMeansOfEachSeries()
+        WriteInput()
+        Dim imp As New HDF5Import With {.InputDateAndTimeUseHDFTable = True, .InputDateAndTimeHDFTableName = DatesPath}
+        imp.FlowRegimeInputFiles.Add(mFile)
+        imp.InputTimesSeriesTables.Add(New HDF5TimeSeriesTable)
+        imp.InputTimeSeriesValues.ColumnRowsUseAll = True
+        Dim key As Guid = Guid.NewGuid
+        Dim inputs As New Dictionary(Of Guid, HDF5Dataset) From {{key, New HDF5Dataset With {.Path = FlowPath, .Rows = 49, .Cols = 3, .DataType = "Single"}}}
+        Dim outputs As New Dictionary(Of Guid, String) From {{key, "DailyFlow"}}
+
+        Using frm As New frmCancellerPreProcess(mFolder, "daily.hdf", imp, outputs, inputs)
+            frm.Show()
+            frm.Init_Now()
+        End Using
+
+        Dim stamps() As String = Nothing
+        Dim daily(,) As Single = Nothing
+        Using r As New H5Assist.H5Reader(Path.Combine(mFolder, "daily.hdf"))
+            r.ReadDataset("Time Date Stamp", stamps)
+            r.ReadDataset("DailyFlow", daily)
+        End Using
+        Assert.Equal({"01Jan2001 00:00:00", "02Jan2001 00:00:00"}, stamps)
+        Assert.Equal({2, 3}, {daily.GetLength(0), daily.GetLength(1)})
+        For c As Integer = 0 To 2
+            Assert.Equal(c * 100 + 12, daily(0, c), 3)
+            Assert.Equal(c * 100 + 36, daily(1, c), 3)
+        Next
+    End Sub
+
+    ' Period averages: 1 Jan means hours 1-24 (c * 100 + 12.5), 2 Jan hours 25-48 (c * 100 + 36.5).
+    ' The season of those days in water year 2001, the only one, is its own 50 % exceedance
+    ' (Weibull 1 / 2): c * 100 + 24.5. The arrays are limited to column 1.
+    <Fact>
+    Public Sub FlowRegimesAddedFromHDF5ComputeAndWriteOnlyTheChosenArrays()
+        WriteInput()
+        Dim model As New ModelData With {.WorkingFolder = Path.Combine(mFolder, "out"), .ArraysFormat = QZData.enuArraysFormat.eXML}
+        Using frm As frmHDF5ImportRegime = ShowBatchAdd(model)
+            Find(Of CheckBox)(frm, "chkMakeActive").Checked = True
+            Find(Of CheckBox)(frm, "chkLimitArrays").Checked = True
+            frm.LimitArraySelectedColRows.Add(1)
+            Dim dtStart As DateTimePicker = Find(Of DateTimePicker)(frm, "dtStart"), dtEnd As DateTimePicker = Find(Of DateTimePicker)(frm, "dtEnd")
+            dtStart.Value = #1/1/2001# : dtStart.Checked = True
+            dtEnd.Value = #1/2/2001# : dtEnd.Checked = True
+            Find(Of Button)(frm, "cmdApply").PerformClick()
+        End Using
+        model.AddCriterion("FQ")
+        With model.CriterionByIndex(1)
+            .SeasonalLimitWanted = True : .SeasonStart = "01/01" : .SeasonEnd = "01/02"
+            .TimeSeriesSpec.Wanted(0) = True : .TimeSeriesSpec.ExceedancePct = 50 : .TimeSeriesSpec.AnalysisType = 0
+            .Options(Criterion.Processing.Arrays) = True
+        End With
+
+        ' The run posts its events to this thread's windows, so the wait lets them through.
+        Dim compute As New EFMCompute With {.ModelData = model, .ProjectName = "Test"}
+        Dim blnClosed As Boolean = False
+        AddHandler compute.Close, Sub() blnClosed = True
+        compute.Init_Now()
+        Dim datUntil As Date = Date.Now.AddMinutes(2)
+        Do Until blnClosed OrElse Date.Now > datUntil
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+
+        Assert.Equal("", compute.ErrorMessage)
+        Dim doc As New XmlDocument
+        doc.Load(compute.LastOutputXMLFilename)
+        For c As Integer = 0 To 2
+            Dim strQ As String = doc.SelectSingleNode($"/output/finalresults/FQrelationship[@name='FQ']/dataset[@name='Q{c}']/QZ/@Q").Value
+            Assert.Equal(c * 100 + 24.5, Double.Parse(strQ, CultureInfo.InvariantCulture), 3)
+            Assert.Equal(c = 1, File.Exists(Path.Combine(mFolder, "out", "Arrays", $"FQ_Q{c}.xml")))
+        Next
+    End Sub
+End Class

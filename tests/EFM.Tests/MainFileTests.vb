@@ -1,0 +1,216 @@
+Imports System.Windows.Forms
+Imports EFM
+Imports EFMEngine
+
+' The File, Results and Help jobs of the main window, driven through its own menu entries; the
+' dialogs they open are filled in and closed by a timer while they are open, as a user would.
+Public Class MainFileTests
+    Implements IDisposable
+
+    Private ReadOnly mFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "MainFileTests" & Guid.NewGuid().ToString("N"))).FullName
+    Private mMain As frmMain
+    ' The program's recent projects, kept between runs; the tests' projects are taken out after.
+    Private ReadOnly mTitle As String = CType(Attribute.GetCustomAttribute(GetType(frmMain).Assembly, GetType(Reflection.AssemblyTitleAttribute)), Reflection.AssemblyTitleAttribute).Title
+    Private ReadOnly mRecent() As String = Enumerable.Range(1, 5).Select(Function(i) GetSetting(mTitle, "Recent Files", "File" & i, "")).ToArray()
+
+    Public Sub New()
+        SetGUILanguage(New clsLanguage With {.Name = "English (GARNEMEX)", .LanguageCulture = "en-US", .IsAssociated = True, .IsDefault = True,
+            .LanguageFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EFMLanguage_GARNEMEX.txt")})
+        mMain = New frmMain
+        ' The windows that reach the main window through DefInstance reach this one.
+        frmMain.DefInstance = mMain
+        mMain.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mMain.Dispose()
+        For i As Integer = 1 To 5
+            SaveSetting(mTitle, "Recent Files", "File" & i, mRecent(i - 1))
+        Next
+        Directory.Delete(mFolder, True)
+    End Sub
+
+    Private Function MenuItem(strName As String) As ToolStripItem
+        Return MenuItems(mMain.MainMenuStrip.Items).FirstOrDefault(Function(x) x.Name = strName)
+    End Function
+
+    Private Shared Function MenuItems(items As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
+        Return items.Cast(Of ToolStripItem).SelectMany(Function(x) {x}.Concat(If(TypeOf x Is ToolStripMenuItem, MenuItems(CType(x, ToolStripMenuItem).DropDownItems), {})))
+    End Function
+
+    Private Shared Function AllControls(ctl As Control) As IEnumerable(Of Control)
+        Return ctl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    Private Shared Sub ClickButton(frm As Form, strText As String)
+        AllControls(frm).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = strText).PerformClick()
+    End Sub
+
+    ' A file dialog: the file name typed in its name box, then Open or Save.
+    Private Shared Sub ChooseFile(frm As Form, strFile As String)
+        AllControls(frm).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
+        ClickButton(frm, If(AllControls(frm).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Save"), "Save", "Open"))
+    End Sub
+
+    ' Clicks the menu entry; while it runs, a timer hands each window that opens (on this thread)
+    ' to fill.
+    Private Sub ClickWithDialogs(strMenu As String, fill As Action(Of Form))
+        Dim setDone As New HashSet(Of Form)
+        Using tmr As New Timer With {.Interval = 50}
+            AddHandler tmr.Tick, Sub()
+                                     For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                         If frm IsNot mMain AndAlso frm.Visible AndAlso Not frm.InvokeRequired AndAlso setDone.Add(frm) Then fill(frm)
+                                     Next
+                                 End Sub
+            tmr.Start()
+            MenuItem(strMenu).PerformClick()
+        End Using
+    End Sub
+
+    Private Sub NewProject(strFile As String)
+        ClickWithDialogs("mnuFileNew", Sub(frm) ChooseFile(frm, strFile))
+    End Sub
+
+    ' A project of two flow regimes in a DSS file, the altered one 70 % of the base, and one
+    ' relationship: the 3-day average low flow of spring at 50 % exceedance.
+    Private Function WriteSmallProject() As String
+        Dim strDss As String = Path.Combine(mFolder, "flows.dss")
+        Dim sngBase(4 * 365) As Single, sngAltered(4 * 365) As Single
+        For i As Integer = 0 To sngBase.Length - 1
+            sngBase(i) = CSng(100 + 80 * Math.Sin(2 * Math.PI * i / 365.25))
+            sngAltered(i) = sngBase(i) * 0.7F
+        Next
+        Using dss As New HecDssFile
+            Dim intStatus As Integer
+            dss.ZOPEN(strDss)
+            dss.ZSRTS("/RIVER/BASE/FLOW//1DAY/OBS/", #1/1/2000#, sngBase, "CFS", "PER-AVG", 0, intStatus)
+            dss.ZSRTS("/RIVER/ALT/FLOW//1DAY/OBS/", #1/1/2000#, sngAltered, "CFS", "PER-AVG", 0, intStatus)
+        End Using
+
+        Dim objModel As New ModelData With {.WorkingFolder = mFolder}
+        For Each strB As String In {"BASE", "ALT"}
+            Dim i As Integer = objModel.AddTimeSeriesRecord(If(strB = "BASE", "Base", "Altered"))
+            objModel.set_TimeSeriesRecordFile(i, strDss)
+            objModel.QZData(i).SetDSSInfo("RIVER", "", strB, "", "FLOW", "", "OBS", "", "", "", #1/1/2000#, #12/31/2003#, "0")
+        Next
+        objModel.ReferenceTimeSeriesRecord = 1
+        With objModel.CriterionByIndex(objModel.AddCriterion("Spring low flow"))
+            .SeasonalLimitWanted = True : .SeasonStart = "3/1" : .SeasonEnd = "5/31"
+            .StatisticalQueryWanted(1) = True : .DurationDays = 3 : .DurationCompute = 0 : .DurationSelect = 0
+            .TimeSeriesSpec.Wanted(0) = True : .TimeSeriesSpec.ExceedancePct = 50
+        End With
+        Dim strFile As String = Path.Combine(mFolder, "small.efm")
+        objModel.WriteTo(strFile)
+        Return strFile
+    End Function
+
+    <Fact>
+    Public Sub NewSaveAndOpenGiveTheSameProject()
+        Dim strA As String = Path.Combine(mFolder, "a.efm")
+        NewProject(strA)
+        Assert.True(File.Exists(strA))
+        mMain.txtInfo(0).Text = "Upper reach"
+        mMain.txtInfo(1).Text = "Field team"
+        MenuItem("mnuFileSave").PerformClick()
+
+        NewProject(Path.Combine(mFolder, "b.efm"))
+        Assert.Equal("", mMain.txtInfo(0).Text)
+        ' The recent projects: b first, then a.
+        MenuItem("_mnuFileMRU_2").PerformClick()
+
+        Assert.Equal(strA, mMain.mobjEFM.SourcePathname)
+        Assert.Equal("Upper reach", mMain.txtInfo(0).Text)
+        Assert.Equal("Field team", mMain.mobjEFM.LoadedModelData.Author)
+    End Sub
+
+    <Fact>
+    Public Sub OpeningAFileThatIsNoProjectTellsSoAndKeepsTheProjectShown()
+        Dim strA As String = Path.Combine(mFolder, "a.efm")
+        NewProject(strA)
+        Dim strOther As String = Path.Combine(mFolder, "other.efm")
+        File.WriteAllText(strOther, "<notes/>")
+        Dim lstMessages As New List(Of String)
+
+        ClickWithDialogs("mnuFileOpen", Sub(frm)
+                                            If AllControls(frm).OfType(Of ComboBox).Any() Then
+                                                ChooseFile(frm, strOther)
+                                            Else
+                                                lstMessages.Add(frm.Text)
+                                                ClickButton(frm, "OK")
+                                            End If
+                                        End Sub)
+
+        Assert.Equal(strA, mMain.mobjEFM.SourcePathname)
+        Assert.Equal({EFM_RM.GetString("00029")}, lstMessages)
+    End Sub
+
+    <Fact>
+    Public Sub RecalculateWritesTheOutputAndShowsItsValues()
+        Dim strFile As String = WriteSmallProject()
+        Dim objModel As New ModelData
+        objModel.ReadFrom(strFile)
+        mMain.SetModelData(objModel, strFile)
+
+        MenuItem("mnuEditRefresh").PerformClick()
+        Dim strHtml As String = Path.Combine(mFolder, "efmoutput.html")
+        Dim swWait As Stopwatch = Stopwatch.StartNew()
+        While Not File.Exists(strHtml) AndAlso swWait.Elapsed.TotalSeconds < 60
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+
+        Dim docOutput As New XmlDocument
+        docOutput.Load(Path.Combine(mFolder, "efmoutput.xml"))
+        Dim strText As String = File.ReadAllText(strHtml)
+        Assert.Contains("Spring low flow", strText)
+        For Each eltQZ As XmlElement In docOutput.SelectNodes("/output/finalresults/*[@name='Spring low flow']/dataset/QZ")
+            Assert.Contains(Math.Truncate(Double.Parse(eltQZ.GetAttribute("Q"), Globalization.CultureInfo.InvariantCulture)) & ".", strText)
+        Next
+        Assert.Equal(2, docOutput.SelectNodes("/output/finalresults/*[@name='Spring low flow']/dataset/QZ").Count)
+    End Sub
+
+    <Fact>
+    Public Sub ACustomStyleSheetGoesInTheMenuAndTheSavedProject()
+        Dim strA As String = Path.Combine(mFolder, "a.efm")
+        NewProject(strA)
+        Dim strSheet As String = Path.Combine(mFolder, "mine.xsl")
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EFMbasic.xsl"), strSheet)
+
+        ClickWithDialogs("AddCustomStyleSheetToolStripMenuItem", Sub(frm)
+                                                                     frm.Controls.Find("txtName", True)(0).Text = "Mine"
+                                                                     frm.Controls.Find("txtFilename", True)(0).Text = "mine.xsl"
+                                                                     frm.Controls.Find("txtFilename", True)(0).Tag = strSheet
+                                                                     ClickButton(frm, "OK")
+                                                                 End Sub)
+        Dim lstItems As List(Of String) = CType(MenuItem("ResultsToolStripMenuItem"), ToolStripMenuItem).DropDownItems.Cast(Of ToolStripItem).Select(Function(x) x.Name).ToList()
+        Assert.Equal(lstItems.IndexOf("StartCustomResultsToolStripSeparator") + 1, lstItems.IndexOf("Custom_MINE"))
+        Assert.Equal(lstItems.IndexOf("EndCustomResultsToolStripSeparator") - 1, lstItems.IndexOf("Custom_MINE"))
+
+        MenuItem("mnuFileSave").PerformClick()
+        Dim objSaved As New ModelData
+        objSaved.ReadFrom(strA)
+        Assert.Equal(strSheet, objSaved.MenuCustom.Menus("ResultsToolStripMenuItem").Items("Custom_MINE").Value)
+    End Sub
+
+    <Fact>
+    Public Sub RemovingTheSheetInUseLeavesTheFirstSheetInUse()
+        NewProject(Path.Combine(mFolder, "a.efm"))
+        Dim objMenu As SubMenu = mMain.mobjEFM.LoadedModelData.MenuCustom.Menus("ReportToolStripMenuItem")
+        objMenu.Items.Add("Custom_MINE", New EFMEngine.MenuItem With {.Name = "Custom_MINE", .Text = "Mine", .Value = "mine.xsl", .Type = EFMEngine.MenuItem.EFMMenuType.Global})
+        mMain.SetModelData(mMain.mobjEFM.LoadedModelData, mMain.mobjEFM.SourcePathname)
+
+        MenuItem("Custom_MINE").PerformClick()
+        Assert.True(objMenu.Items("Custom_MINE").IsChecked)
+        Assert.False(objMenu.Items("DefaultReportToolStripMenuItem").IsChecked)
+
+        ClickWithDialogs("RemoveCustomReportToolStripMenuItem", Sub(frm)
+                                                                   CType(frm.Controls.Find("cboName", True)(0), ComboBox).SelectedIndex = 0
+                                                                   ClickButton(frm, "OK")
+                                                               End Sub)
+        Assert.False(objMenu.Items.ContainsKey("Custom_MINE"))
+        Assert.True(objMenu.Items("DefaultReportToolStripMenuItem").IsChecked)
+        Assert.True(CType(MenuItem("DefaultReportToolStripMenuItem"), ToolStripMenuItem).Checked)
+        Assert.Null(MenuItem("Custom_MINE"))
+    End Sub
+End Class
