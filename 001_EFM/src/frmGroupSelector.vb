@@ -20,7 +20,7 @@ Public Class frmGroupSelector
         SetUIChanges()
     End Sub
 
-    Public Sub SetUIChanges()
+    Public Overridable Sub SetUIChanges()
         Me.Text = EFM_RM.GetString("00912")
         gbTagSelector.Text = EFM_RM.GetString("00913")
         gbSelectedTags.Text = EFM_RM.GetString("00914")

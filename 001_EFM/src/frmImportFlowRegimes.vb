@@ -182,9 +182,9 @@ Public Class frmImportFlowRegimes
 #End Region
 
     Private mInitDir As String
-    Private mfrmParent As frmMain
+    Protected mfrmParent As frmMain
     ''' <summary>The project the regimes come from.</summary>
-    Private mSourceModel As ModelData = Nothing
+    Protected mSourceModel As ModelData = Nothing
 
     ''' <summary>The folder of the last project chosen, or the folder given at the start.</summary>
     Public ReadOnly Property InitDir As String
@@ -204,13 +204,32 @@ Public Class frmImportFlowRegimes
         mInitDir = strInitDir
     End Sub
 
+#Region "What the lists hold"
+    ' The lists hold EFMListItem here and EFMListItemRelationship in frmImportRelationship, which
+    ' overrides these four. Both have Index, IsFromSource and IsDuplicate, reached late bound below.
+    Protected Overridable Function ItemCount(ByVal objModel As ModelData) As Integer
+        Return objModel.TimeSeriesRecordFileCount
+    End Function
+
+    Protected Overridable Function ModelName(ByVal objModel As ModelData, ByVal i As Integer) As String
+        Return objModel.TimeSeriesIdentifier(i)
+    End Function
+
+    Protected Overridable Function NewItem(ByVal strName As String, ByVal lngIndex As Long, ByVal blnFromSource As Boolean) As Object
+        Return New EFMListItem(strName, lngIndex, blnFromSource)
+    End Function
+
+    Protected Overridable Function ItemName(ByVal item As Object) As String
+        Return CType(item, EFMListItem).TimeSeriesIdentifier
+    End Function
+#End Region
+
     Private Sub frmImportFlowRegimes_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         mfrmParent = CType(Owner, frmMain)
-        With mfrmParent.mobjEFM.LoadedModelData
-            For i As Integer = 1 To .TimeSeriesRecordFileCount
-                lstTarget.Items.Add(New EFMListItem(.TimeSeriesIdentifier(i), i, False))
-            Next
-        End With
+        Dim objModel As ModelData = mfrmParent.mobjEFM.LoadedModelData
+        For i As Integer = 1 To ItemCount(objModel)
+            lstTarget.Items.Add(NewItem(ModelName(objModel, i), i, False))
+        Next
     End Sub
 
     Private Sub cmdBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdBrowse.Click
@@ -225,7 +244,7 @@ Public Class frmImportFlowRegimes
     End Sub
 
     ''' <summary>
-    ''' Reads the project and lists its regimes; regimes already moved right from an earlier project
+    ''' Reads the project and lists its entries; those already moved right from an earlier project
     ''' are dropped.
     ''' </summary>
     Private Sub LoadSourceProject(ByVal strFile As String)
@@ -240,11 +259,11 @@ Public Class frmImportFlowRegimes
         mInitDir = Path.GetDirectoryName(strFile)
         txtProject.Text = strFile
         For i As Integer = lstTarget.Items.Count - 1 To 0 Step -1
-            If CType(lstTarget.Items(i), EFMListItem).IsFromSource Then lstTarget.Items.RemoveAt(i)
+            If lstTarget.Items(i).IsFromSource Then lstTarget.Items.RemoveAt(i)
         Next
         lstSource.Items.Clear()
-        For i As Integer = 1 To mSourceModel.TimeSeriesRecordFileCount
-            lstSource.Items.Add(New EFMListItem(mSourceModel.TimeSeriesIdentifier(i), i, True))
+        For i As Integer = 1 To ItemCount(mSourceModel)
+            lstSource.Items.Add(NewItem(ModelName(mSourceModel, i), i, True))
         Next
         EnableButtons()
     End Sub
@@ -263,17 +282,16 @@ Public Class frmImportFlowRegimes
     End Function
 
     Private Function NameIsListed(ByVal strName As String) As Boolean
-        For Each item As EFMListItem In lstTarget.Items
-            If String.Equals(item.TimeSeriesIdentifier, strName, StringComparison.OrdinalIgnoreCase) Then Return True
+        For Each item As Object In lstTarget.Items
+            If String.Equals(ItemName(item), strName, StringComparison.OrdinalIgnoreCase) Then Return True
         Next
         Return False
     End Function
 
     Private Sub cmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdd.Click
-        For Each item As EFMListItem In lstSource.SelectedItems.Cast(Of EFMListItem).ToList
-            Dim itemNew As EFMListItem = CType(item.Clone, EFMListItem)
-            itemNew.TimeSeriesIdentifier = UniqueName(item.TimeSeriesIdentifier)
-            itemNew.IsDuplicate = itemNew.TimeSeriesIdentifier <> item.TimeSeriesIdentifier
+        For Each item As Object In lstSource.SelectedItems.Cast(Of Object).ToList
+            Dim itemNew As Object = NewItem(UniqueName(ItemName(item)), item.Index, True)
+            itemNew.IsDuplicate = ItemName(itemNew) <> ItemName(item)
             lstTarget.Items.Add(itemNew)
             lstSource.Items.Remove(item)
         Next
@@ -281,12 +299,12 @@ Public Class frmImportFlowRegimes
     End Sub
 
     Private Sub cmdRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRemove.Click
-        For Each item As EFMListItem In lstTarget.SelectedItems.Cast(Of EFMListItem).ToList
+        For Each item As Object In lstTarget.SelectedItems.Cast(Of Object).ToList
             lstTarget.Items.Remove(item)
             ' Back to its place in the project's order, under its own name.
-            Dim itemBack As New EFMListItem(mSourceModel.TimeSeriesIdentifier(CInt(item.Index)), item.Index, True)
+            Dim itemBack As Object = NewItem(ModelName(mSourceModel, CInt(item.Index)), item.Index, True)
             Dim intAt As Integer = 0
-            While intAt < lstSource.Items.Count AndAlso CType(lstSource.Items(intAt), EFMListItem).Index < item.Index
+            While intAt < lstSource.Items.Count AndAlso lstSource.Items(intAt).Index < item.Index
                 intAt += 1
             End While
             lstSource.Items.Insert(intAt, itemBack)
@@ -296,9 +314,9 @@ Public Class frmImportFlowRegimes
 
     Private Sub EnableButtons()
         cmdAdd.Enabled = lstSource.SelectedItems.Count > 0
-        ' Only imported regimes can be taken back; the model's own stay.
-        cmdRemove.Enabled = lstTarget.SelectedItems.Count > 0 AndAlso lstTarget.SelectedItems.Cast(Of EFMListItem).All(Function(item) item.IsFromSource)
-        cmdOK.Enabled = lstTarget.Items.Cast(Of EFMListItem).Any(Function(item) item.IsFromSource)
+        ' Only imported entries can be taken back; the model's own stay.
+        cmdRemove.Enabled = lstTarget.SelectedItems.Count > 0 AndAlso lstTarget.SelectedItems.Cast(Of Object).All(Function(item) item.IsFromSource)
+        cmdOK.Enabled = lstTarget.Items.Cast(Of Object).Any(Function(item) item.IsFromSource)
     End Sub
 
     Private Sub lstSource_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstSource.SelectedIndexChanged, lstTarget.SelectedIndexChanged
@@ -313,7 +331,7 @@ Public Class frmImportFlowRegimes
     ''' Adds each imported regime at the end of the model under its listed name, with the settings of
     ''' the project's regime (file, records, dates, HDF5 import, active); never as the reference.
     ''' </summary>
-    Private Sub ImportFlowRegimes()
+    Protected Overridable Sub ImportItems()
         Dim objModel As ModelData = mfrmParent.mobjEFM.LoadedModelData
         Dim doc As New XmlDocument
         For Each item As EFMListItem In lstTarget.Items
@@ -328,15 +346,19 @@ Public Class frmImportFlowRegimes
         Next
     End Sub
 
+    ''' <summary>The grid shows what reached the model, also after a failure part way.</summary>
+    Protected Overridable Sub ShowInMainWindow()
+        mfrmParent.TSGridUpdate(False)
+    End Sub
+
     Private Sub frmImportFlowRegimes_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Me.DialogResult <> DialogResult.OK Then Exit Sub
         Try
-            ImportFlowRegimes()
+            ImportItems()
         Catch ex As Exception
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        ' The grid shows what reached the model, also after a failure part way.
-        mfrmParent.TSGridUpdate(False)
+        ShowInMainWindow()
     End Sub
 
 End Class
