@@ -441,7 +441,7 @@ Partial Public Class frmMain
             item.Enabled = intRegimes > 0
         Next
         mnuEditFlowRegimeReorder.Enabled = intRegimes > 1
-        mnuEditFlowRegimeOpenDSSCatalog.Enabled = cmdOpenDSS.Enabled
+        UpdateDSSCommands(CurrentFlowRegimeRow())
         mnuEditDeselect.Enabled = blnLoaded AndAlso objModel.ReferenceTimeSeriesRecord > 0
         mnuEditFlowRegimeSelectGroup.Enabled = blnLoaded AndAlso objModel.FlowRegimeGroups.Count > 0
         mnuEditFlowRegimeDeselectGroup.Enabled = mnuEditFlowRegimeSelectGroup.Enabled
