@@ -26,7 +26,10 @@ Module Program
             Return result
         End If
         If Not File.Exists(plotFile) Then
-            result.Add("The plot file " & plotFile & " was not found.")
+            ' A new plot: the files it can plot are those beside it, such as the arrays.
+            Dim plotFolder = Path.GetDirectoryName(Path.GetFullPath(plotFile))
+            result.Add("New plot file " & plotFile & "; the files beside it:")
+            If Directory.Exists(plotFolder) Then result.AddRange(Directory.GetFiles(plotFolder).Select(Function(f) Path.GetFileName(f)))
             Return result
         End If
 
