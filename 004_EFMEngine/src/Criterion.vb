@@ -138,18 +138,18 @@ Partial Public Class Criterion
     End Sub
 
     Public Function WriteSpecsTo(ByVal doc As XmlDocument) As XmlElement
-                Dim elt As XmlElement = doc.CreateElement("Criterion")
+        Dim elt As XmlElement = doc.CreateElement("Criterion")
         elt.SetAttribute("ID", CStr(ID))
         elt.SetAttribute("name", CriterionName)
         elt.SetAttribute("active", Active.ToString.ToLower)
         elt.SetAttribute("description", Description)
 
-        Dim part As XmlElement = CType(elt.AppendChild(doc.CreateElement("Season")), XmlElement)
+        Dim part As XmlElement = AppendNew(elt, "Season")
         part.SetAttribute("wanted", SeasonalLimitWanted.ToString.ToLower)
         part.SetAttribute("start", SeasonStart)
         part.SetAttribute("end", SeasonEnd)
 
-        part = CType(elt.AppendChild(doc.CreateElement("Duration")), XmlElement)
+        part = AppendNew(elt, "Duration")
         part.SetAttribute("wanted", mQueryWanted(1).ToString.ToLower)
         part.SetAttribute("days", CStr(DurationDays))
         part.SetAttribute("type", CStr(DurationType))
@@ -158,7 +158,7 @@ Partial Public Class Criterion
         part.SetAttribute("user1", Num(mDurationUserDef(0)))
         part.SetAttribute("user2", Num(mDurationUserDef(1)))
 
-        part = CType(elt.AppendChild(doc.CreateElement("RateOfChange")), XmlElement)
+        part = AppendNew(elt, "RateOfChange")
         part.SetAttribute("wanted", mQueryWanted(2).ToString.ToLower)
         part.SetAttribute("days", CStr(RateOfChangeDays))
         part.SetAttribute("value", Num(RateOfChangeValue))
@@ -167,7 +167,7 @@ Partial Public Class Criterion
 
         elt.AppendChild(TimeSeriesSpec.WriteSpecsTo(doc))
 
-        part = CType(elt.AppendChild(doc.CreateElement("Options")), XmlElement)
+        part = AppendNew(elt, "Options")
         part.SetAttribute("arrays", mOptions(Processing.Arrays).ToString.ToLower)
         part.SetAttribute("hypothesis", mOptions(Processing.EcoValue).ToString.ToLower)
         part.SetAttribute("confidence", mOptions(Processing.Confidence).ToString.ToLower)

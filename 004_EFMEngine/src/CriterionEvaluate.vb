@@ -324,25 +324,24 @@ Partial Public Class Criterion
     Private Sub WriteDump(ByVal source As QZData, ByVal result As QZ, ByVal q As SeriesStats, ByVal z As SeriesStats)
         Dim dump As XmlElement = source.XMLDump
         If dump Is Nothing OrElse dump.GetAttribute("relationship") <> CriterionName Then Return
-        Dim doc As XmlDocument = dump.OwnerDocument
         Dim res As XmlElement = CType(dump.SelectSingleNode("result"), XmlElement)
         res.SetAttribute("Q", result.Q.ToString(Inv))
         res.SetAttribute("Z", result.Z.ToString(Inv))
         res.SetAttribute("Freq", result.Freq.ToString(Inv))
         res.SetAttribute("WY", CStr(result.WY))
         Dim stageYears As Dictionary(Of Integer, Double) = If(z Is Nothing, New Dictionary(Of Integer, Double), z.YearValues.ToDictionary(Function(y) y.Key, Function(y) y.Value))
-        Dim years As XmlElement = CType(dump.AppendChild(doc.CreateElement("wateryears")), XmlElement)
+        Dim years As XmlElement = AppendNew(dump, "wateryears")
         For Each y As KeyValuePair(Of Integer, Double) In q.YearValues
-            Dim e As XmlElement = CType(years.AppendChild(doc.CreateElement("wy")), XmlElement)
+            Dim e As XmlElement = AppendNew(years, "wy")
             e.SetAttribute("year", CStr(y.Key))
             e.SetAttribute("flow", Fmt(y.Value))
             e.SetAttribute("stage", Fmt(If(stageYears.ContainsKey(y.Key), stageYears(y.Key), Missing)))
         Next
         Dim stageSteps As Dictionary(Of Date, Double) = If(z Is Nothing, New Dictionary(Of Date, Double), z.Steps.ToDictionary(Function(s) s.Key, Function(s) s.Value))
-        Dim steps As XmlElement = CType(dump.AppendChild(doc.CreateElement("steps")), XmlElement)
+        Dim steps As XmlElement = AppendNew(dump, "steps")
         For Each s As KeyValuePair(Of Date, Double) In q.Steps
-            Dim e As XmlElement = CType(steps.AppendChild(doc.CreateElement("step")), XmlElement)
-            e.SetAttribute("date", s.Key.ToString("MM/dd/yyyy", Inv))
+            Dim e As XmlElement = AppendNew(steps, "step")
+            e.SetAttribute("date", s.Key.ToString(QZData.DayFormat, Inv))
             e.SetAttribute("flow", Fmt(s.Value))
             e.SetAttribute("stage", Fmt(If(stageSteps.ContainsKey(s.Key), stageSteps(s.Key), Missing)))
         Next
@@ -356,8 +355,8 @@ Partial Public Class Criterion
         elt.SetAttribute("regime", source.TSIdentifier)
         elt.SetAttribute("id", CStr(source.TSID))
         elt.SetAttribute("reference", source.IsReference.ToString.ToLower)
-        elt.SetAttribute("starting", source.FirstDay.ToString("MM/dd/yyyy", Inv))
-        elt.SetAttribute("ending", source.FirstDay.AddDays(flow.Length - 1).ToString("MM/dd/yyyy", Inv))
+        elt.SetAttribute("starting", source.FirstDay.ToString(QZData.DayFormat, Inv))
+        elt.SetAttribute("ending", source.FirstDay.AddDays(flow.Length - 1).ToString(QZData.DayFormat, Inv))
         elt.SetAttribute("wateryears", String.Join(" ", spans.Select(Function(sp) sp.WY)))
         Dim days As Integer = spans.Sum(Function(sp) (sp.Last - sp.First).Days + 1)
         elt.SetAttribute("days", CStr(days))
@@ -394,15 +393,23 @@ Partial Public Class Criterion
     ''' between points and held at the end values; x is a flow, or for a lookup relationship an
     ''' exceedance fraction. -901 for a missing x or an empty curve.</summary>
     Public Function GetEcoValue(ByVal value As Single, ByVal source As QZData, ByVal isFrequency As Boolean) As Double
-        If value = Missing OrElse HypoCurve Is Nothing Then Return Missing
+        Return EcoValueOn(HypoPoints(), value)
+    End Function
+
+    ''' <summary>The points of the eco-health curve, by x.</summary>
+    Private Function HypoPoints() As List(Of KeyValuePair(Of Single, Single))
         Dim points As New List(Of KeyValuePair(Of Single, Single))
+        If HypoCurve Is Nothing Then Return points
         For Each item As XmlElement In HypoCurve.SelectNodes("item")
             Dim x As String = If(item.HasAttribute("flowfreq"), item.GetAttribute("flowfreq"), item.GetAttribute("flow"))
             points.Add(New KeyValuePair(Of Single, Single)(CSng(ParseNumber(x)), CSng(ParseNumber(item.GetAttribute("value")))))
         Next
-        If points.Count = 0 Then Return Missing
-        points = points.OrderBy(Function(p) p.Key).ToList
-        Return QZData.Interpolate(points.Select(Function(p) p.Key).ToList, points.Select(Function(p) p.Value).ToList, value)
+        Return points.OrderBy(Function(p) p.Key).ToList
+    End Function
+
+    Private Shared Function EcoValueOn(ByVal points As List(Of KeyValuePair(Of Single, Single)), ByVal value As Single) As Double
+        If value = Missing OrElse points.Count = 0 Then Return Missing
+        Return QZData.Interpolate(points.ConvertAll(Function(p) p.Key), points.ConvertAll(Function(p) p.Value), value)
     End Function
 
     ''' <summary>
@@ -443,16 +450,17 @@ Partial Public Class Criterion
     ''' </summary>
     Public Sub ComputeTSEcoValue(ByVal arrayDump As XmlElement, ByVal referenceDump As XmlElement, ByVal source As QZData, ByVal model As ModelData, ByVal notUsed As Object)
         If arrayDump Is Nothing OrElse TimeSeriesSpec.mblnLookup Then Return
+        Dim curve As List(Of KeyValuePair(Of Single, Single)) = HypoPoints()
         For Each path As String In {"steps/step", "wateryears/wy"}
             Dim key As String = If(path.StartsWith("steps"), "date", "year")
             Dim reference As New Dictionary(Of String, Double)
             If referenceDump IsNot Nothing Then
                 For Each e As XmlElement In referenceDump.SelectNodes(path)
-                    reference(e.GetAttribute(key)) = GetEcoValue(CSng(ParseNumber(e.GetAttribute("flow"))), source, False)
+                    reference(e.GetAttribute(key)) = EcoValueOn(curve, CSng(ParseNumber(e.GetAttribute("flow"))))
                 Next
             End If
             For Each e As XmlElement In arrayDump.SelectNodes(path)
-                Dim eco As Double = GetEcoValue(CSng(ParseNumber(e.GetAttribute("flow"))), source, False)
+                Dim eco As Double = EcoValueOn(curve, CSng(ParseNumber(e.GetAttribute("flow"))))
                 e.SetAttribute("ecovalue", Fmt(eco))
                 Dim refEco As Double
                 If reference.TryGetValue(e.GetAttribute(key), refEco) Then
@@ -489,7 +497,7 @@ Partial Public Class Criterion
             elt.SetAttribute("statistic", StatisticText)
             elt.SetAttribute("lookup", TimeSeriesSpec.mblnLookup.ToString.ToLower)
             elt.SetAttribute("hypothesis", If(EcoHealthOption = enuEcoHealthDelta.eDeltaNegative, "-", If(EcoHealthOption = enuEcoHealthDelta.eDeltaDifference, "delta", "+")))
-            Dim opts As XmlElement = CType(elt.AppendChild(doc.CreateElement("Options")), XmlElement)
+            Dim opts As XmlElement = AppendNew(elt, "Options")
             opts.SetAttribute("TrackConfidence", Me.Options(Processing.Confidence).ToString.ToLower)
             opts.SetAttribute("TrackHypotheses", Me.Options(Processing.EcoValue).ToString.ToLower)
             opts.AppendChild(doc.CreateElement("IndexesSelected")).InnerText = IndexesSelected

@@ -387,14 +387,14 @@ Partial Public Class EFMCompute
         Status("Writing final results")
 
         mstrOutputXmlFilename = Path.Combine(wf, "efmoutput.xml")
-        If IsNetworkDrive(mstrOutputXmlFilename) Then CopyStyleSheet(wf, CheckedStyleSheet("ResultsToolStripMenuItem", "EFMstats.xsl"))
+        If IsNetworkDrive(mstrOutputXmlFilename) Then ModelData.CopyStyleSheet(wf, CheckedStyleSheet("ResultsToolStripMenuItem", "EFMstats.xsl"))
         raw.OwnerDocument.Save(mstrOutputXmlFilename)
 
         mstrSummaryDataXmlFilename = Path.Combine(wf, "efmdatasummary.xml")
         Dim xsl As String = CheckedStyleSheet("DataSummaryToolStripMenuItem", "datasummary.xsl")
         Dim summary As XmlDocument = mModel.NewSummaryDataOutputElt("Summary", ProjectName & ".efm", IsNetworkDrive(mstrSummaryDataXmlFilename), xsl)
         If mDataSet IsNot Nothing Then summary.DocumentElement.AppendChild(summary.ImportNode(mDataSet, True))
-        If IsNetworkDrive(mstrSummaryDataXmlFilename) Then CopyStyleSheet(wf, xsl)
+        If IsNetworkDrive(mstrSummaryDataXmlFilename) Then ModelData.CopyStyleSheet(wf, xsl)
         summary.Save(mstrSummaryDataXmlFilename)
     End Sub
 
@@ -456,7 +456,7 @@ Partial Public Class EFMCompute
                         tally += Val(result.GetAttribute("deltapercent")) * Val(opts.SelectSingleNode("Confidence").InnerText) * Val(result.GetAttribute("deltafactor"))
                     End If
                 Next
-                Dim elt As XmlElement = CType(regime.AppendChild(regime.OwnerDocument.CreateElement("item")), XmlElement)
+                Dim elt As XmlElement = AppendNew(regime, "item")
                 elt.SetAttribute("index", letter)
                 elt.SetAttribute("value", If(tallyCount = 0, "n/a", (tally / tallyCount).ToString("0.0", Inv)))
             Next
@@ -464,10 +464,6 @@ Partial Public Class EFMCompute
     End Sub
 
 #Region "Helpers"
-
-    Private Shared Function AppendNew(ByVal parent As XmlElement, ByVal name As String) As XmlElement
-        Return CType(parent.AppendChild(parent.OwnerDocument.CreateElement(name)), XmlElement)
-    End Function
 
     Private Shared Function Txt(ByVal value As Single) As String
         Return value.ToString(Inv)
@@ -483,23 +479,6 @@ Partial Public Class EFMCompute
             Return False
         End Try
     End Function
-
-    ''' <summary>Copies a style sheet of the program folder, and the sheets it imports, into the
-    ''' folder when not there yet, for results on a network drive that name it relatively.</summary>
-    Private Shared Sub CopyStyleSheet(ByVal folder As String, ByVal xslFile As String)
-        If Path.IsPathRooted(xslFile) Then Return
-        Dim source As String = Path.Combine(ModelData.ProgramFolder, xslFile)
-        Dim target As String = Path.Combine(folder, xslFile)
-        If Not File.Exists(source) OrElse File.Exists(target) Then Return
-        File.Copy(source, target)
-        Dim sheet As New XmlDocument
-        sheet.Load(source)
-        Dim ns As New XmlNamespaceManager(sheet.NameTable)
-        ns.AddNamespace("xsl", "http://www.w3.org/1999/XSL/Transform")
-        For Each ref As XmlElement In sheet.SelectNodes("/xsl:stylesheet/xsl:import | /xsl:stylesheet/xsl:include", ns)
-            CopyStyleSheet(folder, ref.GetAttribute("href"))
-        Next
-    End Sub
 
     Private Sub StartLog()
         mstrPerformanceLogFileName = ""

@@ -19,38 +19,48 @@ Public Class HDF5Transform
     ''' Interval minutes from Starting to Ending.
     ''' </summary>
     Public Function GetDatesHDF5Import(imp As HDF5Import) As List(Of Date)
-        Dim dates As New List(Of Date)
-        If Not imp.InputDateAndTimeUseHDFTable Then
-            If imp.InputSpecifyStartAndEndInterval <= 0 Then
-                Throw New ArgumentException(String.Format("The interval of an HDF5 import must be positive, not {0}.", imp.InputSpecifyStartAndEndInterval))
-            End If
-            Dim d As Date = imp.InputSpecifyStartAndEndStarting
-            Do While d <= imp.InputSpecifyStartAndEndEnding
-                dates.Add(d)
-                d = d.AddMinutes(imp.InputSpecifyStartAndEndInterval)
-            Loop
-            Return dates
+        If imp.InputDateAndTimeUseHDFTable Then
+            Return LinkedRows(imp, Function(file) ReadHDF5OneDateDataset(file, imp.InputDateAndTimeHDFTableName))
         End If
+        If imp.InputSpecifyStartAndEndInterval <= 0 Then
+            Throw New ArgumentException(String.Format("The interval of an HDF5 import must be positive, not {0}.", imp.InputSpecifyStartAndEndInterval))
+        End If
+        Dim dates As New List(Of Date)
+        Dim d As Date = imp.InputSpecifyStartAndEndStarting
+        Do While d <= imp.InputSpecifyStartAndEndEnding
+            dates.Add(d)
+            d = d.AddMinutes(imp.InputSpecifyStartAndEndInterval)
+        Loop
+        Return dates
+    End Function
 
+    ''' <summary>
+    ''' The rows read from each input file in turn (the first file only unless linked in time),
+    ''' less the steps skipped at each join; with a date table, then only rows Start to End. The
+    ''' dates and the values of an import are cut alike.
+    ''' </summary>
+    Friend Shared Function LinkedRows(Of T)(imp As HDF5Import, readFile As Func(Of String, List(Of T))) As List(Of T)
+        Dim rows As New List(Of T)
         Dim fileCount As Integer = If(imp.UseTimeLinkMultipleHDFFiles, imp.FlowRegimeInputFiles.Count, 1)
         Dim skip As Integer = If(imp.UseTimeLinkMultipleHDFFiles AndAlso imp.UseFlowRegimeInputFilesTransitionSkip, imp.FlowRegimeInputFilesNumberOfTimeStepsToSkip, 0)
         For i As Integer = 0 To fileCount - 1
-            Dim fileDates As List(Of Date) = ReadHDF5OneDateDataset(imp.FlowRegimeInputFiles(i), imp.InputDateAndTimeHDFTableName)
+            Dim fileRows As List(Of T) = readFile(imp.FlowRegimeInputFiles(i))
             If imp.FlowRegimeInputFilesTransitionType = HDF5Import.TransitionType.First AndAlso i > 0 Then
-                fileDates.RemoveRange(0, skip)
+                fileRows.RemoveRange(0, skip)
             ElseIf imp.FlowRegimeInputFilesTransitionType = HDF5Import.TransitionType.Last AndAlso i < fileCount - 1 Then
-                fileDates.RemoveRange(fileDates.Count - skip, skip)
+                fileRows.RemoveRange(fileRows.Count - skip, skip)
             End If
-            dates.AddRange(fileDates)
+            rows.AddRange(fileRows)
         Next
-        ' The end is cut first, so both row numbers count from the first date.
+        If Not imp.InputDateAndTimeUseHDFTable Then Return rows
+        ' The end is cut first, so both row numbers count from the first row.
         If imp.InputDateAndTimeHDFTableNameColumnRowUseEnd Then
-            dates.RemoveRange(imp.InputDateAndTimeHDFTableNameColumnRowEnd + 1, dates.Count - 1 - imp.InputDateAndTimeHDFTableNameColumnRowEnd)
+            rows.RemoveRange(imp.InputDateAndTimeHDFTableNameColumnRowEnd + 1, rows.Count - 1 - imp.InputDateAndTimeHDFTableNameColumnRowEnd)
         End If
         If imp.InputDateAndTimeHDFTableNameColumnRowUseStart Then
-            dates.RemoveRange(0, imp.InputDateAndTimeHDFTableNameColumnRowStart)
+            rows.RemoveRange(0, imp.InputDateAndTimeHDFTableNameColumnRowStart)
         End If
-        Return dates
+        Return rows
     End Function
 
     ''' <summary>
@@ -227,7 +237,7 @@ Public Class HDF5Transform
         Return Math.Max(1, CInt(Math.Ceiling((lastTime - first).TotalMinutes / outInterval)))
     End Function
 
-    Private Shared Function IsMissing(value As Double) As Boolean
+    Friend Shared Function IsMissing(value As Double) As Boolean
         Return value = -901 OrElse value = -902 OrElse Double.IsNaN(value)
     End Function
 

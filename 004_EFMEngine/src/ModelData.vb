@@ -45,7 +45,7 @@ Public Class ModelData
     Public Sub New()
         ConfTrackDesc = NewElement("ConfTrackDesc")
         For Each letter As String In {"A", "B", "C", "D", "E"}
-            Dim item As XmlElement = CType(ConfTrackDesc.AppendChild(ConfTrackDesc.OwnerDocument.CreateElement("item")), XmlElement)
+            Dim item As XmlElement = AppendNew(ConfTrackDesc, "item")
             item.SetAttribute("index", letter)
             item.SetAttribute("description", "")
         Next
@@ -402,7 +402,7 @@ Public Class ModelData
     ''' names the real folder when the assembly runs from a shadow copy.</summary>
     Friend Shared ReadOnly ProgramFolder As String = Path.GetDirectoryName(New Uri(GetType(ModelData).Assembly.CodeBase).LocalPath)
 
-    Private Shared Function NewOutputDocument(ByVal rootName As String, ByVal isNetworkDrive As Boolean, ByVal xslFile As String) As XmlDocument
+    Friend Shared Function NewOutputDocument(ByVal rootName As String, ByVal isNetworkDrive As Boolean, ByVal xslFile As String) As XmlDocument
         Dim href As String = xslFile
         If Not isNetworkDrive AndAlso Not Path.IsPathRooted(xslFile) AndAlso Not xslFile.Contains(":") Then
             href = Path.Combine(ProgramFolder, xslFile)
@@ -413,6 +413,23 @@ Public Class ModelData
         doc.AppendChild(doc.CreateElement(rootName))
         Return doc
     End Function
+
+    ''' <summary>Copies a style sheet of the program folder, and the sheets it imports, into the
+    ''' folder when not there yet, for results on a network drive that name it relatively.</summary>
+    Friend Shared Sub CopyStyleSheet(ByVal folder As String, ByVal xslFile As String)
+        If Path.IsPathRooted(xslFile) Then Return
+        Dim source As String = Path.Combine(ProgramFolder, xslFile)
+        Dim target As String = Path.Combine(folder, xslFile)
+        If Not File.Exists(source) OrElse File.Exists(target) Then Return
+        File.Copy(source, target)
+        Dim sheet As New XmlDocument
+        sheet.Load(source)
+        Dim ns As New XmlNamespaceManager(sheet.NameTable)
+        ns.AddNamespace("xsl", "http://www.w3.org/1999/XSL/Transform")
+        For Each ref As XmlElement In sheet.SelectNodes("/xsl:stylesheet/xsl:import | /xsl:stylesheet/xsl:include", ns)
+            CopyStyleSheet(folder, ref.GetAttribute("href"))
+        Next
+    End Sub
 #End Region
 
 #Region "Project file"
@@ -439,7 +456,7 @@ Public Class ModelData
         Dim root As XmlElement = CType(doc.AppendChild(doc.CreateElement(RootName)), XmlElement)
         root.SetAttribute("version", "1")
 
-        Dim props As XmlElement = Add(root, "Properties")
+        Dim props As XmlElement = AppendNew(root, "Properties")
         props.SetAttribute("title", Title)
         props.SetAttribute("author", Author)
         props.SetAttribute("description", Description)
@@ -451,43 +468,43 @@ Public Class ModelData
         props.SetAttribute("ppFD", CStr(PlottingPositionMethodFD))
         props.SetAttribute("arraysFormat", ArraysFormat.ToString)
 
-        Dim part As XmlElement = Add(root, "MissingDataIdentifiers")
+        Dim part As XmlElement = AppendNew(root, "MissingDataIdentifiers")
         For Each value As Object In MissingDataIdentifiers.Values
-            Add(part, "item").SetAttribute("value", Convert.ToString(value, Globalization.CultureInfo.InvariantCulture))
+            AppendNew(part, "item").SetAttribute("value", Convert.ToString(value, Globalization.CultureInfo.InvariantCulture))
         Next
         root.AppendChild(doc.ImportNode(ConfTrackDesc, True))
 
-        part = Add(root, "TimeSeriesRecords")
+        part = AppendNew(root, "TimeSeriesRecords")
         For Each record In mRecords
             Dim elt As XmlElement = record.WriteSpecsTo(doc)
             elt.SelectSingleNode("TimeSeriesRecordFile").InnerText = RelativePath(record.TimeSeriesRecordFile, folder)
             part.AppendChild(elt)
         Next
-        part = Add(root, "Relationships")
+        part = AppendNew(root, "Relationships")
         For Each c In mCriteria
             part.AppendChild(c.WriteSpecsTo(doc))
         Next
 
-        part = Add(root, "FlowRegimeGroups")
+        part = AppendNew(root, "FlowRegimeGroups")
         For Each g As Group In FlowRegimeGroups.Values
             part.AppendChild(g.ToXml(doc))
         Next
-        part = Add(root, "RelationshipGroups")
+        part = AppendNew(root, "RelationshipGroups")
         For Each g As Group In RelationshipGroups.Values
             part.AppendChild(g.ToXml(doc))
         Next
-        part = Add(root, "ProjectTags")
+        part = AppendNew(root, "ProjectTags")
         part.SetAttribute("nextID", CStr(mNextProjectTagID))
         For Each tag As ProjectTag In ProjectTags.Values
             part.AppendChild(tag.ToXml(doc))
         Next
-        Add(root, "GeoData").AppendChild(GeoEFMData.ToXml(doc))
-        part = Add(root, "ComboRelationships")
+        AppendNew(root, "GeoData").AppendChild(GeoEFMData.ToXml(doc))
+        part = AppendNew(root, "ComboRelationships")
         For Each combo As ProjComboRel In ComboRelationships.Values
             part.AppendChild(combo.ToXml(doc))
         Next
-        Add(root, "StyleSheetMenus").AppendChild(MenuCustom.ToXml(doc))
-        Add(root, "CustomLanguages").AppendChild(LanguagesCustom.ToXml(doc))
+        AppendNew(root, "StyleSheetMenus").AppendChild(MenuCustom.ToXml(doc))
+        AppendNew(root, "CustomLanguages").AppendChild(LanguagesCustom.ToXml(doc))
 
         doc.Save(path)
     End Sub
@@ -575,10 +592,6 @@ Public Class ModelData
         MenuCustom = other.MenuCustom
         LanguagesCustom = other.LanguagesCustom
     End Sub
-
-    Private Shared Function Add(ByVal parent As XmlElement, ByVal name As String) As XmlElement
-        Return CType(parent.AppendChild(parent.OwnerDocument.CreateElement(name)), XmlElement)
-    End Function
 
     ''' <summary>A path inside the project folder as .\rest (with this system's separator).</summary>
     Private Shared Function RelativePath(ByVal fullPath As String, ByVal folder As String) As String

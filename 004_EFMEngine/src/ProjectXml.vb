@@ -38,6 +38,11 @@ Friend Module ProjectXml
         Return CType(doc.AppendChild(doc.ImportNode(elt, True)), XmlElement)
     End Function
 
+    ''' <summary>A new element of that name, appended to parent.</summary>
+    Friend Function AppendNew(ByVal parent As XmlElement, ByVal name As String) As XmlElement
+        Return CType(parent.AppendChild(parent.OwnerDocument.CreateElement(name)), XmlElement)
+    End Function
+
     Friend Function NewElement(ByVal name As String) As XmlElement
         Dim doc As New XmlDocument
         Return CType(doc.AppendChild(doc.CreateElement(name)), XmlElement)

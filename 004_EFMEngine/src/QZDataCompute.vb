@@ -8,6 +8,8 @@ Imports System.Globalization
 Partial Public Class QZData
 
     Friend Const Missing As Single = -901
+    ''' <summary>Days as the results, the arrays and the messages write them.</summary>
+    Friend Const DayFormat As String = "MM/dd/yyyy"
     Private Shared ReadOnly Inv As CultureInfo = CultureInfo.InvariantCulture
     Private Const CfsToCms As Double = 0.028316846592
     Private Const FeetToMeters As Double = 0.3048
@@ -67,7 +69,11 @@ Partial Public Class QZData
             ReadDss()
         End If
         MarkMissing(mFlow, "flow")
-        If mStage IsNot Nothing Then MarkMissing(mStage, "stage")
+        mFlowUnits = ConvertUnits(mFlow, mFlowUnits)
+        If mStage IsNot Nothing Then
+            MarkMissing(mStage, "stage")
+            mStageUnits = ConvertUnits(mStage, mStageUnits)
+        End If
         If WriteInput Then
             If IsHDF5Import Then
                 WriteDaily(OutPath("HDF5", "FLOW", "1DAY"), mFlow, mFlowUnits)
@@ -150,7 +156,7 @@ Partial Public Class QZData
         Dim text As String = Part(name)
         If text.Length = 0 Then Return Nothing
         Dim d As Date
-        For Each fmt As String In {"MM/dd/yyyy hh:mm:ss", "MM/dd/yyyy HH:mm:ss", "MM/dd/yyyy hh:mm:ss tt", "MM/dd/yyyy", "M/d/yyyy", "ddMMMyyyy", "ddMMMyyyy HH:mm"}
+        For Each fmt As String In {DateFormat, "MM/dd/yyyy HH:mm:ss", "MM/dd/yyyy hh:mm:ss tt", "MM/dd/yyyy", "M/d/yyyy", "ddMMMyyyy", "ddMMMyyyy HH:mm"}
             If Date.TryParseExact(text, fmt, Inv, DateTimeStyles.AllowWhiteSpaces, d) Then Return d.Date
         Next
         If Date.TryParse(text, Inv, DateTimeStyles.AllowWhiteSpaces, d) OrElse Date.TryParse(text, d) Then Return d.Date
@@ -192,9 +198,8 @@ Partial Public Class QZData
         Dim type As String = "", status As Integer
         dss.ZRRTS(path, mFirstDay, vals, units, type, 0, status)
         If status >= 4 Then
-            Throw New InvalidDataException($"No data of {path} in {TimeSeriesRecordFile} for {mFirstDay.ToString("MM/dd/yyyy", Inv)} to {mFirstDay.AddDays(count - 1).ToString("MM/dd/yyyy", Inv)} (flow regime ""{TSIdentifier}"").")
+            Throw New InvalidDataException($"No data of {path} in {TimeSeriesRecordFile} for {mFirstDay.ToString(DayFormat, Inv)} to {mFirstDay.AddDays(count - 1).ToString(DayFormat, Inv)} (flow regime ""{TSIdentifier}"").")
         End If
-        units = ConvertUnits(vals, units)
         Return vals
     End Function
 
@@ -220,6 +225,7 @@ Partial Public Class QZData
         Dim last As Date = If(PeriodDate("ending"), dates(dates.Count - 1).Date)
         mFlow = ReadHDF5Daily(transform, imp, 0, dates, last)
         mFlowUnits = ""
+        mStageUnits = ""
         If imp.InputTimesSeriesTables.Count > 1 AndAlso imp.InputTimesSeriesTables(1).Name.Length > 0 Then
             mStage = ReadHDF5Daily(transform, imp, 1, dates, last)
         End If
@@ -227,25 +233,7 @@ Partial Public Class QZData
 
     Private Function ReadHDF5Daily(ByVal transform As HDF5Transform, ByVal imp As HDF5Import, ByVal table As Integer, ByVal dates As List(Of Date), ByVal last As Date) As Single()
         Dim tsv As HDF5TimeSeriesValues = imp.InputTimeSeriesValues
-        Dim fileCount As Integer = If(imp.UseTimeLinkMultipleHDFFiles, imp.FlowRegimeInputFiles.Count, 1)
-        Dim skip As Integer = If(imp.UseTimeLinkMultipleHDFFiles AndAlso imp.UseFlowRegimeInputFilesTransitionSkip, imp.FlowRegimeInputFilesNumberOfTimeStepsToSkip, 0)
-        Dim values As New List(Of Double)
-        For i As Integer = 0 To fileCount - 1
-            Dim fileValues As List(Of Double) = ReadHDF5Series(imp.FlowRegimeInputFiles(i), imp.InputTimesSeriesTables(table).Name, CInt(tsv.ColumnRowsStartOnColumnRowValue), tsv.ColumnRowsUseRows)
-            If imp.FlowRegimeInputFilesTransitionType = HDF5Import.TransitionType.First AndAlso i > 0 Then
-                fileValues.RemoveRange(0, Math.Min(skip, fileValues.Count))
-            ElseIf imp.FlowRegimeInputFilesTransitionType = HDF5Import.TransitionType.Last AndAlso i < fileCount - 1 Then
-                fileValues.RemoveRange(Math.Max(0, fileValues.Count - skip), Math.Min(skip, fileValues.Count))
-            End If
-            values.AddRange(fileValues)
-        Next
-        ' Rows are cut as GetDatesHDF5Import cuts the dates of a date table.
-        If imp.InputDateAndTimeUseHDFTable Then
-            If imp.InputDateAndTimeHDFTableNameColumnRowUseEnd AndAlso imp.InputDateAndTimeHDFTableNameColumnRowEnd + 1 < values.Count Then
-                values.RemoveRange(imp.InputDateAndTimeHDFTableNameColumnRowEnd + 1, values.Count - 1 - imp.InputDateAndTimeHDFTableNameColumnRowEnd)
-            End If
-            If imp.InputDateAndTimeHDFTableNameColumnRowUseStart Then values.RemoveRange(0, Math.Min(imp.InputDateAndTimeHDFTableNameColumnRowStart, values.Count))
-        End If
+        Dim values As List(Of Double) = HDF5Transform.LinkedRows(imp, Function(file) ReadHDF5Series(file, imp.InputTimesSeriesTables(table).Name, CInt(tsv.ColumnRowsStartOnColumnRowValue), tsv.ColumnRowsUseRows))
         If values.Count <> dates.Count Then
             Throw New InvalidDataException($"The HDF5 table {imp.InputTimesSeriesTables(table).Name} of flow regime ""{TSIdentifier}"" has {values.Count} values for {dates.Count} dates.")
         End If
@@ -265,38 +253,29 @@ Partial Public Class QZData
     End Function
 
     ''' <summary>One series of an HDF5 table: the whole of a one-dimensional table, or column
-    ''' (row) index of a two-dimensional one.</summary>
+    ''' (row) index of a two-dimensional one, read alone.</summary>
     Private Shared Function ReadHDF5Series(ByVal file As String, ByVal table As String, ByVal index As Integer, ByVal useRows As Boolean) As List(Of Double)
         Using reader As New H5Assist.H5Reader(file)
-            Dim dims() As Long = reader.GetDatasetDimensions(table)
-            Dim isSingle As Boolean = reader.GetDatasetType(table) Is GetType(Single)
-            If dims.Length = 1 Then
-                If isSingle Then
-                    Dim s() As Single = Nothing
-                    reader.ReadDataset(table, s)
-                    Return s.Select(Function(v) CDbl(v)).ToList
-                End If
-                Dim d() As Double = Nothing
-                reader.ReadDataset(table, d)
-                Return d.ToList
+            If reader.GetDatasetType(table) Is GetType(Single) Then
+                Return ReadHDF5Series(Of Single)(reader, table, index, useRows).ConvertAll(Function(v) CDbl(v))
             End If
-            Dim result As New List(Of Double)
-            Dim count As Long = If(useRows, dims(1), dims(0))
-            If isSingle Then
-                Dim s(,) As Single = Nothing
-                reader.ReadDataset(table, s)
-                For i As Long = 0 To count - 1
-                    result.Add(If(useRows, s(index, CInt(i)), s(CInt(i), index)))
-                Next
-            Else
-                Dim d(,) As Double = Nothing
-                reader.ReadDataset(table, d)
-                For i As Long = 0 To count - 1
-                    result.Add(If(useRows, d(index, CInt(i)), d(CInt(i), index)))
-                Next
-            End If
-            Return result
+            Return ReadHDF5Series(Of Double)(reader, table, index, useRows)
         End Using
+    End Function
+
+    Private Shared Function ReadHDF5Series(Of T)(ByVal reader As H5Assist.H5Reader, ByVal table As String, ByVal index As Integer, ByVal useRows As Boolean) As List(Of T)
+        If reader.GetDatasetNDims(table) = 1 Then
+            Dim all() As T = Nothing
+            reader.ReadDataset(table, all)
+            Return all.ToList
+        End If
+        Dim one(,) As T = Nothing
+        If useRows Then
+            reader.ReadRows(table, index, 1, one)
+        Else
+            reader.ReadColumns(table, index, 1, one)
+        End If
+        Return one.Cast(Of T).ToList
     End Function
 
     ''' <summary>Flow in cfs or cms and stage in feet or meters are converted to the unit system
@@ -313,14 +292,14 @@ Partial Public Class QZData
         End Select
         If factor <> 1 Then
             For i As Integer = 0 To vals.Length - 1
-                If vals(i) <> Missing AndAlso vals(i) <> -902 Then vals(i) = CSng(vals(i) * factor)
+                If vals(i) <> Missing Then vals(i) = CSng(vals(i) * factor)
             Next
         End If
         Return result
     End Function
 
     Private Sub MarkMissing(ByVal vals() As Single, ByVal what As String)
-        Dim codes As New HashSet(Of Single) From {Missing, -902}
+        Dim codes As New HashSet(Of Single)
         If MissingDataIdentifiers IsNot Nothing Then
             For Each entry As DictionaryEntry In MissingDataIdentifiers
                 Dim v As Double
@@ -332,9 +311,9 @@ Partial Public Class QZData
             Next
         End If
         For i As Integer = 0 To vals.Length - 1
-            If codes.Contains(vals(i)) OrElse Single.IsNaN(vals(i)) Then
+            If HDF5Transform.IsMissing(vals(i)) OrElse codes.Contains(vals(i)) Then
                 If Not CheckMissing Then
-                    Throw New InvalidDataException($"Flow regime ""{TSIdentifier}"" has no {what} on {mFirstDay.AddDays(i).ToString("MM/dd/yyyy", Inv)}; turn on Handle Missing Data to leave such days out.")
+                    Throw New InvalidDataException($"Flow regime ""{TSIdentifier}"" has no {what} on {mFirstDay.AddDays(i).ToString(DayFormat, Inv)}; turn on Handle Missing Data to leave such days out.")
                 End If
                 vals(i) = Missing
             End If
@@ -497,8 +476,8 @@ Partial Public Class QZData
         elt.SetAttribute("name", TSIdentifier)
         elt.SetAttribute("file", TimeSeriesRecordFile)
         If mFlow IsNot Nothing Then
-            elt.SetAttribute("starting", mFirstDay.ToString("MM/dd/yyyy", Inv))
-            elt.SetAttribute("ending", mFirstDay.AddDays(mFlow.Length - 1).ToString("MM/dd/yyyy", Inv))
+            elt.SetAttribute("starting", mFirstDay.ToString(DayFormat, Inv))
+            elt.SetAttribute("ending", mFirstDay.AddDays(mFlow.Length - 1).ToString(DayFormat, Inv))
         End If
         If IsHDF5Import Then
             elt.SetAttribute("source", "HDF5")
@@ -513,20 +492,14 @@ Partial Public Class QZData
     ''' <summary>Starts the arrays of a relationship on this regime: a document with the arrays
     ''' style sheet (as the result documents name theirs) and the root &lt;arrays&gt;.</summary>
     Public Sub StartArrayDump(ByVal isNetworkDrive As Boolean, ByVal workingFolder As String, ByVal criterionName As String, ByVal backgroundImageFileName As String, ByVal xslFilename As String)
-        Dim doc As New XmlDocument
-        Dim href As String = xslFilename
         If isNetworkDrive Then
             ' The arrays sit in the Arrays folder; a relative style sheet is copied there.
-            Dim source As String = Path.Combine(ModelData.ProgramFolder, xslFilename)
-            Dim target As String = Path.Combine(workingFolder, "Arrays", Path.GetFileName(xslFilename))
-            Directory.CreateDirectory(Path.GetDirectoryName(target))
-            If Not Path.IsPathRooted(xslFilename) AndAlso File.Exists(source) AndAlso Not File.Exists(target) Then File.Copy(source, target)
-        ElseIf Not Path.IsPathRooted(xslFilename) Then
-            href = Path.Combine(ModelData.ProgramFolder, xslFilename)
+            Dim folder As String = Path.Combine(workingFolder, "Arrays")
+            Directory.CreateDirectory(folder)
+            ModelData.CopyStyleSheet(folder, xslFilename)
         End If
-        doc.AppendChild(doc.CreateXmlDeclaration("1.0", "utf-8", Nothing))
-        doc.AppendChild(doc.CreateProcessingInstruction("xml-stylesheet", $"type=""text/xsl"" href=""{href}"""))
-        mDump = CType(doc.AppendChild(doc.CreateElement("arrays")), XmlElement)
+        Dim doc As XmlDocument = ModelData.NewOutputDocument("arrays", isNetworkDrive, xslFilename)
+        mDump = doc.DocumentElement
         mDump.SetAttribute("project", ProjectName)
         mDump.SetAttribute("relationship", criterionName)
         mDump.SetAttribute("regime", TSIdentifier)
@@ -572,7 +545,7 @@ Partial Public Class QZData
                         For Each s As XmlElement In steps
                             vals((StepDate(s) - first).Days) = ReadSingle(s, kind)
                         Next
-                        dss.ZSRTS(ArrayPath(analysisCode & "-" & kind.ToUpperInvariant, "1DAY"), first, vals, "", "INST-VAL", 0, status)
+                        dss.ZSRTS(OutPath(mDumpCriterion, analysisCode & "-" & kind.ToUpperInvariant, "1DAY"), first, vals, "", "INST-VAL", 0, status)
                     Next
                 End If
                 Dim years As XmlNodeList = mDump.SelectNodes("wateryears/wy")
@@ -585,7 +558,7 @@ Partial Public Class QZData
                         vals(n + i) = ReadSingle(y, "flow")
                         vals(2 * n + i) = ReadSingle(y, "stage")
                     Next
-                    dss.ZSPD(ArrayPath(analysisCode & "-WATERYEAR", ""), n, 2, 0, "", "YEAR", mFlowUnits, "UNT", vals, {"FLOW", "STAGE"}, 0, status)
+                    dss.ZSPD(OutPath(mDumpCriterion, analysisCode & "-WATERYEAR", ""), n, 2, 0, "", "YEAR", mFlowUnits, "UNT", vals, {"FLOW", "STAGE"}, 0, status)
                 End If
             End Using
         End If
@@ -599,17 +572,12 @@ Partial Public Class QZData
         If mDump IsNot Nothing AndAlso mDumpCriterion = criterionName Then wy = ReadSingle(CType(mDump.SelectSingleNode("result"), XmlElement), "WY")
         Dim status As Integer
         Using dss As HecDssFile = OpenDss(ArraysDss(workingFolder))
-            dss.ZSPD($"/{DssPart(TSIdentifier)}/{DssPart(criterionName)}/{DssPart(mDumpCode)}-ECOVALUE///{DssPart(ProjectName)}/",
-                     1, 1, 0, "", "YEAR", "", "UNT", {If(wy = Missing, 0, wy), EcoValue}, {"ECOVALUE"}, 0, status)
+            dss.ZSPD(OutPath(criterionName, mDumpCode & "-ECOVALUE", ""), 1, 1, 0, "", "YEAR", "", "UNT", {If(wy = Missing, 0, wy), EcoValue}, {"ECOVALUE"}, 0, status)
         End Using
     End Sub
 
-    Private Function ArrayPath(ByVal c As String, ByVal e As String) As String
-        Return $"/{DssPart(TSIdentifier)}/{DssPart(mDumpCriterion)}/{DssPart(c)}//{e}/{DssPart(ProjectName)}/"
-    End Function
-
     Private Shared Function StepDate(ByVal node As XmlNode) As Date
-        Return Date.ParseExact(CType(node, XmlElement).GetAttribute("date"), "MM/dd/yyyy", Inv)
+        Return Date.ParseExact(CType(node, XmlElement).GetAttribute("date"), DayFormat, Inv)
     End Function
 
     Private Shared Function ReadSingle(ByVal elt As XmlElement, ByVal name As String) As Single

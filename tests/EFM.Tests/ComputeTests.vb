@@ -1,11 +1,10 @@
 Imports System.Globalization
-Imports System.Threading
 Imports EFMEngine
 
 Public Class ComputeTests
     Implements IDisposable
 
-    Private ReadOnly mFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ComputeTests" & Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly mFolder As String = NewTempFolder("ComputeTests")
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(mFolder, True)
@@ -96,19 +95,13 @@ Public Class ComputeTests
         Return l_Crit
     End Function
 
-    ' Runs the compute with the calls FrmCancellerNew makes, waiting for Close.
-    Private Shared Function RunCompute(ByVal model As ModelData, ByRef yoImDone As Boolean) As EFMCompute
-        Dim l_Compute As New EFMCompute With {.WriteInputToDSS = False, .MaxQZJobSize = 1, .EnablePerformanceLogging = True, .WriteRatingCurvesToDSS = False, .WriteRatingsToArraysHDF = False}
-        Dim l_Closed As New ManualResetEventSlim(False)
+    ' Runs the compute of the project; yoImDone tells whether it said YoImDone.
+    Private Shared Function ComputeProject(ByVal model As ModelData, ByRef yoImDone As Boolean) As EFMCompute
+        Dim l_Compute As New EFMCompute With {.WriteInputToDSS = False, .MaxQZJobSize = 1, .EnablePerformanceLogging = True, .WriteRatingCurvesToDSS = False, .WriteRatingsToArraysHDF = False,
+            .BackgroundImageFileName = "", .OutputDSSFile = "", .ProjectName = "Test", .ModelData = model}
         Dim l_Done As Boolean = False
         AddHandler l_Compute.YoImDone, Sub() l_Done = True
-        AddHandler l_Compute.Close, Sub() l_Closed.Set()
-        l_Compute.BackgroundImageFileName = ""
-        l_Compute.OutputDSSFile = ""
-        l_Compute.ProjectName = "Test"
-        l_Compute.ModelData = model
-        l_Compute.Init_Now()
-        Assert.True(l_Closed.Wait(TimeSpan.FromMinutes(2)))
+        RunCompute(l_Compute)
         yoImDone = l_Done
         Return l_Compute
     End Function
@@ -122,7 +115,7 @@ Public Class ComputeTests
     <Fact>
     Public Sub ComputeWritesTheStatisticsOfEachRelationship()
         Dim l_Done As Boolean
-        Dim l_Compute As EFMCompute = RunCompute(BuildProject(WriteInput()), l_Done)
+        Dim l_Compute As EFMCompute = ComputeProject(BuildProject(WriteInput()), l_Done)
         Assert.Equal("", l_Compute.ErrorMessage)
         Assert.True(l_Done AndAlso l_Compute.AllOK)
         Assert.True(File.Exists(l_Compute.LastSummaryDataXMLFilename))
@@ -181,10 +174,33 @@ Public Class ComputeTests
     Public Sub MissingInputFileEndsTheRunWithItsName()
         Dim l_Model As ModelData = BuildProject(Path.Combine(mFolder, "nowhere.dss"))
         Dim l_Done As Boolean
-        Dim l_Compute As EFMCompute = RunCompute(l_Model, l_Done)
+        Dim l_Compute As EFMCompute = ComputeProject(l_Model, l_Done)
         Assert.False(l_Done)
         Assert.False(l_Compute.AllOK)
         Assert.Contains(Path.Combine(mFolder, "nowhere.dss"), l_Compute.ErrorMessage)
         Assert.False(File.Exists(Path.Combine(mFolder, "out", "efmoutput.xml")))
+    End Sub
+
+    ' A day holding the project's own missing code is missing before the flow is turned into SI units.
+    <Fact>
+    Public Sub AMissingCodeIsFoundBeforeUnitsAreConverted()
+        Dim l_File As String = Path.Combine(mFolder, "coded.dss")
+        Dim l_Flow() As Single = Enumerable.Repeat(20.0F, 365).ToArray
+        l_Flow(152) = -999
+        Dim l_Status As Integer
+        Using l_Dss As New HecDssFile
+            l_Dss.ZOPEN(l_File)
+            l_Dss.ZSRTS("/BASIN/SITE/FLOW//1DAY/BASE/", #10/1/2000#, l_Flow, "CFS", "PER-AVG", 0, l_Status)
+        End Using
+        Dim l_Model As New ModelData With {.WorkingFolder = Path.Combine(mFolder, "out"), .UseSI = True, .CheckMissing = False}
+        l_Model.MissingDataIdentifiers.Add(-999.0, -999.0)
+        l_Model.set_TimeSeriesRecordFile(l_Model.AddTimeSeriesRecord("Base"), l_File)
+        l_Model.QZData(1).SetDSSInfo("BASIN", "", "SITE", "", "FLOW", "", "BASE", "", "", "", #10/1/2000#, #9/30/2001#, "0")
+        Relationship(l_Model, "FQ").TimeSeriesSpec.Wanted(0) = True
+
+        Dim l_Done As Boolean
+        Dim l_Compute As EFMCompute = ComputeProject(l_Model, l_Done)
+        Assert.False(l_Done)
+        Assert.Contains("03/02/2001", l_Compute.ErrorMessage)
     End Sub
 End Class
