@@ -130,19 +130,9 @@ Partial Public Class frmMain
     ''' is offered for saving; Cancel keeps the window open.
     ''' </summary>
     Private Sub frmMain_Closed(ByVal eventSender As System.Object, ByVal eventArgs As CancelEventArgs)
-        If Not IsNothing(mobjEFM.LoadedModelData) Then
-            SaveCurrent()
-            TSGridSave()
-            If Len(mobjEFM.SourcePathname) > 0 AndAlso ProjectChanged() Then
-                '<ID = 01460/>Save the changes to
-                Select Case MessageBox.Show(String.Format("{0} {1}?", EFM_RM.GetString("01460"), Path.GetFileName(mobjEFM.SourcePathname)), Me.Text, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
-                    Case System.Windows.Forms.DialogResult.Cancel
-                        eventArgs.Cancel = True
-                        Exit Sub
-                    Case System.Windows.Forms.DialogResult.Yes
-                        mobjEFM.SaveProject()
-                End Select
-            End If
+        If Not QuerySaveChanges() Then
+            eventArgs.Cancel = True
+            Exit Sub
         End If
 
         tmrFlashCancel.Enabled = False
@@ -212,20 +202,8 @@ Partial Public Class frmMain
             txtInfo(3).Text = .Location
             txtEFMPathname.Text = strSourcePathname
             txtWorkingFolder.Text = .WorkingFolder
-            ' Units: 0 SI, 1 English. Arrays: 0 DSS, 1 XML, 2 both, as QZData.enuArraysFormat.
-            mnuUnits(0).Checked = .UseSI
-            mnuUnits(1).Checked = Not .UseSI
-            For i As Integer = 0 To mnuPPff.Length - 1
-                mnuPPff(i).Checked = (i = .PlottingPositionMethodFF)
-            Next
-            For i As Integer = 0 To mnuPPfd.Length - 1
-                mnuPPfd(i).Checked = (i = .PlottingPositionMethodFD)
-            Next
-            For i As Integer = 0 To mnuArrays.Length - 1
-                mnuArrays(i).Checked = (i = CInt(.ArraysFormat))
-            Next
-            mnuHandleMissingData.Checked = .CheckMissing
         End With
+        CheckModelSettings(objModelData)
         mblnDontSync = False
 
         TSGridUpdate(False)
@@ -343,11 +321,7 @@ Partial Public Class frmMain
                     Dim strEnd As String = fgTSGrid.Cell(i, cGridColEnd).Text
                     If (strStart <> DSSDateText(.GetAttribute("starting")) OrElse strEnd <> DSSDateText(.GetAttribute("ending"))) _
                         AndAlso (strStart.Length = 0 OrElse IsDate(strStart)) AndAlso (strEnd.Length = 0 OrElse IsDate(strEnd)) Then
-                        objQZData.SetDSSInfo(.GetAttribute("ApartFlow"), .GetAttribute("ApartStage"), .GetAttribute("BpartFlow"), .GetAttribute("BpartStage"),
-                                             .GetAttribute("CpartFlow"), .GetAttribute("CpartStage"), .GetAttribute("FpartFlow"), .GetAttribute("FpartStage"),
-                                             .GetAttribute("DpartStage"), .GetAttribute("EpartStage"),
-                                             If(strStart.Length = 0, Date.MinValue, CDate(strStart)), If(strEnd.Length = 0, Date.MinValue, CDate(strEnd)),
-                                             .GetAttribute("RatingCurve"))
+                        SetDSSPeriod(objQZData, If(strStart.Length = 0, Date.MinValue, CDate(strStart)), If(strEnd.Length = 0, Date.MinValue, CDate(strEnd)))
                     End If
                 End With
             Next
@@ -615,21 +589,23 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Lists the relationships in the selector and the prior-relationship box, and makes the first
-    ''' one current.
+    ''' Lists the relationships in the selector and the prior-relationship box, and makes
+    ''' objCriterion current (the first one when it is Nothing or gone).
     ''' </summary>
-    Private Sub FillRelationshipSelectors()
+    Private Sub FillRelationshipSelectors(Optional ByVal objCriterion As Criterion = Nothing)
         Dim objModel As ModelData = mobjEFM.LoadedModelData
+        Dim intIndex As Integer = 1
         mblnDontSync = True
         cmbCriterionSelector.Items.Clear()
         cmbPriorCrit.Items.Clear()
         For i As Integer = 1 To objModel.CriterionCount
             cmbCriterionSelector.Items.Add(objModel.CriterionByIndex(i).CriterionName)
             cmbPriorCrit.Items.Add(objModel.CriterionByIndex(i).CriterionName)
+            If objModel.CriterionByIndex(i) Is objCriterion Then intIndex = i
         Next
         If objModel.CriterionCount > 0 Then
-            mobjEFM.CurrentCriterion = objModel.CriterionByIndex(1)
-            cmbCriterionSelector.SelectedIndex = 0
+            mobjEFM.CurrentCriterion = objModel.CriterionByIndex(intIndex)
+            cmbCriterionSelector.SelectedIndex = intIndex - 1
         Else
             mobjEFM.CurrentCriterion = Nothing
         End If
@@ -673,6 +649,15 @@ Partial Public Class frmMain
         Dim strValue As String = eltInfo.GetAttribute("RatingCurve").ToLower
         Return strValue = "true" OrElse strValue = "1"
     End Function
+
+    ''' <summary>The period of a regime's DSS records (Date.MinValue leaves it blank); the pathname parts stay.</summary>
+    Private Shared Sub SetDSSPeriod(ByVal objQZData As QZData, ByVal datStart As Date, ByVal datEnd As Date)
+        With objQZData.DSSInfo
+            objQZData.SetDSSInfo(.GetAttribute("ApartFlow"), .GetAttribute("ApartStage"), .GetAttribute("BpartFlow"), .GetAttribute("BpartStage"),
+                                 .GetAttribute("CpartFlow"), .GetAttribute("CpartStage"), .GetAttribute("FpartFlow"), .GetAttribute("FpartStage"),
+                                 .GetAttribute("DpartStage"), .GetAttribute("EpartStage"), datStart, datEnd, .GetAttribute("RatingCurve"))
+        End With
+    End Sub
 
     ''' <summary>
     ''' A DSSinfo date (MM/dd/yyyy, with or without a time) as the grid shows it: the date in the

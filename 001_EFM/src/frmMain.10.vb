@@ -20,7 +20,7 @@ Partial Public Class frmMain
 #Region "File menu"
     Private Sub mnuFileNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileNew.Click
         If Not QuerySaveChanges() Then Exit Sub
-        Dim strFile As String = AskProjectFile(mnuFileNew.Text, "")
+        Dim strFile As String = AskProjectFile(MenuCaption(mnuFileNew), "")
         If Len(strFile) = 0 Then Exit Sub
 
         ' The project is written at once, so it is a project file from the start; its results go
@@ -35,7 +35,7 @@ Partial Public Class frmMain
     Private Sub mnuFileOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileOpen.Click
         If Not QuerySaveChanges() Then Exit Sub
         With CommonDialog1Open
-            .Title = mnuFileOpen.Text.Replace("&", "").TrimEnd("."c)
+            .Title = MenuCaption(mnuFileOpen)
             .Filter = cProjectFilter
             .FileName = ""
             .InitialDirectory = If(Len(mInitDir) > 0 AndAlso Directory.Exists(mInitDir), mInitDir, WorkingFolder)
@@ -67,7 +67,7 @@ Partial Public Class frmMain
 
     Private Sub mnuFileSaveAs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileSaveAs.Click
         If IsNothing(mobjEFM.LoadedModelData) Then Exit Sub
-        Dim strFile As String = AskProjectFile(mnuFileSaveAs.Text, mobjEFM.SourcePathname)
+        Dim strFile As String = AskProjectFile(MenuCaption(mnuFileSaveAs), mobjEFM.SourcePathname)
         If Len(strFile) = 0 Then Exit Sub
 
         SaveCurrent()
@@ -114,7 +114,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function AskProjectFile(ByVal strTitle As String, ByVal strCurrentFile As String) As String
         With CommonDialog1Save
-            .Title = strTitle.Replace("&", "").TrimEnd("."c)
+            .Title = strTitle
             .Filter = cProjectFilter
             .DefaultExt = "efm"
             .AddExtension = True
@@ -129,8 +129,9 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' Before another project replaces the one shown: the pages go into the model, and a model
-    ''' that differs from its file is offered for saving. False when the user cancels.
+    ''' Before another project replaces the one shown or the window closes: the pages go into the
+    ''' model, and a model that differs from its file is offered for saving. False when the user
+    ''' cancels.
     ''' </summary>
     Private Function QuerySaveChanges() As Boolean
         If IsNothing(mobjEFM.LoadedModelData) Then Return True
@@ -411,15 +412,11 @@ Partial Public Class frmMain
         If IsNothing(mobjEFM.LoadedModelData) Then Exit Sub
         Dim mnuParent As ToolStripMenuItem = CType(CType(sender, ToolStripItem).OwnerItem, ToolStripMenuItem)
         Dim menu As SubMenu = mobjEFM.LoadedModelData.MenuCustom.Menus(mnuParent.Name)
-        Dim strName As String
-        Using frm As New frmDelete
-            frm.cboName.Items.AddRange(menu.Items.Values.Where(Function(x) x.Type <> EFMEngine.MenuItem.EFMMenuType.Default).Select(Function(x) x.Text).ToArray)
-            frm.ShowDialog(Me)
-            strName = frm.DeleteName
-        End Using
-        Dim item As EFMEngine.MenuItem = menu.Items.Values.FirstOrDefault(Function(x) x.Type <> EFMEngine.MenuItem.EFMMenuType.Default AndAlso x.Text = strName)
-        If Len(strName) = 0 OrElse IsNothing(item) Then Exit Sub
+        Dim aItems() As EFMEngine.MenuItem = menu.Items.Values.Where(Function(x) x.Type <> EFMEngine.MenuItem.EFMMenuType.Default).ToArray
+        Dim intIndex As Integer = ChooseToDelete(MenuCaption(CType(sender, ToolStripItem)), aItems.Select(Function(x) x.Text).ToArray, 0)
+        If intIndex = 0 Then Exit Sub
 
+        Dim item As EFMEngine.MenuItem = aItems(intIndex - 1)
         menu.Items.Remove(item.Name)
         mnuParent.DropDownItems(item.Name).Dispose()
         If item.IsChecked Then menu.Items.Values.First.IsChecked = True

@@ -139,7 +139,8 @@ Partial Public Class frmMain
         Dim objModel As ModelData = mobjEFM.LoadedModelData
         If IsNothing(objModel) Then Exit Sub
         TSGridSave()
-        Dim strName As String = AskNewFlowRegimeName(MenuCaption(mnuEditFlowRegimeAdd), "")
+        '<ID = 01480/>A flow regime with this name already exists.  Enter another name
+        Dim strName As String = AskNewName(MenuCaption(mnuEditFlowRegimeAdd), "", FlowRegimeNames(), EFM_RM.GetString("01480"))
         If strName.Length = 0 Then Exit Sub
         Dim intRow As Integer = objModel.AddTimeSeriesRecord(strName)
         TSGridUpdate(False)
@@ -151,7 +152,7 @@ Partial Public Class frmMain
         Dim intRow As Integer = CurrentFlowRegimeRow()
         If IsNothing(objModel) OrElse intRow = 0 Then Exit Sub
         TSGridSave()
-        Dim strName As String = AskNewFlowRegimeName(MenuCaption(mnuEditFlowRegimeDuplicate), objModel.TimeSeriesIdentifier(intRow))
+        Dim strName As String = AskNewName(MenuCaption(mnuEditFlowRegimeDuplicate), objModel.TimeSeriesIdentifier(intRow), FlowRegimeNames(), EFM_RM.GetString("01480"))
         If strName.Length = 0 Then Exit Sub
         intRow = objModel.DuplicateTimeSeriesRecord(intRow, strName)
         TSGridUpdate(False)
@@ -162,27 +163,17 @@ Partial Public Class frmMain
         Dim objModel As ModelData = mobjEFM.LoadedModelData
         If IsNothing(objModel) OrElse objModel.TimeSeriesRecordFileCount = 0 Then Exit Sub
         TSGridSave()
-        Dim strOldName As String, strNewName As String
-        Dim intSelected As Integer = Math.Max(CurrentFlowRegimeRow(), 1) - 1
+        Dim strNewName As String = ""
+        Dim intIndex As Integer = Math.Max(CurrentFlowRegimeRow(), 1)
         Do
-            Using frm As New frmRename
-                frm.Text = MenuCaption(mnuEditFlowRegimeRename)
-                For i As Integer = 1 To objModel.TimeSeriesRecordFileCount
-                    frm.cboExisting.Items.Add(objModel.TimeSeriesIdentifier(i))
-                Next
-                frm.cboExisting.SelectedIndex = intSelected
-                frm.ShowDialog(Me)
-                strOldName = frm.OldName
-                strNewName = frm.NewName
-            End Using
-            If strNewName.Length = 0 Then Exit Sub
-            intSelected = FindFRId(objModel, strOldName) - 1
+            intIndex = ChooseToRename(MenuCaption(mnuEditFlowRegimeRename), FlowRegimeNames(), intIndex, strNewName)
+            If intIndex = 0 Then Exit Sub
             ' Only another regime's name is taken; a regime may change the case of its own.
             Dim intOther As Integer = FindFRId(objModel, strNewName)
-            If intOther = 0 OrElse intOther = intSelected + 1 Then Exit Do
+            If intOther = 0 OrElse intOther = intIndex Then Exit Do
             MessageBox.Show(EFM_RM.GetString("01480") & ".", MenuCaption(mnuEditFlowRegimeRename), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Loop
-        objModel.RenameTimeSeriesRecord(intSelected + 1, strNewName)
+        objModel.RenameTimeSeriesRecord(intIndex, strNewName)
         TSGridUpdate(False)
     End Sub
 
@@ -190,41 +181,20 @@ Partial Public Class frmMain
         Dim objModel As ModelData = mobjEFM.LoadedModelData
         If IsNothing(objModel) OrElse objModel.TimeSeriesRecordFileCount = 0 Then Exit Sub
         TSGridSave()
-        Dim strName As String
-        Using frm As New frmDelete
-            frm.Text = MenuCaption(mnuEditFlowRegimeDelete)
-            For i As Integer = 1 To objModel.TimeSeriesRecordFileCount
-                frm.cboName.Items.Add(objModel.TimeSeriesIdentifier(i))
-            Next
-            frm.cboName.SelectedIndex = Math.Max(CurrentFlowRegimeRow(), 1) - 1
-            frm.ShowDialog(Me)
-            strName = frm.DeleteName
-        End Using
-        If strName.Length = 0 Then Exit Sub
-        objModel.RemoveTimeSeriesRecord(FindFRId(objModel, strName))
+        Dim intIndex As Integer = ChooseToDelete(MenuCaption(mnuEditFlowRegimeDelete), FlowRegimeNames(), Math.Max(CurrentFlowRegimeRow(), 1))
+        If intIndex = 0 Then Exit Sub
+        objModel.RemoveTimeSeriesRecord(intIndex)
         TSGridUpdate(False)
         UpdateDSSCommands(CurrentFlowRegimeRow())
     End Sub
 
-    ''' <summary>
-    ''' The regimes are put in order in the list dialog of the HDF input files, without its Add and
-    ''' Remove; OK moves them into that order.
-    ''' </summary>
+    ''' <summary>OK in the order dialog moves the regimes into the order it shows.</summary>
     Private Sub mnuEditFlowRegimeReorder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditFlowRegimeReorder.Click
         Dim objModel As ModelData = mobjEFM.LoadedModelData
         If IsNothing(objModel) Then Exit Sub
         TSGridSave()
-        Dim lstNames As New List(Of String)
-        For i As Integer = 1 To objModel.TimeSeriesRecordFileCount
-            lstNames.Add(objModel.TimeSeriesIdentifier(i))
-        Next
-        Using frm As New frmHDF5FileManager(lstNames, mInitDir)
-            frm.Text = MenuCaption(mnuEditFlowRegimeReorder)
-            frm.lblFiles.Text = EFM_RM.GetString("00913")
-            frm.cmdAdd.Visible = False
-            frm.cmdRemove.Visible = False
-            If frm.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
-        End Using
+        Dim lstNames As List(Of String) = ChooseOrder(MenuCaption(mnuEditFlowRegimeReorder), EFM_RM.GetString("00913"), FlowRegimeNames())
+        If IsNothing(lstNames) Then Exit Sub
         ' Each name is moved to its place; the ones before it are already in theirs.
         For i As Integer = 1 To lstNames.Count
             objModel.MoveTimeSeriesRecord(FindFRId(objModel, lstNames(i - 1)), i)
@@ -252,7 +222,8 @@ Partial Public Class frmMain
         TSGridSave()
         Dim blnSelect As Boolean = (sender Is mnuEditFlowRegimeSelectGroup)
         Dim colIDs As New HashSet(Of Integer)
-        For Each objGroup As Group In ChooseFlowRegimeGroups(MenuCaption(CType(sender, ToolStripMenuItem)))
+        '<ID = 01483/>The project has no flow regime groups
+        For Each objGroup As Group In ChooseGroups(MenuCaption(CType(sender, ToolStripMenuItem)), objModel.FlowRegimeGroups, EFM_RM.GetString("01483"))
             For Each entry As DictionaryEntry In objGroup.GroupMembers(BaseEnums.GroupKind.FlowRegimes)
                 colIDs.Add(CType(entry.Value, GroupMember).MemberID)
             Next
@@ -414,6 +385,7 @@ Partial Public Class frmMain
             Select Case SSTab1PreviousTab
                 Case 0 : TSGridSave()
                 Case 1 : SaveCurrent()
+                Case 3 : SaveCurrentCombo()
             End Select
             Select Case SSTab1.SelectedIndex
                 Case 0 : TSGridUpdate(False)
@@ -457,17 +429,23 @@ Partial Public Class frmMain
         Next
         mnuEditComboReorder.Enabled = intCombos > 1
 
-        If Not blnLoaded Then Exit Sub
-        mnuUnits(0).Checked = objModel.UseSI
-        mnuUnits(1).Checked = Not objModel.UseSI
+        If blnLoaded Then CheckModelSettings(objModel)
+    End Sub
+#End Region
+
+#Region "Model settings"
+    ''' <summary>
+    ''' The model settings of the Edit menu are checked as the model has them. Units: 0 SI, 1
+    ''' English. Arrays: 0 DSS, 1 XML, 2 both, as QZData.enuArraysFormat.
+    ''' </summary>
+    Private Sub CheckModelSettings(ByVal objModel As ModelData)
+        CheckOne(mnuUnits, If(objModel.UseSI, 0, 1))
         CheckOne(mnuPPff, objModel.PlottingPositionMethodFF)
         CheckOne(mnuPPfd, objModel.PlottingPositionMethodFD)
         CheckOne(mnuArrays, CInt(objModel.ArraysFormat))
         mnuHandleMissingData.Checked = objModel.CheckMissing
     End Sub
-#End Region
 
-#Region "Model settings"
     ''' <summary>Entry 0 SI units, entry 1 English units.</summary>
     Private Sub mnuUnits_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles _mnuUnits_0.Click, _mnuUnits_1.Click
         If IsNothing(mobjEFM.LoadedModelData) Then Exit Sub
@@ -572,24 +550,6 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Asks for the name of a new regime until it is one no regime has; "" when cancelled. The
-    ''' dialog takes no empty name.
-    ''' </summary>
-    Private Function AskNewFlowRegimeName(ByVal strTitle As String, ByVal strName As String) As String
-        Do
-            Using frm As New FrmAddNew
-                frm.Text = strTitle
-                frm.txtName.Text = strName
-                If frm.ShowDialog(Me) <> DialogResult.OK Then Return ""
-                strName = frm.NewName
-            End Using
-            If strName.Length = 0 Then Return ""
-            If FindFRId(mobjEFM.LoadedModelData, strName) = 0 Then Return strName
-            MessageBox.Show(EFM_RM.GetString("01480") & ".", strTitle, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
-        Loop
-    End Function
-
-    ''' <summary>
     ''' The grid shows the regimes' active marks, at least one being kept (NumFilesVisible), and
     ''' the model takes the grid's marks.
     ''' </summary>
@@ -623,24 +583,26 @@ Partial Public Class frmMain
         Return lstChosen
     End Function
 
+    Private Function FlowRegimeNames() As String()
+        Dim objModel As ModelData = mobjEFM.LoadedModelData
+        Return Enumerable.Range(1, objModel.TimeSeriesRecordFileCount).Select(Function(i) objModel.TimeSeriesIdentifier(i)).ToArray()
+    End Function
+
     ''' <summary>The positions of the regimes the user chooses, in order.</summary>
     Private Function ChooseFlowRegimes(ByVal strTitle As String) As List(Of Integer)
         Dim objModel As ModelData = mobjEFM.LoadedModelData
-        Dim lstNames As New List(Of String)
-        For i As Integer = 1 To objModel.TimeSeriesRecordFileCount
-            lstNames.Add(objModel.TimeSeriesIdentifier(i))
-        Next
         '<ID = 01485/>Flow regimes chosen
-        Return ChooseNames(strTitle, EFM_RM.GetString("00913"), EFM_RM.GetString("01485"), lstNames) _
+        Return ChooseNames(strTitle, EFM_RM.GetString("00913"), EFM_RM.GetString("01485"), FlowRegimeNames()) _
             .Select(Function(strName) FindFRId(objModel, strName)).OrderBy(Function(i) i).ToList()
     End Function
 
-    ''' <summary>The flow-regime groups the user chooses; with none in the project, it says so.</summary>
-    Private Function ChooseFlowRegimeGroups(ByVal strTitle As String) As List(Of Group)
-        Dim colGroups As System.Collections.Specialized.OrderedDictionary = mobjEFM.LoadedModelData.FlowRegimeGroups
+    ''' <summary>
+    ''' The groups (flow-regime or relationship groups of the project) the user chooses; with none,
+    ''' strNoGroups is told.
+    ''' </summary>
+    Private Function ChooseGroups(ByVal strTitle As String, ByVal colGroups As System.Collections.Specialized.OrderedDictionary, ByVal strNoGroups As String) As List(Of Group)
         If colGroups.Count = 0 Then
-            '<ID = 01483/>The project has no flow regime groups
-            MessageBox.Show(EFM_RM.GetString("01483") & ".", strTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show(strNoGroups & ".", strTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
             Return New List(Of Group)
         End If
         '<ID = 01484/>Groups chosen
@@ -724,9 +686,7 @@ Partial Public Class frmMain
                 If datLastStage < datLast Then datLast = datLastStage
             End If
             If datFirst > datLast Then Exit Sub
-            objQZData.SetDSSInfo(.GetAttribute("ApartFlow"), .GetAttribute("ApartStage"), .GetAttribute("BpartFlow"), .GetAttribute("BpartStage"),
-                                 .GetAttribute("CpartFlow"), .GetAttribute("CpartStage"), .GetAttribute("FpartFlow"), .GetAttribute("FpartStage"),
-                                 .GetAttribute("DpartStage"), .GetAttribute("EpartStage"), datFirst, datLast, .GetAttribute("RatingCurve"))
+            SetDSSPeriod(objQZData, datFirst, datLast)
         End With
     End Sub
 

@@ -130,22 +130,6 @@ Partial Public Class frmMain
             ToolTipMain.SetToolTip(ck, If(IsNothing(elt), "", elt.GetAttribute("description")))
         Next
     End Sub
-
-    Private Sub frmMain_Load_Relationships(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        EnableRelationshipControls()
-    End Sub
-
-    ''' <summary>Leaving a page puts its edits into the model.</summary>
-    Private Sub SSTab1_Deselecting(ByVal sender As Object, ByVal e As TabControlCancelEventArgs) Handles SSTab1.Deselecting
-        If IsNothing(mobjEFM) Then Exit Sub
-        If e.TabPage Is _SSTab1_TabPage1 Then SaveCurrent()
-        If e.TabPage Is _SSTab1_TabPage3 Then SaveCurrentCombo()
-    End Sub
-
-    ''' <summary>The combo page lists the relationships as they are now.</summary>
-    Private Sub SSTab1_Selected(ByVal sender As Object, ByVal e As TabControlEventArgs) Handles SSTab1.Selected
-        If Not IsNothing(mobjEFM) AndAlso e.TabPage Is _SSTab1_TabPage3 Then SyncComboRelationships()
-    End Sub
 #End Region
 
 #Region "Relationship page: the relationship shown"
@@ -179,17 +163,7 @@ Partial Public Class frmMain
     ''' first relationship when it is Nothing or gone).
     ''' </summary>
     Private Sub ShowRelationship(ByVal objCriterion As Criterion)
-        Dim objModel As ModelData = mobjEFM.LoadedModelData
-        FillRelationshipSelectors()
-        For i As Integer = 1 To objModel.CriterionCount
-            If objModel.CriterionByIndex(i) Is objCriterion AndAlso i > 1 Then
-                mblnDontSync = True
-                cmbCriterionSelector.SelectedIndex = i - 1
-                mblnDontSync = False
-                mobjEFM.CurrentCriterion = objCriterion
-                SyncControls()
-            End If
-        Next
+        FillRelationshipSelectors(objCriterion)
         SyncExceedance()
     End Sub
 
@@ -603,17 +577,9 @@ Partial Public Class frmMain
     Private Sub mnuEditRelationshipSelectGroup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuEditRelationshipSelectGroup.Click, mnuEditRelationshipDeselectGroup.Click
         Dim objModel As ModelData = mobjEFM.LoadedModelData
         If IsNothing(objModel) Then Exit Sub
-        Dim strTitle As String = MenuCaption(CType(sender, ToolStripItem))
-        Dim colGroups As System.Collections.Specialized.OrderedDictionary = objModel.RelationshipGroups
-        If colGroups.Count = 0 Then
-            '<ID = 01503/>The project has no relationship groups
-            MessageBox.Show(EFM_RM.GetString("01503") & ".", strTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
-            Exit Sub
-        End If
         SaveCurrent()
-        '<ID = 01484/>Groups chosen
-        For Each strGroup As String In ChooseNames(strTitle, EFM_RM.GetString("00904"), EFM_RM.GetString("01484"), colGroups.Values.Cast(Of Group).Select(Function(g) g.Name))
-            Dim objGroup As Group = CType(colGroups(FindTag(strGroup, colGroups) - 1), Group)
+        '<ID = 01503/>The project has no relationship groups
+        For Each objGroup As Group In ChooseGroups(MenuCaption(CType(sender, ToolStripItem)), objModel.RelationshipGroups, EFM_RM.GetString("01503"))
             For Each entry As DictionaryEntry In objGroup.GroupMembers(BaseEnums.GroupKind.Relationships)
                 Dim objCriterion As Criterion = objModel.Criterion(objModel.GetCriterionName(CType(entry.Value, GroupMember).MemberID))
                 If Not IsNothing(objCriterion) Then objCriterion.Active = (sender Is mnuEditRelationshipSelectGroup)
