@@ -741,12 +741,6 @@ Partial Public Class frmHDF5ImportRegime
         ButtonsEnabled()
     End Sub
 
-    Private Sub txtFlowRegimeInputFileName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFlowRegimeInputFileName.TextChanged
-        If mButtonsEventsDisable Then Exit Sub
-        UpdateLableCount()
-        ButtonsEnabled()
-    End Sub
-
     Private Sub txtBoxInteger_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTimeFrom.KeyPress, txtTimeTo.KeyPress,
         txtDateTimeEndOnColRow.KeyPress, txtDateTimeStartOnColRow.KeyPress, txtNumberTimeStepToSkip.KeyPress, txtTSVStartOn.KeyPress, txtFlowRegimeNamingInteger.KeyPress
         integerKeyPressPositive(sender, e)
