@@ -29,13 +29,9 @@ Public Module HDF5Writer
     ''' </summary>
     Public Function AttributeText(ByVal reader As H5Reader, ByVal objectPath As String, ByVal name As String, ByVal type As Type) As String
         If type Is GetType(String) Then
-            Dim text As String = ""
-            reader.ReadAttributeScalar(objectPath, name, text)
-            Return text
+            Return ScalarText(Of String)(reader, objectPath, name)
         ElseIf type Is GetType(String()) Then
-            Dim texts() As String = Nothing
-            reader.ReadAttribute(objectPath, name, texts)
-            Return String.Join(", ", texts)
+            Return ArrayText(Of String)(reader, objectPath, name)
         ElseIf type Is GetType(Single) Then
             Return ScalarText(Of Single)(reader, objectPath, name)
         ElseIf type Is GetType(Double) Then

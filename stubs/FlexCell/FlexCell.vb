@@ -145,7 +145,7 @@ Public Class Cell
     ''' <summary>A locked cell can't be edited by the user; a cell with no setting follows its column.</summary>
     Public Property Locked As Boolean
         Get
-            Return If(Data.Locked, mGrid.Column(Col).Locked)
+            Return mGrid.IsLocked(Row, Col)
         End Get
         Set(ByVal value As Boolean)
             Data.Locked = value

@@ -315,7 +315,7 @@ Public Class Grid
         Return If(value.A = 0 AndAlso Not value.IsEmpty AndAlso Not value.IsKnownColor, Color.FromArgb(255, value), value)
     End Function
 
-    Private Function IsLocked(ByVal row As Integer, ByVal col As Integer) As Boolean
+    Friend Function IsLocked(ByVal row As Integer, ByVal col As Integer) As Boolean
         Return If(CellDataAt(row, col).Locked, mCols(col).Locked)
     End Function
 

@@ -25,11 +25,11 @@ Module Program
             result.Add("No plot file was given.")
             Return result
         End If
+        Dim folder = Path.GetDirectoryName(Path.GetFullPath(plotFile))
         If Not File.Exists(plotFile) Then
             ' A new plot: the files it can plot are those beside it, such as the arrays.
-            Dim plotFolder = Path.GetDirectoryName(Path.GetFullPath(plotFile))
             result.Add("New plot file " & plotFile & "; the files beside it:")
-            If Directory.Exists(plotFolder) Then result.AddRange(Directory.GetFiles(plotFolder).Select(Function(f) Path.GetFileName(f)))
+            If Directory.Exists(folder) Then result.AddRange(Directory.GetFiles(folder).Select(Function(f) Path.GetFileName(f)))
             Return result
         End If
 
@@ -37,7 +37,6 @@ Module Program
         result.Add(plotFile & " (" & lines.Length & " lines)")
         result.AddRange(lines)
 
-        Dim folder = Path.GetDirectoryName(Path.GetFullPath(plotFile))
         Dim named As New List(Of String)
         For Each line In lines
             For Each m As Match In Token.Matches(line)
