@@ -10,28 +10,23 @@ Imports EFMEngine
 Public Class BatchRecalculateTests
     Implements IDisposable
 
-    Private ReadOnly mFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "BatchRecalculateTests" & Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly mFolder As String = NewTempFolder("BatchRecalculateTests")
     Private ReadOnly mContext As SynchronizationContext = SynchronizationContext.Current
     Private ReadOnly mModel As New ModelData
     Private ReadOnly mEFM As EFMCom
 
     Public Sub New()
-        SetGUILanguage(New clsLanguage With {.Name = "English (GARNEMEX)", .LanguageCulture = "en-US", .IsAssociated = True, .IsDefault = True,
-                                             .LanguageFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EFMLanguage_GARNEMEX.txt")})
+        SetGUILanguage(DefaultLanguage())
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
         ' Site k flows 20k + k, in March (5 + day + 3 a year after 2001) * k + k.
         Dim strDss As String = Path.Combine(mFolder, "sites.dss")
         Dim intDays As Integer = (#9/30/2003# - #10/1/2000#).Days + 1
-        Using dss As New HecDssFile
-            Dim intStatus As Integer
-            dss.ZOPEN(strDss)
-            Dim sngBase() As Single = Enumerable.Range(0, intDays).Select(Function(i) #10/1/2000#.AddDays(i)).
-                Select(Function(d) CSng(If(d.Month = 3 AndAlso d.Day <= 5, 5 + d.Day + (d.Year - 2001) * 3, 20))).ToArray
-            For k As Integer = 1 To 3
-                Dim sngK As Single = k
-                dss.ZSRTS($"/BASIN/SITE{k}/FLOW//1DAY/OBS/", #10/1/2000#, sngBase.Select(Function(v) v * sngK + sngK).ToArray, "CFS", "PER-AVG", 0, intStatus)
-            Next
-        End Using
+        Dim sngBase() As Single = Enumerable.Range(0, intDays).Select(Function(i) #10/1/2000#.AddDays(i)).
+            Select(Function(d) CSng(If(d.Month = 3 AndAlso d.Day <= 5, 5 + d.Day + (d.Year - 2001) * 3, 20))).ToArray
+        For k As Integer = 1 To 3
+            Dim sngK As Single = k
+            WriteDss(strDss, $"/BASIN/SITE{k}/FLOW//1DAY/OBS/", #10/1/2000#, sngBase.Select(Function(v) v * sngK + sngK).ToArray)
+        Next
         mModel.AddTimeSeriesRecord("Natural")
         mModel.set_TimeSeriesRecordFile(1, strDss)
         mModel.QZData(1).SetDSSInfo("BASIN", "", "SITE1", "", "FLOW", "", "OBS", "", "", "", #10/1/2000#, #9/30/2003#, "0")
@@ -58,10 +53,6 @@ Public Class BatchRecalculateTests
         Directory.Delete(mFolder, True)
     End Sub
 
-    Private Shared Function Find(Of T As Control)(frm As Form, strName As String) As T
-        Return CType(frm.Controls.Find(strName, True)(0), T)
-    End Function
-
     ' The results of a single run of the project on site B, run as FrmCancellerNew runs it.
     Private Function SingleRun(ByVal strB As String) As String
         Dim strFile As String = Path.Combine(mFolder, "batch.efm")
@@ -70,15 +61,8 @@ Public Class BatchRecalculateTests
         objModel.ReadFrom(strFile)
         objModel.WorkingFolder = Path.Combine(mFolder, "single" & strB)
         objModel.QZData(1).DSSInfo.SetAttribute("BpartFlow", strB)
-        Dim blnClosed As Boolean
-        Using objCompute As New EFMCompute With {.WriteInputToDSS = False, .MaxQZJobSize = 1, .WriteRatingCurvesToDSS = False, .WriteRatingsToArraysHDF = False}
-            AddHandler objCompute.Close, Sub() blnClosed = True
-            objCompute.BackgroundImageFileName = "" : objCompute.OutputDSSFile = "" : objCompute.ProjectName = "batch" : objCompute.ModelData = objModel
-            objCompute.Init_Now()
-            Do Until blnClosed
-                Application.DoEvents()
-                Thread.Sleep(10)
-            Loop
+        Using objCompute As EFMCompute = RunCompute(New EFMCompute With {.WriteInputToDSS = False, .MaxQZJobSize = 1, .WriteRatingCurvesToDSS = False, .WriteRatingsToArraysHDF = False,
+                                                   .BackgroundImageFileName = "", .OutputDSSFile = "", .ProjectName = "batch", .ModelData = objModel})
             Assert.True(objCompute.AllOK, objCompute.ErrorMessage)
             Return objCompute.LastOutputXMLFilename
         End Using
@@ -120,19 +104,14 @@ Public Class BatchRecalculateTests
     <Fact>
     Public Sub AnEmptyOutputFolderIsRefused()
         Dim lstMessages As New List(Of String)
-        Dim setSeen As New HashSet(Of Form)
         Using frm As New frmBatchRecalculate(mFolder, mEFM)
             frm.Show()
-            Using tmr As New System.Windows.Forms.Timer With {.Interval = 50}
-                AddHandler tmr.Tick, Sub()
-                                         For Each dlg As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible AndAlso setSeen.Add(f)).ToList()
-                                             lstMessages.Add(CStr(dlg.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dlg)))
-                                             dlg.Controls.OfType(Of Button).First().PerformClick()
-                                         Next
-                                     End Sub
-                tmr.Start()
-                Find(Of Button)(frm, "cmdApply").PerformClick()
-            End Using
+            ClickWithDialogs(frm, Sub() Find(Of Button)(frm, "cmdApply").PerformClick(),
+                Sub(dlg)
+                    If dlg.GetType().Name <> "MessageBoxForm" Then Exit Sub
+                    lstMessages.Add(CStr(dlg.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dlg)))
+                    dlg.Controls.OfType(Of Button).First().PerformClick()
+                End Sub)
         End Using
         Assert.Equal({EFM_RM.GetString("01470")}, lstMessages)
     End Sub

@@ -11,7 +11,7 @@ Imports EFMEngine
 Public Class EFMComTests
     Implements IDisposable
 
-    Private ReadOnly mFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "EFMComTests" & Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly mFolder As String = NewTempFolder("EFMComTests")
     Private ReadOnly mContext As SynchronizationContext = SynchronizationContext.Current
     Private ReadOnly mUICulture As Globalization.CultureInfo = Thread.CurrentThread.CurrentUICulture
     Private ReadOnly mMessages As New List(Of String)
@@ -44,12 +44,7 @@ Public Class EFMComTests
     End Sub
 
     Private Sub WaitForCompute()
-        Dim datUntil As Date = Date.Now.AddMinutes(2)
-        Do Until mComplete OrElse Date.Now > datUntil
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop
-        Assert.True(mComplete, String.Join(Environment.NewLine, mMessages))
+        Assert.True(WaitFor(Function() mComplete), String.Join(Environment.NewLine, mMessages))
     End Sub
 
     ' Daily flows from 1 October 1999 to 30 September 2001.
@@ -57,12 +52,8 @@ Public Class EFMComTests
     Private Shared ReadOnly Flows() As Single = Enumerable.Range(0, (#9/30/2001# - #10/1/1999#).Days + 1).Select(Function(i) CSng(10 + i Mod 30)).ToArray
 
     Private Sub WriteSeries(ByVal strFile As String, ByVal strF As String, ByVal sngFactor As Single)
-        Dim intStatus As Integer
-        Using objDss As New HecDssFile
-            objDss.ZOPEN(strFile)
-            objDss.ZSRTS($"/R/LOC/FLOW//1DAY/{strF}/", First, Flows.Select(Function(v) v * sngFactor).ToArray, "CFS", "PER-AVG", 0, intStatus)
-            objDss.ZSRTS($"/R/LOC/STAGE//1DAY/{strF}/", First, Flows.Select(Function(v) v * sngFactor / 10).ToArray, "FT", "INST-VAL", 0, intStatus)
-        End Using
+        WriteDss(strFile, $"/R/LOC/FLOW//1DAY/{strF}/", First, Flows.Select(Function(v) v * sngFactor).ToArray)
+        WriteDss(strFile, $"/R/LOC/STAGE//1DAY/{strF}/", First, Flows.Select(Function(v) v * sngFactor / 10).ToArray, "FT", "INST-VAL")
     End Sub
 
     ' A project of one flow regime, Base, and the median flow of 1-5 March.

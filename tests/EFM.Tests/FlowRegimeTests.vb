@@ -11,7 +11,7 @@ Public Class FlowRegimeTests
     Private Const cColName As Integer = 3   ' the grid's flow regime column
     Private Const cColF As Integer = 7      ' and the F part of its flow
 
-    Private ReadOnly mFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "FlowRegimeTests" & Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly mFolder As String = NewTempFolder("FlowRegimeTests")
     Private ReadOnly mDss As String = Path.Combine(mFolder, "river.dss")
     Private ReadOnly mModel As New ModelData
     Private ReadOnly mMain As frmMain
@@ -19,18 +19,12 @@ Public Class FlowRegimeTests
     ' Flow of alternatives ALT1 to ALT3 through 2000, their stage from March on; a project of two
     ' regimes, Natural (active, the reference) and Regulated (inactive), on ALT1 and ALT2.
     Public Sub New()
-        SetGUILanguage(New clsLanguage With {.Name = "English (GARNEMEX)", .LanguageCulture = "en-US", .IsAssociated = True, .IsDefault = True,
-            .LanguageFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EFMLanguage_GARNEMEX.txt")})
+        SetGUILanguage(DefaultLanguage())
 
-        Using dss As New HecDssFile
-            Dim intStatus As Integer
-            dss.ZOPEN(mDss)
-            For Each strAlt As String In {"ALT1", "ALT2", "ALT3"}
-                dss.ZSRTS("/RIVER/GAGE1/FLOW//1DAY/" & strAlt & "/", #1/1/2000#, Enumerable.Repeat(100.0F, 366).ToArray(), "CFS", "PER-AVG", 0, intStatus)
-                dss.ZSRTS("/RIVER/GAGE1/STAGE//1DAY/" & strAlt & "/", #3/1/2000#, Enumerable.Repeat(2.0F, 306).ToArray(), "FEET", "PER-AVG", 0, intStatus)
-            Next
-            dss.ZCLOSE()
-        End Using
+        For Each strAlt As String In {"ALT1", "ALT2", "ALT3"}
+            WriteDss(mDss, "/RIVER/GAGE1/FLOW//1DAY/" & strAlt & "/", #1/1/2000#, Enumerable.Repeat(100.0F, 366).ToArray())
+            WriteDss(mDss, "/RIVER/GAGE1/STAGE//1DAY/" & strAlt & "/", #3/1/2000#, Enumerable.Repeat(2.0F, 306).ToArray(), "FEET")
+        Next
         For Each strName As String In {"Natural", "Regulated"}
             Dim intRow As Integer = mModel.AddTimeSeriesRecord(strName)
             mModel.set_TimeSeriesRecordFile(intRow, mDss)
@@ -51,27 +45,15 @@ Public Class FlowRegimeTests
     End Sub
 
     Private Function MenuItem(strName As String) As ToolStripItem
-        Return MenuItems(mMain.MainMenuStrip.Items).First(Function(item) item.Name = strName)
-    End Function
-
-    Private Shared Function MenuItems(items As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
-        Return items.Cast(Of ToolStripItem).SelectMany(Function(item) {item}.Concat(If(TypeOf item Is ToolStripMenuItem, MenuItems(CType(item, ToolStripMenuItem).DropDownItems), {})))
-    End Function
-
-    Private Shared Function Find(Of T As Control)(frm As Form, strName As String) As T
-        Return CType(frm.Controls.Find(strName, True)(0), T)
+        Return MenuEntry(mMain, strName)
     End Function
 
     ' Clicks a button once the step that found it has returned, so a window the click opens is
     ' handed to the next step.
     Private Shared Sub Press(frm As Form, strText As String)
-        Dim cmd As Button = AllControls(frm).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = strText)
+        Dim cmd As Button = ButtonCaptioned(frm, strText)
         frm.BeginInvoke(New Action(AddressOf cmd.PerformClick))
     End Sub
-
-    Private Shared Function AllControls(ctl As Control) As IEnumerable(Of Control)
-        Return ctl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
 
     Private Shared Function IsMessageBox(frm As Form) As Boolean
         Return frm.GetType().Name = "MessageBoxForm"
@@ -253,10 +235,10 @@ Public Class FlowRegimeTests
     Public Sub TheUnitsMenuSetsTheModelAndTheCaptions()
         MenuItem("_mnuUnits_1").PerformClick()
         Assert.False(mModel.UseSI)
-        Assert.Equal(EFM_RM.GetString("00208"), mMain.Controls.Find("lblCntNumPeaksUnits", True)(0).Text)
+        Assert.Equal(EFM_RM.GetString("00208"), Find(Of Label)(mMain, "lblCntNumPeaksUnits").Text)
         MenuItem("_mnuUnits_0").PerformClick()
         Assert.True(mModel.UseSI)
-        Assert.Equal(EFM_RM.GetString("00200"), mMain.Controls.Find("lblCntNumPeaksUnits", True)(0).Text)
+        Assert.Equal(EFM_RM.GetString("00200"), Find(Of Label)(mMain, "lblCntNumPeaksUnits").Text)
     End Sub
 
 End Class

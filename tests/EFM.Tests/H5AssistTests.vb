@@ -2,13 +2,9 @@
 Public Class H5AssistTests
     Implements IDisposable
 
-    Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "h5assist-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly _dir As String = NewTempFolder("h5assist-")
     Private ReadOnly _file As String = Path.Combine(_dir, "flows.h5")
     Private Const Flows As String = "/regime/flows"
-
-    Public Sub New()
-        Directory.CreateDirectory(_dir)
-    End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(_dir, True)

@@ -9,15 +9,14 @@ Imports EFMEngine
 Public Class HDF5ImportTests
     Implements IDisposable
 
-    Private ReadOnly mFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "HDF5ImportTests" & Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly mFolder As String = NewTempFolder("HDF5ImportTests")
     Private ReadOnly mFile As String = Path.Combine(mFolder, "run.hdf")
     Private ReadOnly mEnUS As CultureInfo = CultureInfo.CreateSpecificCulture("en-US")
     Private Const DatesPath As String = "/Results/Dates"
     Private Const FlowPath As String = "/Results/Flow"
 
     Public Sub New()
-        SetGUILanguage(New clsLanguage With {.Name = "English (GARNEMEX)", .LanguageCulture = "en-US", .IsAssociated = True, .IsDefault = True,
-                                             .LanguageFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EFMLanguage_GARNEMEX.txt")})
+        SetGUILanguage(DefaultLanguage())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -42,27 +41,9 @@ Public Class HDF5ImportTests
         Return dates
     End Function
 
-    Private Shared Function Find(Of T As Control)(frm As Form, strName As String) As T
-        Return CType(frm.Controls.Find(strName, True)(0), T)
-    End Function
-
-    ' Clicks the button; while its job runs, a timer hands each window that opens to fill.
-    Private Shared Sub ClickWithDialogs(owner As Form, button As Button, fill As Action(Of Form))
-        Dim setDone As New HashSet(Of Form)
-        Using tmr As New Timer With {.Interval = 50}
-            AddHandler tmr.Tick, Sub()
-                                     For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                         If frm IsNot owner AndAlso frm.Visible AndAlso setDone.Add(frm) Then fill(frm)
-                                     Next
-                                 End Sub
-            tmr.Start()
-            button.PerformClick()
-        End Using
-    End Sub
-
     ' The dataset picker: the dataset's node chosen, then Select.
     Private Shared Sub PickDataset(owner As Form, button As String, datasetPath As String)
-        ClickWithDialogs(owner, Find(Of Button)(owner, button),
+        ClickWithDialogs(owner, Sub() Find(Of Button)(owner, button).PerformClick(),
             Sub(dlg)
                 Dim tv As TreeView = Find(Of TreeView)(dlg, "HDFView")
                 tv.SelectedNode = tv.Nodes.Find(datasetPath, True)(0)
@@ -116,7 +97,7 @@ Public Class HDF5ImportTests
         Dim intMessages As Integer = 0
         Using frm As frmHDF5ImportRegime = ShowBatchAdd(model)
             ' The message box is answered OK.
-            ClickWithDialogs(frm, Find(Of Button)(frm, "cmdApply"),
+            ClickWithDialogs(frm, Sub() Find(Of Button)(frm, "cmdApply").PerformClick(),
                 Sub(dlg)
                     intMessages += 1
                     dlg.Controls.OfType(Of Button).First().PerformClick()
@@ -180,16 +161,7 @@ Public Class HDF5ImportTests
             .Options(Criterion.Processing.Arrays) = True
         End With
 
-        ' The run posts its events to this thread's windows, so the wait lets them through.
-        Dim compute As New EFMCompute With {.ModelData = model, .ProjectName = "Test"}
-        Dim blnClosed As Boolean = False
-        AddHandler compute.Close, Sub() blnClosed = True
-        compute.Init_Now()
-        Dim datUntil As Date = Date.Now.AddMinutes(2)
-        Do Until blnClosed OrElse Date.Now > datUntil
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
+        Dim compute As EFMCompute = RunCompute(New EFMCompute With {.ModelData = model, .ProjectName = "Test"})
 
         Assert.Equal("", compute.ErrorMessage)
         Dim doc As New XmlDocument

@@ -8,15 +8,13 @@ Imports EFMEngine
 Public Class LanguageTests
     Implements IDisposable
 
-    Private ReadOnly mFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "LanguageTests" & Guid.NewGuid().ToString("N"))).FullName
-    Private ReadOnly mDefault As New clsLanguage With {.Name = "English (GARNEMEX)", .LanguageCulture = "en-US", .IsAssociated = True, .IsDefault = True,
-        .LanguageFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EFMLanguage_GARNEMEX.txt")}
+    Private ReadOnly mFolder As String = NewTempFolder("LanguageTests")
     Private ReadOnly mLastActive As clsLanguage = RegistryAccess.GetLastActiveProgramLanguage()
     Private ReadOnly mAdded As New List(Of String)
     Private mMain As frmMain
 
     Public Sub New()
-        SetGUILanguage(mDefault)
+        SetGUILanguage(DefaultLanguage())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -27,14 +25,14 @@ Public Class LanguageTests
         RegistryAccess.DeleteCurrentLanguage()
         RegistryAccess.DeleteLastActiveLanguageFromRegistry()
         If mLastActive IsNot Nothing Then RegistryAccess.SetLastActiveLanguageRegistry(mLastActive)
-        SetGUILanguage(mDefault)
+        SetGUILanguage(DefaultLanguage())
         Directory.Delete(mFolder, True)
     End Sub
 
     ' A copy of the shipped language file with the given texts changed and the given ids left out.
     Private Function WriteLanguageFile(strName As String, dictChanged As Dictionary(Of String, String), ParamArray strDropped() As String) As String
         Dim lstLines As New List(Of String)
-        For Each strLine As String In File.ReadAllLines(mDefault.LanguageFile)
+        For Each strLine As String In File.ReadAllLines(DefaultLanguage().LanguageFile)
             Dim strId As String = strLine.Split("="c)(0)
             If strDropped.Contains(strId) Then Continue For
             lstLines.Add(If(dictChanged.ContainsKey(strId), strId & "=" & dictChanged(strId), strLine))
@@ -57,49 +55,25 @@ Public Class LanguageTests
         Return mMain
     End Function
 
-    ' Mono's Items.Find looks below an entry only when the entry itself has the name.
     Private Function MenuItem(strName As String) As ToolStripItem
-        Dim find As Func(Of ToolStripItemCollection, ToolStripItem) =
-            Function(items) items.Cast(Of ToolStripItem).Select(Function(i) If(i.Name = strName, i, If(TypeOf i Is ToolStripMenuItem, find(CType(i, ToolStripMenuItem).DropDownItems), Nothing))).FirstOrDefault(Function(i) i IsNot Nothing)
-        Return find(mMain.MainMenuStrip.Items)
+        Return MenuEntry(mMain, strName)
     End Function
 
-    Private Shared Function Find(Of T As Control)(frm As Form, strName As String) As T
-        Return CType(frm.Controls.Find(strName, True)(0), T)
-    End Function
-
-    ' Clicks the menu entry; while it runs, a timer hands each dialog that opens to fill, after the
-    ' tick, so that a dialog the filling opens in turn (a message box) is seen by the next tick.
-    Private Sub ClickWithDialogs(strMenu As String, fill As Action(Of Form))
-        Dim setDone As New HashSet(Of Form)
-        Using tmr As New Timer With {.Interval = 50}
-            AddHandler tmr.Tick, Sub()
-                                     For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                         If frm IsNot mMain AndAlso frm.Visible AndAlso setDone.Add(frm) Then frm.BeginInvoke(fill, frm)
-                                     Next
-                                 End Sub
-            tmr.Start()
-            MenuItem(strMenu).PerformClick()
-        End Using
+    ' Clicks the menu entry; each dialog that opens is filled after the tick that finds it, so that
+    ' a dialog the filling opens in turn (a message box) is seen by the next tick.
+    Private Sub ClickMenu(strMenu As String, fill As Action(Of Form))
+        ClickWithDialogs(mMain, Sub() MenuItem(strMenu).PerformClick(), Sub(dlg) dlg.BeginInvoke(fill, dlg))
     End Sub
 
     ' Every caption of the window: its controls and its menu entries, by name.
     Private Function Captions() As Dictionary(Of String, String)
         Dim dict As New Dictionary(Of String, String)
-        Dim addControls As Action(Of Control) = Sub(ctl)
-                                                    For Each child As Control In ctl.Controls
-                                                        If child.Name.Length > 0 Then dict(child.Name) = child.Text
-                                                        addControls(child)
-                                                    Next
-                                                End Sub
-        Dim addItems As Action(Of ToolStripItemCollection) = Sub(items)
-                                                                 For Each item As ToolStripItem In items
-                                                                     If item.Name.Length > 0 Then dict(item.Name) = item.Text
-                                                                     If TypeOf item Is ToolStripMenuItem Then addItems(CType(item, ToolStripMenuItem).DropDownItems)
-                                                                 Next
-                                                             End Sub
-        addControls(mMain)
-        addItems(mMain.MainMenuStrip.Items)
+        For Each ctl As Control In AllControls(mMain).Where(Function(c) c.Name.Length > 0)
+            dict(ctl.Name) = ctl.Text
+        Next
+        For Each item As ToolStripItem In MenuItems(mMain.MainMenuStrip.Items).Where(Function(i) i.Name.Length > 0)
+            dict(item.Name) = item.Text
+        Next
         Return dict
     End Function
 
@@ -110,7 +84,7 @@ Public Class LanguageTests
         Dim dictBefore As Dictionary(Of String, String) = Captions()
 
         mAdded.Add("Plain")
-        ClickWithDialogs("mnuEditLanguagesAddCustom",
+        ClickMenu("mnuEditLanguagesAddCustom",
             Sub(dlg)
                 Find(Of TextBox)(dlg, "txtName").Text = "Plain"
                 Find(Of TextBox)(dlg, "txtFilename").Tag = strFile
@@ -135,7 +109,7 @@ Public Class LanguageTests
         ShowMain()
 
         Dim strReported As String = Nothing
-        ClickWithDialogs("Global_SHORT",
+        ClickMenu("Global_SHORT",
             Sub(dlg)
                 strReported = Find(Of TextBox)(dlg, "txtListIDs").Text
                 Find(Of Button)(dlg, "cmdOK").PerformClick()
@@ -153,7 +127,7 @@ Public Class LanguageTests
         Assert.NotNull(MenuItem("Global_SPARE"))
 
         ' The dialog asks to confirm in a message box, answered Yes.
-        ClickWithDialogs("mnuEditLanguagesRemoveCustom",
+        ClickMenu("mnuEditLanguagesRemoveCustom",
             Sub(dlg)
                 Dim cbo As ComboBox = TryCast(dlg.Controls.Find("cboLanguages", True).FirstOrDefault(), ComboBox)
                 If cbo IsNot Nothing Then

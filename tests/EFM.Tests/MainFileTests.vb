@@ -7,15 +7,14 @@ Imports EFMEngine
 Public Class MainFileTests
     Implements IDisposable
 
-    Private ReadOnly mFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "MainFileTests" & Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly mFolder As String = NewTempFolder("MainFileTests")
     Private mMain As frmMain
     ' The program's recent projects, kept between runs; the tests' projects are taken out after.
     Private ReadOnly mTitle As String = CType(Attribute.GetCustomAttribute(GetType(frmMain).Assembly, GetType(Reflection.AssemblyTitleAttribute)), Reflection.AssemblyTitleAttribute).Title
     Private ReadOnly mRecent() As String = Enumerable.Range(1, 5).Select(Function(i) GetSetting(mTitle, "Recent Files", "File" & i, "")).ToArray()
 
     Public Sub New()
-        SetGUILanguage(New clsLanguage With {.Name = "English (GARNEMEX)", .LanguageCulture = "en-US", .IsAssociated = True, .IsDefault = True,
-            .LanguageFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EFMLanguage_GARNEMEX.txt")})
+        SetGUILanguage(DefaultLanguage())
         mMain = New frmMain
         ' The windows that reach the main window through DefInstance reach this one.
         frmMain.DefInstance = mMain
@@ -32,44 +31,22 @@ Public Class MainFileTests
     End Sub
 
     Private Function MenuItem(strName As String) As ToolStripItem
-        Return MenuItems(mMain.MainMenuStrip.Items).FirstOrDefault(Function(x) x.Name = strName)
+        Return MenuEntry(mMain, strName)
     End Function
-
-    Private Shared Function MenuItems(items As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
-        Return items.Cast(Of ToolStripItem).SelectMany(Function(x) {x}.Concat(If(TypeOf x Is ToolStripMenuItem, MenuItems(CType(x, ToolStripMenuItem).DropDownItems), {})))
-    End Function
-
-    Private Shared Function AllControls(ctl As Control) As IEnumerable(Of Control)
-        Return ctl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
-    Private Shared Sub ClickButton(frm As Form, strText As String)
-        AllControls(frm).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = strText).PerformClick()
-    End Sub
 
     ' A file dialog: the file name typed in its name box, then Open or Save.
     Private Shared Sub ChooseFile(frm As Form, strFile As String)
         AllControls(frm).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
-        ClickButton(frm, If(AllControls(frm).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Save"), "Save", "Open"))
+        Dim cmd As Button = If(ButtonCaptioned(frm, "Save"), ButtonCaptioned(frm, "Open"))
+        cmd.PerformClick()
     End Sub
 
-    ' Clicks the menu entry; while it runs, a timer hands each window that opens (on this thread)
-    ' to fill.
-    Private Sub ClickWithDialogs(strMenu As String, fill As Action(Of Form))
-        Dim setDone As New HashSet(Of Form)
-        Using tmr As New Timer With {.Interval = 50}
-            AddHandler tmr.Tick, Sub()
-                                     For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                         If frm IsNot mMain AndAlso frm.Visible AndAlso Not frm.InvokeRequired AndAlso setDone.Add(frm) Then fill(frm)
-                                     Next
-                                 End Sub
-            tmr.Start()
-            MenuItem(strMenu).PerformClick()
-        End Using
+    Private Sub ClickMenu(strMenu As String, fill As Action(Of Form))
+        ClickWithDialogs(mMain, Sub() MenuItem(strMenu).PerformClick(), fill)
     End Sub
 
     Private Sub NewProject(strFile As String)
-        ClickWithDialogs("mnuFileNew", Sub(frm) ChooseFile(frm, strFile))
+        ClickMenu("mnuFileNew", Sub(frm) ChooseFile(frm, strFile))
     End Sub
 
     ' A project of two flow regimes in a DSS file, the altered one 70 % of the base, and one
@@ -81,12 +58,8 @@ Public Class MainFileTests
             sngBase(i) = CSng(100 + 80 * Math.Sin(2 * Math.PI * i / 365.25))
             sngAltered(i) = sngBase(i) * 0.7F
         Next
-        Using dss As New HecDssFile
-            Dim intStatus As Integer
-            dss.ZOPEN(strDss)
-            dss.ZSRTS("/RIVER/BASE/FLOW//1DAY/OBS/", #1/1/2000#, sngBase, "CFS", "PER-AVG", 0, intStatus)
-            dss.ZSRTS("/RIVER/ALT/FLOW//1DAY/OBS/", #1/1/2000#, sngAltered, "CFS", "PER-AVG", 0, intStatus)
-        End Using
+        WriteDss(strDss, "/RIVER/BASE/FLOW//1DAY/OBS/", #1/1/2000#, sngBase)
+        WriteDss(strDss, "/RIVER/ALT/FLOW//1DAY/OBS/", #1/1/2000#, sngAltered)
 
         Dim objModel As New ModelData With {.WorkingFolder = mFolder}
         For Each strB As String In {"BASE", "ALT"}
@@ -132,14 +105,14 @@ Public Class MainFileTests
         File.WriteAllText(strOther, "<notes/>")
         Dim lstMessages As New List(Of String)
 
-        ClickWithDialogs("mnuFileOpen", Sub(frm)
-                                            If AllControls(frm).OfType(Of ComboBox).Any() Then
-                                                ChooseFile(frm, strOther)
-                                            Else
-                                                lstMessages.Add(frm.Text)
-                                                ClickButton(frm, "OK")
-                                            End If
-                                        End Sub)
+        ClickMenu("mnuFileOpen", Sub(frm)
+                                     If AllControls(frm).OfType(Of ComboBox).Any() Then
+                                         ChooseFile(frm, strOther)
+                                     Else
+                                         lstMessages.Add(frm.Text)
+                                         ButtonCaptioned(frm, "OK").PerformClick()
+                                     End If
+                                 End Sub)
 
         Assert.Equal(strA, mMain.mobjEFM.SourcePathname)
         Assert.Equal({EFM_RM.GetString("00029")}, lstMessages)
@@ -154,11 +127,7 @@ Public Class MainFileTests
 
         MenuItem("mnuEditRefresh").PerformClick()
         Dim strHtml As String = Path.Combine(mFolder, "efmoutput.html")
-        Dim swWait As Stopwatch = Stopwatch.StartNew()
-        While Not File.Exists(strHtml) AndAlso swWait.Elapsed.TotalSeconds < 60
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
+        WaitFor(Function() File.Exists(strHtml), 60)
 
         Dim docOutput As New XmlDocument
         docOutput.Load(Path.Combine(mFolder, "efmoutput.xml"))
@@ -177,12 +146,12 @@ Public Class MainFileTests
         Dim strSheet As String = Path.Combine(mFolder, "mine.xsl")
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EFMbasic.xsl"), strSheet)
 
-        ClickWithDialogs("AddCustomStyleSheetToolStripMenuItem", Sub(frm)
-                                                                     frm.Controls.Find("txtName", True)(0).Text = "Mine"
-                                                                     frm.Controls.Find("txtFilename", True)(0).Text = "mine.xsl"
-                                                                     frm.Controls.Find("txtFilename", True)(0).Tag = strSheet
-                                                                     ClickButton(frm, "OK")
-                                                                 End Sub)
+        ClickMenu("AddCustomStyleSheetToolStripMenuItem", Sub(frm)
+                                                              Find(Of TextBox)(frm, "txtName").Text = "Mine"
+                                                              Find(Of TextBox)(frm, "txtFilename").Text = "mine.xsl"
+                                                              Find(Of TextBox)(frm, "txtFilename").Tag = strSheet
+                                                              ButtonCaptioned(frm, "OK").PerformClick()
+                                                          End Sub)
         Dim lstItems As List(Of String) = CType(MenuItem("ResultsToolStripMenuItem"), ToolStripMenuItem).DropDownItems.Cast(Of ToolStripItem).Select(Function(x) x.Name).ToList()
         Assert.Equal(lstItems.IndexOf("StartCustomResultsToolStripSeparator") + 1, lstItems.IndexOf("Custom_MINE"))
         Assert.Equal(lstItems.IndexOf("EndCustomResultsToolStripSeparator") - 1, lstItems.IndexOf("Custom_MINE"))
@@ -204,10 +173,10 @@ Public Class MainFileTests
         Assert.True(objMenu.Items("Custom_MINE").IsChecked)
         Assert.False(objMenu.Items("DefaultReportToolStripMenuItem").IsChecked)
 
-        ClickWithDialogs("RemoveCustomReportToolStripMenuItem", Sub(frm)
-                                                                   CType(frm.Controls.Find("cboName", True)(0), ComboBox).SelectedIndex = 0
-                                                                   ClickButton(frm, "OK")
-                                                               End Sub)
+        ClickMenu("RemoveCustomReportToolStripMenuItem", Sub(frm)
+                                                            Find(Of ComboBox)(frm, "cboName").SelectedIndex = 0
+                                                            ButtonCaptioned(frm, "OK").PerformClick()
+                                                        End Sub)
         Assert.False(objMenu.Items.ContainsKey("Custom_MINE"))
         Assert.True(objMenu.Items("DefaultReportToolStripMenuItem").IsChecked)
         Assert.True(CType(MenuItem("DefaultReportToolStripMenuItem"), ToolStripMenuItem).Checked)

@@ -4,7 +4,7 @@ Imports EFMEngine.BaseEnums
 Public Class ModelDataTests
     Implements IDisposable
 
-    Private ReadOnly mFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "ModelDataTests" & Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly mFolder As String = NewTempFolder("ModelDataTests")
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(mFolder, True)

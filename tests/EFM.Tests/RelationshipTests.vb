@@ -1,6 +1,5 @@
 Imports System.Globalization
 Imports System.Reflection
-Imports System.Threading
 Imports System.Windows.Forms
 Imports EFM
 Imports EFMEngine
@@ -11,25 +10,20 @@ Imports EFMEngine
 Public Class RelationshipTests
     Implements IDisposable
 
-    Private ReadOnly mFolder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "RelationshipTests" & Guid.NewGuid().ToString("N"))).FullName
+    Private ReadOnly mFolder As String = NewTempFolder("RelationshipTests")
     Private ReadOnly mFile As String = Path.Combine(mFolder, "river.efm")
     Private ReadOnly mMain As frmMain
 
     ' Two flow regimes of one record that flows 20 a day but on 1-5 March of water years
     ' 2001-2003; relationships A and B with default settings, B with the geo tag Depth.
     Public Sub New()
-        SetGUILanguage(New clsLanguage With {.Name = "English (GARNEMEX)", .LanguageCulture = "en-US", .IsAssociated = True, .IsDefault = True,
-            .LanguageFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EFMLanguage_GARNEMEX.txt")})
+        SetGUILanguage(DefaultLanguage())
         Dim dictMarch As New Dictionary(Of Integer, Single()) From {{2001, {5, 7, 9, 8, 6}}, {2002, {10, 12, 11, 15, 13}}, {2003, {3, 4, 6, 5, 2}}}
         Dim sngFlow() As Single = Enumerable.Range(0, (#9/30/2003# - #10/1/2000#).Days + 1).Select(Function(i) #10/1/2000#.AddDays(i)) _
             .Select(Function(d) If(d.Month = 3 AndAlso d.Day <= 5, dictMarch(d.Year)(d.Day - 1), 20.0F)).ToArray()
         Dim strDss As String = Path.Combine(mFolder, "river.dss")
-        Using dss As New HecDssFile
-            Dim intStatus As Integer
-            dss.ZOPEN(strDss)
-            dss.ZSRTS("/RIVER/SITE/FLOW//1DAY/OBS/", #10/1/2000#, sngFlow, "CFS", "PER-AVG", 0, intStatus)
-            dss.ZSRTS("/RIVER/SITE/STAGE//1DAY/OBS/", #10/1/2000#, sngFlow.Select(Function(v) v / 10.0F).ToArray(), "FT", "INST-VAL", 0, intStatus)
-        End Using
+        WriteDss(strDss, "/RIVER/SITE/FLOW//1DAY/OBS/", #10/1/2000#, sngFlow)
+        WriteDss(strDss, "/RIVER/SITE/STAGE//1DAY/OBS/", #10/1/2000#, sngFlow.Select(Function(v) v / 10.0F).ToArray(), "FT", "INST-VAL")
 
         Dim objModel As New ModelData With {.WorkingFolder = Path.Combine(mFolder, "out")}
         For Each strName As String In {"Base", "Alt"}
@@ -65,38 +59,12 @@ Public Class RelationshipTests
     End Property
 
     Private Function Ctl(Of T As Control)(strName As String) As T
-        Return CType(mMain.Controls.Find(strName, True)(0), T)
+        Return Find(Of T)(mMain, strName)
     End Function
 
     Private Function MenuItem(strName As String) As ToolStripItem
-        Return MenuItems(mMain.MainMenuStrip.Items).First(Function(item) item.Name = strName)
+        Return MenuEntry(mMain, strName)
     End Function
-
-    Private Shared Function MenuItems(items As ToolStripItemCollection) As IEnumerable(Of ToolStripItem)
-        Return items.Cast(Of ToolStripItem).SelectMany(Function(item) {item}.Concat(If(TypeOf item Is ToolStripMenuItem, MenuItems(CType(item, ToolStripMenuItem).DropDownItems), {})))
-    End Function
-
-    Private Shared Function AllControls(ctl As Control) As IEnumerable(Of Control)
-        Return ctl.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
-    Private Shared Function Find(Of T As Control)(frm As Form, strName As String) As T
-        Return AllControls(frm).OfType(Of T).First(Function(c) c.Name = strName)
-    End Function
-
-    ' Clicks; while the click runs, a timer hands each window that opens to fill.
-    Private Sub ClickWithDialogs(click As Action, fill As Action(Of Form))
-        Dim setDone As New HashSet(Of Form)
-        Using tmr As New System.Windows.Forms.Timer With {.Interval = 50}
-            AddHandler tmr.Tick, Sub()
-                                     For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                         If frm IsNot mMain AndAlso frm.Visible AndAlso setDone.Add(frm) Then fill(frm)
-                                     Next
-                                 End Sub
-            tmr.Start()
-            click()
-        End Using
-    End Sub
 
     ' A name dialog (FrmAddNew, frmRename) given the name, then OK.
     Private Shared Sub TypeName(frm As Form, strName As String)
@@ -183,17 +151,7 @@ Public Class RelationshipTests
         Assert.Equal("Sand, gravel", objRead.GeoEFMData.GeoEFMNode.SelectSingleNode("Tag[@relationship='2' and .='Depth']/@description").Value)
 
         ' A, defined on the page only, computes the highest 3-day mean: 13, in water year 2002.
-        Dim objCompute As New EFMCompute With {.MaxQZJobSize = 1, .BackgroundImageFileName = "", .OutputDSSFile = "", .ProjectName = "river", .ModelData = objRead}
-        Dim blnClosed As Boolean = False
-        AddHandler objCompute.Close, Sub() blnClosed = True
-        objCompute.Init_Now()
-        ' The run reports to this window's thread, which waits for it here.
-        Dim datGiveUp As Date = Date.Now.AddMinutes(2)
-        Do Until blnClosed OrElse Date.Now > datGiveUp
-            Application.DoEvents()
-            Thread.Sleep(20)
-        Loop
-        Assert.True(blnClosed)
+        Dim objCompute As EFMCompute = RunCompute(New EFMCompute With {.MaxQZJobSize = 1, .BackgroundImageFileName = "", .OutputDSSFile = "", .ProjectName = "river", .ModelData = objRead})
         Dim doc As New XmlDocument
         doc.Load(objCompute.LastOutputXMLFilename)
         Dim nodeQZ As XmlNode = doc.SelectSingleNode("/output/finalresults/TSrelationship[@name='A']/dataset[@name='Base']/QZ")
@@ -212,7 +170,7 @@ Public Class RelationshipTests
         RaiseControlEvent(Ctl(Of Label)("_lblStar_4"), "OnDoubleClick", EventArgs.Empty)
         mMain.cbIndex(4).Checked = True
 
-        ClickWithDialogs(Sub() MenuItem("mnuEditRelationshipDuplicate").PerformClick(), Sub(frm) TypeName(frm, "A copy"))
+        ClickWithDialogs(mMain, Sub() MenuItem("mnuEditRelationshipDuplicate").PerformClick(), Sub(frm) TypeName(frm, "A copy"))
         Assert.Equal(3, Model.CriterionCount)
         Assert.Same(Model.CriterionByIndex(3), mMain.mobjEFM.CurrentCriterion)
         Assert.Equal("A copy", Ctl(Of ComboBox)("cmbCriterionSelector").Text)
@@ -231,14 +189,14 @@ Public Class RelationshipTests
     Public Sub TheHypothesisCurveEditedIsTheOneTheModelHolds()
         mMain.cbOptions(1).Checked = True
         Dim strHeader As String = ""
-        ClickWithDialogs(Sub() Ctl(Of Button)("cmdHypoCurveEdit").PerformClick(),
-                         Sub(frm)
-                             Dim grd As FlexCell.Grid = Find(Of FlexCell.Grid)(frm, "FlexGrid1")
-                             strHeader = grd.Cell(0, 1).Text
-                             grd.Cell(1, 1).Text = "10" : grd.Cell(1, 2).Text = "0.5"
-                             grd.Cell(2, 1).Text = "40" : grd.Cell(2, 2).Text = "1"
-                             Find(Of Button)(frm, "OKButton").PerformClick()
-                         End Sub)
+        ClickWithDialogs(mMain, Sub() Ctl(Of Button)("cmdHypoCurveEdit").PerformClick(),
+                                Sub(frm)
+                                    Dim grd As FlexCell.Grid = Find(Of FlexCell.Grid)(frm, "FlexGrid1")
+                                    strHeader = grd.Cell(0, 1).Text
+                                    grd.Cell(1, 1).Text = "10" : grd.Cell(1, 2).Text = "0.5"
+                                    grd.Cell(2, 1).Text = "40" : grd.Cell(2, 2).Text = "1"
+                                    Find(Of Button)(frm, "OKButton").PerformClick()
+                                End Sub)
         Assert.Equal("Flow", strHeader)
         Dim lstItems As XmlNodeList = Model.CriterionByIndex(1).HypoCurve.SelectNodes("item")
         Assert.Equal({"10", "40"}, lstItems.Cast(Of XmlElement).Select(Function(e) e.GetAttribute("flowfreq")))
@@ -248,11 +206,11 @@ Public Class RelationshipTests
     <Fact>
     Public Sub TheIndexDescriptionsEditedAreTheProjects()
         mMain.cbOptions(2).Checked = True
-        ClickWithDialogs(Sub() Ctl(Of Button)("cmdIndex").PerformClick(),
-                         Sub(frm)
-                             Find(Of FlexCell.Grid)(frm, "FlexGrid1").Cell(2, 1).Text = "Riffles"
-                             Find(Of Button)(frm, "OKButton").PerformClick()
-                         End Sub)
+        ClickWithDialogs(mMain, Sub() Ctl(Of Button)("cmdIndex").PerformClick(),
+                                Sub(frm)
+                                    Find(Of FlexCell.Grid)(frm, "FlexGrid1").Cell(2, 1).Text = "Riffles"
+                                    Find(Of Button)(frm, "OKButton").PerformClick()
+                                End Sub)
         Assert.Equal({"", "Riffles", "", "", ""}, Model.ConfTrackDesc.SelectNodes("item").Cast(Of XmlElement).Select(Function(e) e.GetAttribute("description")))
         Assert.Equal("Riffles", mMain.ToolTipMain.GetToolTip(mMain.cbIndex(1)))
     End Sub
@@ -273,14 +231,14 @@ Public Class RelationshipTests
             txtOption.Text = strValue
             mMain.ActiveControl = txtOption
             Dim blnValid As Boolean
-            ClickWithDialogs(Sub()
-                                 mMain.ActiveControl = Ctl(Of TextBox)("txtCriterionDescription")
-                                 blnValid = mMain.ActiveControl IsNot txtOption
-                             End Sub,
-                             Sub(frm)
-                                 intMessages += 1
-                                 AllControls(frm).OfType(Of Button).First().PerformClick()
-                             End Sub)
+            ClickWithDialogs(mMain, Sub()
+                                        mMain.ActiveControl = Ctl(Of TextBox)("txtCriterionDescription")
+                                        blnValid = mMain.ActiveControl IsNot txtOption
+                                    End Sub,
+                                    Sub(frm)
+                                        intMessages += 1
+                                        AllControls(frm).OfType(Of Button).First().PerformClick()
+                                    End Sub)
             Assert.Equal(strValue = "-50" OrElse strValue = "5.50", blnValid)
         Next
         Assert.Equal(2, intMessages)
@@ -291,37 +249,37 @@ Public Class RelationshipTests
     Public Sub RelationshipsAreAddedRenamedReorderedAndDeleted()
         ' A name in use is refused and asked again.
         Dim intDialogs As Integer = 0
-        ClickWithDialogs(Sub() MenuItem("mnuEditRelationshipAdd").PerformClick(),
-                         Sub(frm)
-                             intDialogs += 1
-                             If TypeOf frm Is FrmAddNew Then
-                                 TypeName(frm, If(intDialogs = 1, "a", "C"))
-                             Else
-                                 AllControls(frm).OfType(Of Button).First().PerformClick()
-                             End If
-                         End Sub)
+        ClickWithDialogs(mMain, Sub() MenuItem("mnuEditRelationshipAdd").PerformClick(),
+                                Sub(frm)
+                                    intDialogs += 1
+                                    If TypeOf frm Is FrmAddNew Then
+                                        TypeName(frm, If(intDialogs = 1, "a", "C"))
+                                    Else
+                                        AllControls(frm).OfType(Of Button).First().PerformClick()
+                                    End If
+                                End Sub)
         Assert.Equal(3, intDialogs)
         Assert.Equal({"A", "B", "C"}, Model.CriterionNames.Values.Cast(Of String))
         Assert.Equal("C", mMain.mobjEFM.CurrentCriterion.CriterionName)
 
-        ClickWithDialogs(Sub() MenuItem("mnuEditRelationshipRename").PerformClick(), Sub(frm) TypeName(frm, "D"))
+        ClickWithDialogs(mMain, Sub() MenuItem("mnuEditRelationshipRename").PerformClick(), Sub(frm) TypeName(frm, "D"))
         ' B takes its water year from A.
         Model.CriterionByIndex(2).TimeSeriesSpec.PriorCriterionNumber = 1
-        ClickWithDialogs(Sub() MenuItem("mnuEditRelationshipReorder").PerformClick(),
-                         Sub(frm)
-                             Find(Of ListBox)(frm, "lstFiles").SelectedIndex = 2
-                             Find(Of Button)(frm, "cmdUp").PerformClick()
-                             Find(Of Button)(frm, "cmdUp").PerformClick()
-                             Find(Of Button)(frm, "cmdOK").PerformClick()
-                         End Sub)
+        ClickWithDialogs(mMain, Sub() MenuItem("mnuEditRelationshipReorder").PerformClick(),
+                                Sub(frm)
+                                    Find(Of ListBox)(frm, "lstFiles").SelectedIndex = 2
+                                    Find(Of Button)(frm, "cmdUp").PerformClick()
+                                    Find(Of Button)(frm, "cmdUp").PerformClick()
+                                    Find(Of Button)(frm, "cmdOK").PerformClick()
+                                End Sub)
         Assert.Equal({"D", "A", "B"}, Model.CriterionNames.Values.Cast(Of String))
         Assert.Equal(2, Model.CriterionByIndex(3).TimeSeriesSpec.PriorCriterionNumber)
 
-        ClickWithDialogs(Sub() MenuItem("mnuEditRelationshipDelete").PerformClick(),
-                         Sub(frm)
-                             Find(Of ComboBox)(frm, "cboName").SelectedIndex = 1
-                             Find(Of Button)(frm, "cmdOK").PerformClick()
-                         End Sub)
+        ClickWithDialogs(mMain, Sub() MenuItem("mnuEditRelationshipDelete").PerformClick(),
+                                Sub(frm)
+                                    Find(Of ComboBox)(frm, "cboName").SelectedIndex = 1
+                                    Find(Of Button)(frm, "cmdOK").PerformClick()
+                                End Sub)
         Assert.Equal({"D", "B"}, Model.CriterionNames.Values.Cast(Of String))
         Assert.Equal({"D", "B"}, Ctl(Of ComboBox)("cmbPriorCrit").Items.Cast(Of String))
         Assert.Equal("D", Ctl(Of ComboBox)("cmbCriterionSelector").Text)
@@ -334,7 +292,7 @@ Public Class RelationshipTests
         Ctl(Of ComboBox)("cmbCriterionSelector").SelectedIndex = 1
         Ctl(Of ComboBox)("cmbCriterionSelector").SelectedIndex = 0
         Assert.Equal("Old", Model.CriterionByIndex(1).Description)
-        ClickWithDialogs(Sub() MenuItem("mnuEditRelationshipClearAll").PerformClick(), Sub(frm) AllControls(frm).OfType(Of Button).First().PerformClick())
+        ClickWithDialogs(mMain, Sub() MenuItem("mnuEditRelationshipClearAll").PerformClick(), Sub(frm) AllControls(frm).OfType(Of Button).First().PerformClick())
         Assert.Equal("", Model.CriterionByIndex(1).Description)
         Assert.False(Model.CriterionByIndex(1).Options(0))
         Assert.False(mMain.cbOptions(0).Checked)
@@ -345,17 +303,17 @@ Public Class RelationshipTests
         Dim objGroup As New Group With {.Name = "Second"}
         objGroup.AddMember(BaseEnums.GroupKind.Relationships, Model.CriterionByIndex(2).ID)
         Model.RelationshipGroups.Add("g", objGroup)
-        ClickWithDialogs(Sub() MenuItem("mnuEditRelationshipSelectGroup").PerformClick(),
-                         Sub(frm)
-                             Find(Of Button)(frm, "cmdAddAll").PerformClick()
-                             Find(Of Button)(frm, "cmdOK").PerformClick()
-                         End Sub)
+        ClickWithDialogs(mMain, Sub() MenuItem("mnuEditRelationshipSelectGroup").PerformClick(),
+                                Sub(frm)
+                                    Find(Of Button)(frm, "cmdAddAll").PerformClick()
+                                    Find(Of Button)(frm, "cmdOK").PerformClick()
+                                End Sub)
         Assert.Equal({False, True}, {Model.CriterionByIndex(1).Active, Model.CriterionByIndex(2).Active})
     End Sub
 
     <Fact>
     Public Sub CombosKeepTheirLayersAndActions()
-        ClickWithDialogs(Sub() MenuItem("mnuEditComboAdd").PerformClick(), Sub(frm) TypeName(frm, "Both"))
+        ClickWithDialogs(mMain, Sub() MenuItem("mnuEditComboAdd").PerformClick(), Sub(frm) TypeName(frm, "Both"))
         Assert.Same(Ctl(Of TabPage)("_SSTab1_TabPage3"), Ctl(Of TabControl)("SSTab1").SelectedTab)
         mMain.cboPrimaryLayer(0).SelectedItem = "A"
         MenuItem("mnuEditComboConnectedLayerAdd").PerformClick()
@@ -363,21 +321,21 @@ Public Class RelationshipTests
         mMain.cboConnectedLayer(0).SelectedItem = "B"
         mMain.cboAction(0).SelectedItem = "OR"
         mMain.cboConnectedLayer(1).SelectedItem = "A"
-        ClickWithDialogs(Sub() MenuItem("mnuEditComboAdd").PerformClick(), Sub(frm) TypeName(frm, "Other"))
+        ClickWithDialogs(mMain, Sub() MenuItem("mnuEditComboAdd").PerformClick(), Sub(frm) TypeName(frm, "Other"))
         Assert.False(mMain.cboConnectedLayer(0).Visible)
 
         mMain.cboCombo.SelectedIndex = 0
         Assert.Equal({"A", "B", "OR"}, {mMain.cboPrimaryLayer(0).Text, mMain.cboConnectedLayer(0).Text, mMain.cboAction(0).Text})
-        ClickWithDialogs(Sub() MenuItem("mnuEditComboConnectedLayerDelete").PerformClick(),
-                         Sub(frm)
-                             Find(Of ComboBox)(frm, "cboName").SelectedIndex = 0
-                             Find(Of Button)(frm, "cmdOK").PerformClick()
-                         End Sub)
-        ClickWithDialogs(Sub() MenuItem("mnuEditComboDelete").PerformClick(),
-                         Sub(frm)
-                             Find(Of ComboBox)(frm, "cboName").SelectedIndex = 1
-                             Find(Of Button)(frm, "cmdOK").PerformClick()
-                         End Sub)
+        ClickWithDialogs(mMain, Sub() MenuItem("mnuEditComboConnectedLayerDelete").PerformClick(),
+                                Sub(frm)
+                                    Find(Of ComboBox)(frm, "cboName").SelectedIndex = 0
+                                    Find(Of Button)(frm, "cmdOK").PerformClick()
+                                End Sub)
+        ClickWithDialogs(mMain, Sub() MenuItem("mnuEditComboDelete").PerformClick(),
+                                Sub(frm)
+                                    Find(Of ComboBox)(frm, "cboName").SelectedIndex = 1
+                                    Find(Of Button)(frm, "cmdOK").PerformClick()
+                                End Sub)
         Dim objCombo As ProjComboRel = CType(Model.ComboRelationships("Both"), ProjComboRel)
         Assert.Equal(1, Model.ComboRelationships.Count)
         Assert.Equal({"A", "A", "AND"}, {objCombo.PrimaryLayer, objCombo.ConnectedLayers.Single().Layer, objCombo.ConnectedLayers.Single().Action})
@@ -389,25 +347,25 @@ Public Class RelationshipTests
         mMain.cbOptions(3).Checked = True
         Ctl(Of CheckBox)("chkApplyPairedDataset").Checked = True
         Dim intRows As Integer, strPairs As String = ""
-        ClickWithDialogs(Sub() Ctl(Of Button)("cmdPairedDatasetTables").PerformClick(),
-                         Sub(frm)
-                             If TypeOf frm Is FrmMultivariateAnalysisSettings Then
-                                 frm.BeginInvoke(Sub()
-                                                     Dim grd As FlexCell.Grid = Find(Of FlexCell.Grid)(frm, "fgTags")
-                                                     intRows = grd.Rows
-                                                     grd.Cell(1, 1).SetFocus()
-                                                     RaiseControlEvent(grd, "OnClick", EventArgs.Empty)
-                                                     Find(Of ComboBox)(frm, "cboNumericalMethods").SelectedIndex = 2
-                                                     Find(Of Button)(frm, "cmdSelectPairing").PerformClick()
-                                                     strPairs = grd.Cell(1, 2).Text
-                                                     Find(Of Button)(frm, "cmdOK").PerformClick()
-                                                 End Sub)
-                             Else
-                                 Find(Of ListBox)(frm, "lstTags").SelectedIndex = 1
-                                 Find(Of Button)(frm, "cmdAdd").PerformClick()
-                                 Find(Of Button)(frm, "cmdOK").PerformClick()
-                             End If
-                         End Sub)
+        ClickWithDialogs(mMain, Sub() Ctl(Of Button)("cmdPairedDatasetTables").PerformClick(),
+                                Sub(frm)
+                                    If TypeOf frm Is FrmMultivariateAnalysisSettings Then
+                                        frm.BeginInvoke(Sub()
+                                                            Dim grd As FlexCell.Grid = Find(Of FlexCell.Grid)(frm, "fgTags")
+                                                            intRows = grd.Rows
+                                                            grd.Cell(1, 1).SetFocus()
+                                                            RaiseControlEvent(grd, "OnClick", EventArgs.Empty)
+                                                            Find(Of ComboBox)(frm, "cboNumericalMethods").SelectedIndex = 2
+                                                            Find(Of Button)(frm, "cmdSelectPairing").PerformClick()
+                                                            strPairs = grd.Cell(1, 2).Text
+                                                            Find(Of Button)(frm, "cmdOK").PerformClick()
+                                                        End Sub)
+                                    Else
+                                        Find(Of ListBox)(frm, "lstTags").SelectedIndex = 1
+                                        Find(Of Button)(frm, "cmdAdd").PerformClick()
+                                        Find(Of Button)(frm, "cmdOK").PerformClick()
+                                    End If
+                                End Sub)
         Assert.Equal(2, intRows)
         Assert.Equal("Alt-B", strPairs)
         Dim objAnalysis As MultivariateAnalysis = MultivariateAnalysis.FromXml(Model.CriterionByIndex(1).EcoValueSummation)

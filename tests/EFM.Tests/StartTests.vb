@@ -5,13 +5,10 @@ Imports EFMEngine
 
 ' The start as modMain makes it: the shipped language file, then the main window handed a project.
 Public Class StartTests
-    Private ReadOnly mDefault As New clsLanguage With {.Name = "English (GARNEMEX)", .LanguageCulture = "en-US", .IsAssociated = True, .IsDefault = True,
-        .LanguageFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EFMLanguage_GARNEMEX.txt")}
-
     ' Every text id the windows and EFMCom ask EFM_RM for has a line in the shipped language file.
     <Fact>
     Public Sub TheLanguageFileHoldsEveryTextTheProgramAsksFor()
-        SetGUILanguage(mDefault)
+        SetGUILanguage(DefaultLanguage())
         Dim strRoot As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
         Dim lstMissing = (From strFolder In {"001_EFM", "003_EFMEditorLib"}
                           From strFile In Directory.GetFiles(Path.Combine(strRoot, strFolder, "src"), "*.vb")
@@ -23,7 +20,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub AProjectHandedToTheMainWindowShowsItsRegimesAndRelationships()
-        SetGUILanguage(mDefault)
+        SetGUILanguage(DefaultLanguage())
         Dim objModel As New ModelData
         objModel.AddTimeSeriesRecord("Natural")
         objModel.AddTimeSeriesRecord("Regulated")
@@ -34,7 +31,7 @@ Public Class StartTests
             frm.SetModelData(objModel, Path.Combine(Path.GetTempPath(), "start.efm"))
             Dim intNameCol As Integer = Enumerable.Range(0, frm.fgTSGrid.Cols).First(Function(c) frm.fgTSGrid.Cell(0, c).Text = EFM_RM.GetString("00016"))
             Assert.Equal({"Natural", "Regulated"}, Enumerable.Range(1, frm.fgTSGrid.Rows - 1).Select(Function(r) frm.fgTSGrid.Cell(r, intNameCol).Text))
-            Dim cmbSelector As ComboBox = CType(frm.Controls.Find("cmbCriterionSelector", True)(0), ComboBox)
+            Dim cmbSelector As ComboBox = Find(Of ComboBox)(frm, "cmbCriterionSelector")
             Assert.Equal({"Spring pulse", "Summer low flow"}, cmbSelector.Items.Cast(Of Object).Select(Function(x) x.ToString()))
         End Using
     End Sub
