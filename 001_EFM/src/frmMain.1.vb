@@ -116,6 +116,8 @@ Partial Public Class frmMain
         LoadLanguages()
         ' A project handed over before the window was shown is already on the pages.
         ShowModelPages(Not IsNothing(mobjEFM.LoadedModelData))
+        ' A tab set before the window shows raises no change; the page shown first is saved when left.
+        SSTab1PreviousTab = SSTab1.SelectedIndex
         frmMain_Resize(Me, EventArgs.Empty)
     End Sub
 

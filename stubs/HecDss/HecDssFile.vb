@@ -1,7 +1,8 @@
 ' Stands in for the maker's native DSS file library, which can't be had. It keeps the records of a
 ' .dss file by pathname /A/B/C/D/E/F/ in an XML file of its own format under the same name:
-' regular daily series in yearly blocks (D part 01JANyyyy, E part 1DAY) and paired data such as
-' rating curves. Only the members the program calls are here.
+' regular series (E part 1MIN to 12HOUR, an interval that divides a day, or 1DAY) in blocks of a
+' month, daily ones of a year (D part 01MMMyyyy), and paired data such as rating curves. Only the
+' members the program calls are here.
 Public Class HecDssFile
     Implements IDisposable
 
@@ -20,7 +21,7 @@ Public Class HecDssFile
         Public Kind As String           'RTS regular time series or PD paired data
         Public Units As String          'RTS
         Public DataType As String       'RTS, e.g. PER-AVG
-        Public Values As Single()       'RTS: one value a day of the block's year; PD: ordinates, then each curve
+        Public Values As Single()       'RTS: one value an interval of the block; PD: ordinates, then each curve
         Public NCurve As Integer        'PD
         Public IHoriz As Integer        'PD
         Public C1Unit As String, C1Type As String, C2Unit As String, C2Type As String  'PD
@@ -103,27 +104,31 @@ Public Class HecDssFile
     End Sub
 
     ''' <summary>
-    ''' Reads vals.Length daily values from the date of start on (the time of day is ignored), over
-    ''' as many yearly blocks as the span takes; the D part of pathname is ignored. Days with no
-    ''' data read -901. Returns the status also given in status: 0 all found, 1 some missing, 4
-    ''' none found, 10 not a daily pathname or no file open. offset is not used (daily data here).
+    ''' Reads vals.Length values, one an interval of the E part, from start (cut to the interval:
+    ''' a daily series ignores the time of day) on, over as many blocks as the span takes; the D
+    ''' part of pathname is ignored. Times with no data read -901. Returns the status also given in
+    ''' status: 0 all found, 1 some missing, 4 none found, 10 not a regular pathname or no file
+    ''' open. offset is not used.
     ''' </summary>
     Public Function ZRRTS(ByVal pathname As String, ByVal start As Date, ByRef vals() As Single, ByRef units As String, ByRef type As String, ByVal offset As Integer, ByRef status As Integer) As Integer
-        Dim l_Parts() As String = DailyParts(pathname, status)
+        Dim l_Minutes As Integer
+        Dim l_Parts() As String = SeriesParts(pathname, l_Minutes, status)
         If l_Parts Is Nothing Then Return status
         Dim l_Block As DssRecord = Nothing
+        Dim l_BlockStart As Date
         Dim l_Found As Integer = 0
         units = ""
         type = ""
         For i As Integer = 0 To vals.Length - 1
-            Dim l_Day As Date = start.Date.AddDays(i)
-            If i = 0 OrElse l_Day.DayOfYear = 1 Then
-                If mRecords.TryGetValue(BlockPath(l_Parts, l_Day.Year), l_Block) AndAlso units = "" Then
+            Dim l_Time As Date = IntervalTime(start, l_Minutes, i)
+            If i = 0 OrElse l_Time = BlockStart(l_Time, l_Minutes) Then
+                l_BlockStart = BlockStart(l_Time, l_Minutes)
+                If mRecords.TryGetValue(BlockPath(l_Parts, l_BlockStart), l_Block) AndAlso units = "" Then
                     units = l_Block.Units
                     type = l_Block.DataType
                 End If
             End If
-            vals(i) = If(l_Block Is Nothing, Missing, l_Block.Values(l_Day.DayOfYear - 1))
+            vals(i) = If(l_Block Is Nothing, Missing, l_Block.Values(CInt((l_Time - l_BlockStart).TotalMinutes) \ l_Minutes))
             If vals(i) <> Missing Then l_Found += 1
         Next
         status = If(l_Found = vals.Length, StatusOK, If(l_Found = 0, StatusNoData, StatusSomeMissing))
@@ -131,27 +136,31 @@ Public Class HecDssFile
     End Function
 
     ''' <summary>
-    ''' Stores daily values from the date of start on, into the yearly blocks the span covers; the
-    ''' D part of pathname is ignored and days of a new block outside the span are -901. status is
-    ''' 0, or 10 for a pathname that isn't daily or no file open. plan is not used (values replace
-    ''' those stored).
+    ''' Stores values, one an interval of the E part, from start (cut to the interval) on, into the
+    ''' blocks the span covers; the D part of pathname is ignored and times of a new block outside
+    ''' the span are -901. status is 0, or 10 for a pathname that isn't regular or no file open.
+    ''' plan is not used (values replace those stored).
     ''' </summary>
     Public Sub ZSRTS(ByVal pathname As String, ByVal start As Date, ByVal vals() As Single, ByVal units As String, ByVal type As String, ByVal plan As Integer, ByRef status As Integer)
-        Dim l_Parts() As String = DailyParts(pathname, status)
+        Dim l_Minutes As Integer
+        Dim l_Parts() As String = SeriesParts(pathname, l_Minutes, status)
         If l_Parts Is Nothing Then Return
         Dim l_Block As DssRecord = Nothing
+        Dim l_BlockStart As Date
         For i As Integer = 0 To vals.Length - 1
-            Dim l_Day As Date = start.Date.AddDays(i)
-            If i = 0 OrElse l_Day.DayOfYear = 1 Then
-                Dim l_Path As String = BlockPath(l_Parts, l_Day.Year)
+            Dim l_Time As Date = IntervalTime(start, l_Minutes, i)
+            If i = 0 OrElse l_Time = BlockStart(l_Time, l_Minutes) Then
+                l_BlockStart = BlockStart(l_Time, l_Minutes)
+                Dim l_Path As String = BlockPath(l_Parts, l_BlockStart)
                 If Not mRecords.TryGetValue(l_Path, l_Block) OrElse l_Block.Kind <> KindRTS Then
-                    l_Block = New DssRecord With {.Kind = KindRTS, .Values = Enumerable.Repeat(Missing, If(Date.IsLeapYear(l_Day.Year), 366, 365)).ToArray()}
+                    Dim l_Count As Integer = CInt((If(l_Minutes < 1440, l_BlockStart.AddMonths(1), l_BlockStart.AddYears(1)) - l_BlockStart).TotalMinutes) \ l_Minutes
+                    l_Block = New DssRecord With {.Kind = KindRTS, .Values = Enumerable.Repeat(Missing, l_Count).ToArray()}
                     mRecords(l_Path) = l_Block
                 End If
                 l_Block.Units = units
                 l_Block.DataType = type
             End If
-            l_Block.Values(l_Day.DayOfYear - 1) = vals(i)
+            l_Block.Values(CInt((l_Time - l_BlockStart).TotalMinutes) \ l_Minutes) = vals(i)
         Next
         mChanged = True
         status = StatusOK
@@ -253,19 +262,33 @@ Public Class HecDssFile
         Return l_Parts
     End Function
 
-    Private Function DailyParts(ByVal pathname As String, ByRef status As Integer) As String()
+    ' The parts of a regular series' pathname, and in minutes its interval (the E part).
+    Private Function SeriesParts(ByVal pathname As String, ByRef minutes As Integer, ByRef status As Integer) As String()
         Dim l_Parts() As String = PathParts(pathname)
-        If mFileName Is Nothing OrElse l_Parts Is Nothing OrElse l_Parts(5).ToUpperInvariant() <> "1DAY" Then
+        Dim l_Match As Match = Regex.Match(If(l_Parts Is Nothing, "", l_Parts(5).ToUpperInvariant()), "^([0-9]{1,4})(MIN|HOUR|DAY)$")
+        minutes = If(l_Match.Success, CInt(l_Match.Groups(1).Value) * If(l_Match.Groups(2).Value = "MIN", 1, If(l_Match.Groups(2).Value = "HOUR", 60, 1440)), 0)
+        If mFileName Is Nothing OrElse minutes = 0 OrElse 1440 Mod minutes <> 0 Then
             status = StatusError
-            Report($"Can't use {pathname} as a daily series of an open file")
+            Report($"Can't use {pathname} as a regular series of an open file")
             Return Nothing
         End If
         Return l_Parts
     End Function
 
-    ' Pathname of the block of a daily series that holds the given year.
-    Private Shared Function BlockPath(ByVal parts() As String, ByVal year As Integer) As String
-        Return $"/{parts(1)}/{parts(2)}/{parts(3)}/01JAN{year:0000}/{parts(5)}/{parts(6)}/"
+    ' The time of value index of a series from start, cut to the interval.
+    Private Shared Function IntervalTime(ByVal start As Date, ByVal minutes As Integer, ByVal index As Integer) As Date
+        Dim l_Ticks As Long = TimeSpan.TicksPerMinute * minutes
+        Return New Date((start.Ticks \ l_Ticks + index) * l_Ticks)
+    End Function
+
+    ' The start of the block that holds time: its month, for a daily series its year.
+    Private Shared Function BlockStart(ByVal time As Date, ByVal minutes As Integer) As Date
+        Return New Date(time.Year, If(minutes < 1440, time.Month, 1), 1)
+    End Function
+
+    ' Pathname of the block of a series that starts at blockStart.
+    Private Shared Function BlockPath(ByVal parts() As String, ByVal blockStart As Date) As String
+        Return $"/{parts(1)}/{parts(2)}/{parts(3)}/{blockStart.ToString("ddMMMyyyy", CultureInfo.InvariantCulture).ToUpperInvariant()}/{parts(5)}/{parts(6)}/"
     End Function
 
     Private Sub Report(ByVal message As String)

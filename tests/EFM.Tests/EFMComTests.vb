@@ -118,6 +118,42 @@ Public Class EFMComTests
     End Sub
 
     <Fact>
+    Public Sub ComputeWATPlanTurnsAnHourlyPlanSeriesIntoDailyMeans()
+        WriteProject()
+        Dim strPlan As String = Path.Combine(mFolder, "plan.dss")
+        Dim strOutput As String = Path.Combine(mFolder, "output.dss")
+        ' 1-5 March 2000, hour h of day d flowing 10 (d + 1) + h: the days' means are 21.5 to 61.5.
+        Dim sngHourly() As Single = Enumerable.Range(0, 5 * 24).Select(Function(i) CSng(10 * (i \ 24 + 1) + i Mod 24)).ToArray
+        WriteDss(strPlan, "/R/LOC/FLOW//1HOUR/PLAN/", #3/1/2000#, sngHourly)
+        WriteDss(strPlan, "/R/LOC/STAGE//1HOUR/PLAN/", #3/1/2000#, sngHourly.Select(Function(v) v / 10).ToArray, "FT", "INST-VAL")
+        mEFM.Compute_WATPlan(mFolder, "River.efm", #3/1/2000#, "3/6/2000", "Plan", strPlan, strOutput, "/R/LOC/FLOW//1HOUR/PLAN/", "/R/LOC/STAGE//1HOUR/PLAN/", True)
+        WaitForCompute()
+        frmMain.DefInstance.Dispose()
+
+        Dim sngRead(4) As Single
+        Dim intStatus As Integer
+        Using objDss As New HecDssFile
+            objDss.ZOPEN(strOutput)
+            objDss.ZRRTS("/R/LOC/FLOW//1DAY/PLAN/", #3/1/2000#, sngRead, "", "", 0, intStatus)
+        End Using
+        Assert.Equal(New Single() {21.5, 31.5, 41.5, 51.5, 61.5}, sngRead)
+        Assert.Equal("41.5", Results().SelectSingleNode("/output/finalresults/FQrelationship[@name='Median']/dataset[@name='Plan']/QZ/@Q").Value)
+    End Sub
+
+    <Fact>
+    Public Sub AnEditInTheEditorOpenedOnTheRelationshipPageIsKeptAfterATabChange()
+        mEFM.openProject(WriteProject())
+        mEFM.editAlternative()
+        Dim frm As frmMain = frmMain.DefInstance
+        Assert.Equal(1, frm.SSTab1.SelectedIndex)
+        frm.txtSeasonLimit(2).Text = "03/03"
+        frm.SSTab1.SelectedIndex = 2
+        frm.SSTab1.SelectedIndex = 1
+        frm.Dispose()
+        Assert.Equal("03/03", mEFM.LoadedModelData.CriterionByIndex(1).SeasonEnd)
+    End Sub
+
+    <Fact>
     Public Sub AMissingProjectLeavesNothingToComputeAndSaysSo()
         Assert.Throws(Of FileNotFoundException)(Sub() mEFM.openProject(Path.Combine(mFolder, "missing.efm")))
         mEFM.Compute(True)

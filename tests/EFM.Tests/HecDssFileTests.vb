@@ -54,6 +54,22 @@ Public Class HecDssFileTests
     End Sub
 
     <Fact>
+    Public Sub SubDailySeriesIsStoredInMonthlyBlocksAndReadAcrossTheMonthEnd()
+        Dim l_File As String = Path.Combine(mFolder, "in.dss")
+        Dim l_Vals(5) As Single
+        Dim l_Status As Integer
+        Dim l_Catalog As String = Path.Combine(mFolder, "cat.dsc")
+        Using l_Dss As New HecDssFile
+            l_Dss.ZOPEN(l_File)
+            l_Dss.ZSRTS("/RIVER/GAGE/FLOW//15MIN/OBS/", #2/29/2000 11:30:00 PM#, New Single() {1, 2, 3, 4}, "CFS", "PER-AVG", 0, l_Status)
+            Assert.Equal(1, l_Dss.ZRRTS("/RIVER/GAGE/FLOW//15MIN/OBS/", #2/29/2000 11:10:00 PM#, l_Vals, "", "", 0, l_Status))
+            l_Dss.MakeCat(l_Catalog)
+        End Using
+        Assert.Equal(New Single() {-901, -901, 1, 2, 3, 4}, l_Vals)
+        Assert.Equal({"1 T1 RIVER|GAGE|FLOW|01FEB2000|15MIN|OBS", "2 T2 RIVER|GAGE|FLOW|01MAR2000|15MIN|OBS"}, ParseCatalog(l_Catalog).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub RatingCurveIsStoredAndReadAsPairedData()
         Dim l_File As String = Path.Combine(mFolder, "rating.dss")
         Dim l_Status As Integer
@@ -117,7 +133,7 @@ Public Class HecDssFileTests
     End Sub
 
     <Fact>
-    Public Sub ForeignFileAndNonDailyPathAreRefused()
+    Public Sub ForeignFileAndIrregularPathAreRefused()
         Dim l_File As String = Path.Combine(mFolder, "other.dss")
         IO.File.WriteAllText(l_File, "ZDSS binary")
         Dim l_Status As Integer
@@ -125,7 +141,8 @@ Public Class HecDssFileTests
             l_Dss.SuppressErrors = True
             Assert.NotEqual(0, l_Dss.ZOPEN(l_File))
             Assert.Equal(0, l_Dss.ZOPEN(Path.Combine(mFolder, "new.dss")))
-            Assert.True(l_Dss.ZRRTS("/RIVER/GAGE/FLOW//1HOUR/OBS/", #1/1/2000#, New Single(3) {}, "", "", 0, l_Status) > 5)
+            Assert.True(l_Dss.ZRRTS("/RIVER/GAGE/FLOW//IR-MONTH/OBS/", #1/1/2000#, New Single(3) {}, "", "", 0, l_Status) > 5)
+            Assert.True(l_Dss.ZRRTS("/RIVER/GAGE/FLOW//7MIN/OBS/", #1/1/2000#, New Single(3) {}, "", "", 0, l_Status) > 5)
         End Using
         Assert.Equal("ZDSS binary", IO.File.ReadAllText(l_File))
     End Sub
