@@ -196,10 +196,10 @@ Partial Public Class frmHDF5ImportRegime
         chkDateTimeEndColRow.Checked = hdf.InputDateAndTimeHDFTableNameColumnRowUseEnd
         txtDateTimeEndOnColRow.Text = CStr(hdf.InputDateAndTimeHDFTableNameColumnRowEnd)
 
-        If hdf.InputTimesSeriesTables.Count > 0 Then SetTable(txtTimeSeriesTableName1, txtDataTypeTable1, hdf.InputTimesSeriesTables(0))
+        If hdf.InputTimesSeriesTables.Count > 0 Then SetTable(txtTimeSeriesTableName1, txtDataTypeTable1, txtUnitsTable1, hdf.InputTimesSeriesTables(0))
         If hdf.InputTimesSeriesTables.Count > 1 Then
             SelectComboValue(cboTimeSeriesTables, 1)
-            SetTable(txtTimeSeriesTableName2, txtDataTypeTable2, hdf.InputTimesSeriesTables(1))
+            SetTable(txtTimeSeriesTableName2, txtDataTypeTable2, txtUnitsTable2, hdf.InputTimesSeriesTables(1))
         End If
         HandleTimeSeriesTableCombo()
 
@@ -224,10 +224,11 @@ Partial Public Class frmHDF5ImportRegime
         End With
     End Sub
 
-    Private Sub SetTable(ByVal txtTable As TextBox, ByVal txtDataType As TextBox, ByVal table As HDF5TimeSeriesTable)
+    Private Sub SetTable(ByVal txtTable As TextBox, ByVal txtDataType As TextBox, ByVal txtUnits As TextBox, ByVal table As HDF5TimeSeriesTable)
         txtTable.Tag = New HDF5Dataset With {.Path = table.Name, .Rows = table.Rows, .Cols = table.Columns, .DataType = table.TableType}
         txtTable.Text = GetHDFTableName(table.Name)
         txtDataType.Text = table.TableType
+        txtUnits.Text = table.Units
     End Sub
 
     Private Sub SetPeriodPicker(ByVal picker As DateTimePicker, ByVal text As String)
@@ -407,8 +408,8 @@ Partial Public Class frmHDF5ImportRegime
             .InputDateAndTimeHDFTableNameColumnRowUseEnd = chkDateTimeEndColRow.Checked
             .InputDateAndTimeHDFTableNameColumnRowEnd = CInt(Val(txtDateTimeEndOnColRow.Text))
 
-            .InputTimesSeriesTables.Add(TableOf(CType(txtTimeSeriesTableName1.Tag, HDF5Dataset)))
-            If IsTwoVariables() Then .InputTimesSeriesTables.Add(TableOf(CType(txtTimeSeriesTableName2.Tag, HDF5Dataset)))
+            .InputTimesSeriesTables.Add(TableOf(CType(txtTimeSeriesTableName1.Tag, HDF5Dataset), txtDataTypeTable1, txtUnitsTable1))
+            If IsTwoVariables() Then .InputTimesSeriesTables.Add(TableOf(CType(txtTimeSeriesTableName2.Tag, HDF5Dataset), txtDataTypeTable2, txtUnitsTable2))
 
             With .InputTimeSeriesValues
                 .ColumnRowsUseRows = optTSVRows.Checked
@@ -439,8 +440,11 @@ Partial Public Class frmHDF5ImportRegime
         Return hdf
     End Function
 
-    Private Function TableOf(ByVal ds As HDF5Dataset) As HDF5TimeSeriesTable
-        Return New HDF5TimeSeriesTable With {.Name = ds.Path, .Rows = ds.Rows, .Columns = ds.Cols, .TableType = ds.DataType}
+    ''' <summary>
+    ''' The table of the dataset with the data type and units as the boxes show them.
+    ''' </summary>
+    Private Function TableOf(ByVal ds As HDF5Dataset, ByVal txtDataType As TextBox, ByVal txtUnits As TextBox) As HDF5TimeSeriesTable
+        Return New HDF5TimeSeriesTable With {.Name = ds.Path, .Rows = ds.Rows, .Columns = ds.Cols, .TableType = txtDataType.Text.Trim, .Units = txtUnits.Text.Trim}
     End Function
 
     ''' <summary>
@@ -736,7 +740,7 @@ Partial Public Class frmHDF5ImportRegime
         cboFirstLast.SelectedIndexChanged, dtFrom.ValueChanged, dtTo.ValueChanged, dtStart.ValueChanged, dtEnd.ValueChanged,
         txtTimeFrom.TextChanged, txtTimeTo.TextChanged, txtDateTimeStartOnColRow.TextChanged, txtDateTimeEndOnColRow.TextChanged,
         txtNumberTimeStepToSkip.TextChanged, txtTSVStartOn.TextChanged, txtFlowRegimeNamingInteger.TextChanged,
-        txtFlowRegimeNamingIdentifier.TextChanged, txtFlowRegimeNamingPrefix.TextChanged, txtGroupName.TextChanged
+        txtFlowRegimeNamingIdentifier.TextChanged, txtFlowRegimeNamingPrefix.TextChanged, txtGroupName.TextChanged, txtUnitsTable1.TextChanged, txtUnitsTable2.TextChanged
         If mButtonsEventsDisable Then Exit Sub
         ButtonsEnabled()
     End Sub
@@ -744,6 +748,14 @@ Partial Public Class frmHDF5ImportRegime
     Private Sub txtBoxInteger_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtTimeFrom.KeyPress, txtTimeTo.KeyPress,
         txtDateTimeEndOnColRow.KeyPress, txtDateTimeStartOnColRow.KeyPress, txtNumberTimeStepToSkip.KeyPress, txtTSVStartOn.KeyPress, txtFlowRegimeNamingInteger.KeyPress
         integerKeyPressPositive(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' The data type and units are kept in the project: the characters CheckKeyascii rejects can't be typed.
+    ''' </summary>
+    Private Sub txtTableAttributes_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtDataTypeTable1.KeyPress,
+        txtDataTypeTable2.KeyPress, txtUnitsTable1.KeyPress, txtUnitsTable2.KeyPress
+        If Not Char.IsControl(e.KeyChar) AndAlso CheckKeyascii(AscW(e.KeyChar)) = 0 Then e.Handled = True
     End Sub
 
     Private Sub txtTime_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtTimeFrom.Validating, txtTimeTo.Validating
@@ -754,7 +766,8 @@ Partial Public Class frmHDF5ImportRegime
 
     ''Use to validate input so only XML qualified characters are used
     Private Sub txtNames_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtFlowRegimeNamingIdentifier.Validating,
-        txtFlowRegimeNamingPrefix.Validating, txtGroupName.Validating
+        txtFlowRegimeNamingPrefix.Validating, txtGroupName.Validating, txtDataTypeTable1.Validating, txtDataTypeTable2.Validating, txtUnitsTable1.Validating,
+        txtUnitsTable2.Validating
         Dim aTextBox As TextBox = CType(sender, TextBox)
         Dim lstIllegal As New List(Of String)
         If HasIllegalXMLCharacters(aTextBox.Text, lstIllegal) Then
@@ -777,6 +790,11 @@ Partial Public Class frmHDF5ImportRegime
         Dim txt As TextBox = CType(sender, TextBox)
         Dim ds As HDF5Dataset = TryCast(txt.Tag, HDF5Dataset)
         If Not IsNothing(ds) Then ToolTip1.SetToolTip(txt, ds.Path)
+    End Sub
+
+    Private Sub txtDataType_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtDataTypeTable1.MouseHover, txtDataTypeTable2.MouseHover
+        Dim txt As TextBox = CType(sender, TextBox)
+        If txt.Text.Length > 0 Then ToolTip1.SetToolTip(txt, txt.Text)
     End Sub
 
     Private Sub optUseTableInHDF_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles optUseTableInHDF.MouseHover

@@ -222,12 +222,14 @@ Partial Public Class QZData
         Dim dates As List(Of Date) = transform.GetDatesHDF5Import(imp)
         If dates.Count < 2 Then Throw New InvalidDataException($"The HDF5 import of flow regime ""{TSIdentifier}"" has fewer than two dates.")
         mFirstDay = If(PeriodDate("starting"), dates(0).Date)
-        Dim last As Date = If(PeriodDate("ending"), dates(dates.Count - 1).Date)
+        ' The last day is the one the last reading closes: a reading at 00:00 closes the day before.
+        Dim last As Date = If(PeriodDate("ending"), dates(dates.Count - 1).AddTicks(-1).Date)
         mFlow = ReadHDF5Daily(transform, imp, 0, dates, last)
-        mFlowUnits = ""
+        mFlowUnits = imp.InputTimesSeriesTables(0).Units
         mStageUnits = ""
         If imp.InputTimesSeriesTables.Count > 1 AndAlso imp.InputTimesSeriesTables(1).Name.Length > 0 Then
             mStage = ReadHDF5Daily(transform, imp, 1, dates, last)
+            mStageUnits = imp.InputTimesSeriesTables(1).Units
         End If
     End Sub
 

@@ -154,22 +154,66 @@ Public Class HDF5ImportTests
             dtEnd.Value = #1/2/2001# : dtEnd.Checked = True
             Find(Of Button)(frm, "cmdApply").PerformClick()
         End Using
-        model.AddCriterion("FQ")
-        With model.CriterionByIndex(1)
-            .SeasonalLimitWanted = True : .SeasonStart = "01/01" : .SeasonEnd = "01/02"
-            .TimeSeriesSpec.Wanted(0) = True : .TimeSeriesSpec.ExceedancePct = 50 : .TimeSeriesSpec.AnalysisType = 0
-            .Options(Criterion.Processing.Arrays) = True
-        End With
 
-        Dim compute As EFMCompute = RunCompute(New EFMCompute With {.ModelData = model, .ProjectName = "Test"})
-
-        Assert.Equal("", compute.ErrorMessage)
-        Dim doc As New XmlDocument
-        doc.Load(compute.LastOutputXMLFilename)
+        Dim doc As XmlDocument = ComputeSeasonExceedance(model)
         For c As Integer = 0 To 2
             Dim strQ As String = doc.SelectSingleNode($"/output/finalresults/FQrelationship[@name='FQ']/dataset[@name='Q{c}']/QZ/@Q").Value
             Assert.Equal(c * 100 + 24.5, Double.Parse(strQ, CultureInfo.InvariantCulture), 3)
             Assert.Equal(c = 1, File.Exists(Path.Combine(mFolder, "out", "Arrays", $"FQ_Q{c}.xml")))
         Next
     End Sub
+
+    ' Without a period the regime ends on the day its last reading (3 Jan 00:00) closes, 2 Jan; its
+    ' flow is in the units typed for the table, CMS, which the project, not SI, turns into CFS.
+    <Fact>
+    Public Sub FlowRegimeFromHDF5EndsOnTheDayItsLastReadingClosesInTheUnitsTyped()
+        WriteInput()
+        Dim model As New ModelData With {.WorkingFolder = Path.Combine(mFolder, "out")}
+        Using frm As frmHDF5ImportRegime = ShowBatchAdd(model)
+            Find(Of CheckBox)(frm, "chkMakeActive").Checked = True
+            Find(Of TextBox)(frm, "txtUnitsTable1").Text = "CMS"
+            Find(Of Button)(frm, "cmdApply").PerformClick()
+        End Using
+
+        Dim dataset As XmlElement = ComputeSeasonExceedance(model).SelectSingleNode("/output/finalresults/FQrelationship[@name='FQ']/dataset[@name='Q0']")
+        Assert.Equal("01/02/2001", dataset.GetAttribute("ending"))
+        Assert.Equal(24.5 / 0.028316846592, Double.Parse(dataset.SelectSingleNode("QZ/@Q").Value, CultureInfo.InvariantCulture), 2)
+    End Sub
+
+    ' Typed over what the picked table gave, the data type and units are saved in the project and
+    ' shown again when the regime is edited.
+    <Fact>
+    Public Sub DataTypeAndUnitsTypedAreSavedAndShownWhenTheRegimeIsEdited()
+        WriteInput()
+        Dim model As New ModelData
+        Using frm As frmHDF5ImportRegime = ShowBatchAdd(model)
+            Find(Of TextBox)(frm, "txtDataTypeTable1").Text = "PER-AVER"
+            Find(Of TextBox)(frm, "txtUnitsTable1").Text = "CMS"
+            Find(Of Button)(frm, "cmdApply").PerformClick()
+        End Using
+        model.WriteTo(Path.Combine(mFolder, "River.efm"))
+        Dim saved As New ModelData
+        saved.ReadFrom(Path.Combine(mFolder, "River.efm"))
+
+        Using frm As New frmHDF5ImportRegime(mFolder, saved.QZData(1), 1) With {.ModelData = saved}
+            frm.Show()
+            Assert.Equal({"PER-AVER", "CMS"}, {Find(Of TextBox)(frm, "txtDataTypeTable1").Text, Find(Of TextBox)(frm, "txtUnitsTable1").Text})
+        End Using
+    End Sub
+
+    ' The one relationship of the runs: the 50 % exceedance of 1 and 2 Jan, with its arrays; the
+    ' results of the run, which must end without an error.
+    Private Function ComputeSeasonExceedance(model As ModelData) As XmlDocument
+        model.AddCriterion("FQ")
+        With model.CriterionByIndex(1)
+            .SeasonalLimitWanted = True : .SeasonStart = "01/01" : .SeasonEnd = "01/02"
+            .TimeSeriesSpec.Wanted(0) = True : .TimeSeriesSpec.ExceedancePct = 50 : .TimeSeriesSpec.AnalysisType = 0
+            .Options(Criterion.Processing.Arrays) = True
+        End With
+        Dim compute As EFMCompute = RunCompute(New EFMCompute With {.ModelData = model, .ProjectName = "Test"})
+        Assert.Equal("", compute.ErrorMessage)
+        Dim doc As New XmlDocument
+        doc.Load(compute.LastOutputXMLFilename)
+        Return doc
+    End Function
 End Class
