@@ -30,6 +30,8 @@
   <xsl:variable name="results" select="/output/finalresults"/>
   <xsl:variable name="rels" select="$results/*[Options]"/>
   <xsl:variable name="regimes" select="$results/datasetinfo/dataset"/>
+  <!-- One of each sum a relationship with Ecovalue summation wrote: summation, paired, total. -->
+  <xsl:variable name="sums" select="$rels/dataset[@summation][1]/@summation | $rels/dataset[@paired][1]/@paired | $rels/dataset[@total][1]/@total"/>
 
   <xsl:template match="/">
     <html lang="{$lang}">
@@ -119,12 +121,12 @@
       <xsl:choose>
         <xsl:when test="$inverted = 'yes'">
           <tr><th>Flow regime</th><xsl:for-each select="$rels"><th><xsl:value-of select="@name"/></th></xsl:for-each>
-            <xsl:if test="$show = 'summation'"><th>Sum</th></xsl:if></tr>
+            <xsl:if test="$show = 'summation'"><xsl:for-each select="$sums"><th><xsl:value-of select="concat(name(), ': ', ../../@name)"/></th></xsl:for-each></xsl:if></tr>
           <xsl:for-each select="$regimes">
             <xsl:variable name="id" select="@id"/>
             <tr><th><xsl:value-of select="@name"/></th>
               <xsl:for-each select="$rels"><td><xsl:apply-templates select="dataset[@id = $id]" mode="cell"/></td></xsl:for-each>
-              <xsl:if test="$show = 'summation'"><td><xsl:call-template name="sum"><xsl:with-param name="id" select="$id"/></xsl:call-template></td></xsl:if>
+              <xsl:if test="$show = 'summation'"><xsl:for-each select="$sums"><td><xsl:call-template name="sum"><xsl:with-param name="id" select="$id"/></xsl:call-template></td></xsl:for-each></xsl:if>
             </tr>
           </xsl:for-each>
         </xsl:when>
@@ -137,7 +139,11 @@
             </tr>
           </xsl:for-each>
           <xsl:if test="$show = 'summation'">
-            <tr><th>Sum</th><xsl:for-each select="$regimes"><td><xsl:call-template name="sum"><xsl:with-param name="id" select="@id"/></xsl:call-template></td></xsl:for-each></tr>
+            <xsl:for-each select="$sums">
+              <xsl:variable name="sum" select="."/>
+              <tr><th><xsl:value-of select="concat(name(), ': ', ../../@name)"/></th>
+                <xsl:for-each select="$regimes"><td><xsl:call-template name="sum"><xsl:with-param name="id" select="@id"/><xsl:with-param name="sum" select="$sum"/></xsl:call-template></td></xsl:for-each></tr>
+            </xsl:for-each>
           </xsl:if>
         </xsl:otherwise>
       </xsl:choose>
@@ -161,10 +167,11 @@
     </xsl:choose>
   </xsl:template>
 
-  <!-- The sum of a flow regime's eco values over the relationships that have one. -->
+  <!-- A flow regime's value of one of the sums: the same attribute of its dataset. -->
   <xsl:template name="sum">
     <xsl:param name="id"/>
-    <xsl:call-template name="num"><xsl:with-param name="v" select="sum($rels/dataset[@id = $id][@ecovalue != -901]/@ecovalue)"/></xsl:call-template>
+    <xsl:param name="sum" select="."/>
+    <xsl:call-template name="num"><xsl:with-param name="v" select="$sum/../../dataset[@id = $id]/@*[name() = name($sum)]"/></xsl:call-template>
   </xsl:template>
 
   <!-- efmdatasummary.xml -->

@@ -391,9 +391,9 @@ Partial Public Class Criterion
 
     ''' <summary>The eco-health value at x on the curve (&lt;item flowfreq|flow value/&gt;), linear
     ''' between points and held at the end values; x is a flow, or for a lookup relationship an
-    ''' exceedance fraction. -901 for a missing x or an empty curve.</summary>
+    ''' exceedance fraction, read on the curve in percent (%X). -901 for a missing x or an empty curve.</summary>
     Public Function GetEcoValue(ByVal value As Single, ByVal source As QZData, ByVal isFrequency As Boolean) As Double
-        Return EcoValueOn(HypoPoints(), value)
+        Return EcoValueOn(HypoPoints(), If(isFrequency AndAlso value <> Missing, value * 100, value))
     End Function
 
     ''' <summary>The points of the eco-health curve, by x.</summary>

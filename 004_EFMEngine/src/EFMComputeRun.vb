@@ -96,6 +96,7 @@ Partial Public Class EFMCompute
             If mblnCancelRequested Then
                 Doing("User chose to cancel")
             Else
+                Summations()
                 PostProcess()
                 mblnAllOK = True
                 Percent(100)
@@ -377,6 +378,62 @@ Partial Public Class EFMCompute
         End If
         Doing("Evaluating " & crit.CriterionName)
         Return crit.Evaluate(regime, "")
+    End Function
+
+    ''' <summary>
+    ''' Each dataset of a relationship with Ecovalue summation on gets summation by the summation
+    ''' method, 0 (the only one): the sum of the regime's eco values over all relationships, Σe.
+    ''' A regime with pairings in the paired-data settings is a compound flow regime: its parts are
+    ''' its own eco value and that of each paired regime and relationship. With Apply paired dataset,
+    ''' paired is the parts combined by the numerical method; with Output total, total is the sum of
+    ''' the parts, and with Report parts each part is written too. Eco values of -901 are left out.
+    ''' </summary>
+    Private Sub Summations()
+        For Each crit As Criterion In mShells.Keys
+            If Not crit.Options(Criterion.Processing.Summations) Then Continue For
+            Dim analysis As MultivariateAnalysis = MultivariateAnalysis.FromXml(crit.EcoValueSummation)
+            For Each dataset As XmlElement In mShells(crit).SelectNodes("dataset")
+                Dim id As String = dataset.GetAttribute("id")
+                Dim values As List(Of Single) = EcoValues(mRawOutput.SelectNodes($"*[Options]/dataset[@id='{id}']"))
+                dataset.SetAttribute("summation", Txt(If(values.Count = 0, -901, values.Sum)))
+                Dim pairs As Dictionary(Of Integer, Integer) = Nothing
+                If Not analysis.Pairings.FlowRegimes.TryGetValue(CInt(id), pairs) OrElse pairs.Count = 0 Then Continue For
+                Dim parts As New List(Of XmlElement) From {dataset}
+                For Each pair As KeyValuePair(Of Integer, Integer) In pairs
+                    Dim part As XmlElement = CType(mRawOutput.SelectSingleNode($"*[Options][@id='{pair.Value}']/dataset[@id='{pair.Key}']"), XmlElement)
+                    If part IsNot Nothing Then parts.Add(part)
+                Next
+                values = EcoValues(parts)
+                If crit.ApplyPairedDataset Then dataset.SetAttribute("paired", Txt(Combine(values, analysis.NumricalMethod)))
+                If Not crit.OutputTotalsForWholeFlowRegime Then Continue For
+                dataset.SetAttribute("total", Txt(If(values.Count = 0, -901, values.Sum)))
+                If Not crit.ReportParts Then Continue For
+                For Each part As XmlElement In parts
+                    Dim elt As XmlElement = AppendNew(dataset, "part")
+                    elt.SetAttribute("flowregime", part.GetAttribute("name"))
+                    elt.SetAttribute("relationship", CType(part.ParentNode, XmlElement).GetAttribute("name"))
+                    elt.SetAttribute("ecovalue", If(part.HasAttribute("ecovalue"), part.GetAttribute("ecovalue"), "-901"))
+                Next
+            Next
+        Next
+    End Sub
+
+    ''' <summary>The eco values of the datasets, those without one (or -901) left out.</summary>
+    Private Shared Function EcoValues(ByVal datasets As IEnumerable) As List(Of Single)
+        Return datasets.Cast(Of XmlElement).Where(Function(d) d.HasAttribute("ecovalue")).Select(Function(d) Single.Parse(d.GetAttribute("ecovalue"), Inv)).Where(Function(v) v <> -901).ToList
+    End Function
+
+    ''' <summary>The parts' eco values e1..en combined by the numerical method: 0 product Πe,
+    ''' 1 product to the nth root (Πe)^(1/n), 2 mean Σe/n, 3 minimum; -901 for none.</summary>
+    Private Shared Function Combine(ByVal values As List(Of Single), ByVal method As Integer) As Single
+        If values.Count = 0 Then Return -901
+        Dim product As Double = values.Aggregate(1.0, Function(p, v) p * v)
+        Select Case method
+            Case 1 : Return CSng(product ^ (1 / values.Count))
+            Case 2 : Return values.Average
+            Case 3 : Return values.Min
+            Case Else : Return CSng(product)
+        End Select
     End Function
 
     ''' <summary>Writes efmoutput.xml and efmdatasummary.xml.</summary>

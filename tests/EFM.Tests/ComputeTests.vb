@@ -72,18 +72,33 @@ Public Class ComputeTests
             .SeasonStart = "12/30" : .SeasonEnd = "01/02"
             .TimeSeriesSpec.Wanted(1) = True : .TimeSeriesSpec.WaterYearStart = 2002 : .TimeSeriesSpec.WaterYearEnd = 2003
             .Options(Criterion.Processing.Arrays) = True
-            .Options(Criterion.Processing.EcoValue) = True
             .Options(Criterion.Processing.Confidence) = True
             .ConfidenceLevel = 4 : .IndexesSelected = "A"
             .EcoHealthOption = Criterion.enuEcoHealthDelta.eDeltaPositive
-            For Each l_Point As Integer() In {New Integer() {0, 0}, New Integer() {20, 1}}
-                Dim l_Item As XmlElement = .HypoCurve.OwnerDocument.CreateElement("item")
-                l_Item.SetAttribute("flowfreq", CStr(l_Point(0)))
-                l_Item.SetAttribute("value", CStr(l_Point(1)))
-                .HypoCurve.AppendChild(l_Item)
-            Next
         End With
+        SetCurve(l_Model.Criterion("Eco"), 20)
         Return l_Model
+    End Function
+
+    ' Eco values tracked on the curve (0, 0) - (x, 1).
+    Private Shared Sub SetCurve(ByVal crit As Criterion, ByVal x As Integer)
+        crit.Options(Criterion.Processing.EcoValue) = True
+        For Each l_Point As Integer() In {New Integer() {0, 0}, New Integer() {x, 1}}
+            Dim l_Item As XmlElement = crit.HypoCurve.OwnerDocument.CreateElement("item")
+            l_Item.SetAttribute("flowfreq", CStr(l_Point(0)))
+            l_Item.SetAttribute("value", CStr(l_Point(1)))
+            crit.HypoCurve.AppendChild(l_Item)
+        Next
+    End Sub
+
+    ' A lookup of flow 8, as Lookup, with the curve (0, 0) - (100 %, 1).
+    Private Shared Function LookupWithCurve(ByVal model As ModelData, ByVal name As String) As Criterion
+        Dim l_Crit As Criterion = Relationship(model, name)
+        With l_Crit.TimeSeriesSpec
+            .Wanted(4) = True : .LookupParam = 0 : .LookupType = 0 : .LookupValue = 8 : .AnalysisType = 0
+        End With
+        SetCurve(l_Crit, 100)
+        Return l_Crit
     End Function
 
     Private Shared Function Relationship(ByVal model As ModelData, ByVal name As String) As Criterion
@@ -104,6 +119,13 @@ Public Class ComputeTests
         RunCompute(l_Compute)
         yoImDone = l_Done
         Return l_Compute
+    End Function
+
+    Private Shared Function Output(ByVal model As ModelData) As XmlDocument
+        Dim l_Done As Boolean
+        Dim l_Doc As New XmlDocument
+        l_Doc.Load(ComputeProject(model, l_Done).LastOutputXMLFilename)
+        Return l_Doc
     End Function
 
     Private Shared Function Attr(ByVal doc As XmlDocument, ByVal xpath As String) As Double
@@ -202,5 +224,67 @@ Public Class ComputeTests
         Dim l_Compute As EFMCompute = ComputeProject(l_Model, l_Done)
         Assert.False(l_Done)
         Assert.Contains("03/02/2001", l_Compute.ErrorMessage)
+    End Sub
+
+    ' The exceedances of Base, 0.25 + 0.25 × 4.2 / 5.2, and Alt, 0.75, read on the curve in percent.
+    <Fact>
+    Public Sub ALookupReadsItsCurveInPercent()
+        Dim l_Model As ModelData = BuildProject(WriteInput())
+        LookupWithCurve(l_Model, "Curve")
+        Dim l_Doc As XmlDocument = Output(l_Model)
+        Assert.Equal(0.25 + 0.25 * 4.2 / 5.2, Attr(l_Doc, "/output/finalresults/TSrelationship[@name='Curve']/dataset[@name='Base']/@ecovalue"), 4)
+        Assert.Equal(0.75, Attr(l_Doc, "/output/finalresults/TSrelationship[@name='Curve']/dataset[@name='Alt']/@ecovalue"), 4)
+    End Sub
+
+    ' Eco, summation on, sums each regime's eco values of Eco and Curve; Curve, summation off,
+    ' has none; pairings without Apply paired dataset combine nothing. The Summation sheet shows them.
+    <Fact>
+    Public Sub EcovalueSummationSumsTheEcoValuesOfAllRelationships()
+        Dim l_Model As ModelData = BuildProject(WriteInput())
+        Dim l_Curve As Criterion = LookupWithCurve(l_Model, "Curve")
+        Dim l_Eco As Criterion = l_Model.Criterion("Eco")
+        l_Eco.Options(Criterion.Processing.Summations) = True
+        l_Eco.EcoValueSummation.InnerXml = $"<FlowRegime id='{l_Model.QZData(1).TSID}'><Pairing flowregime='{l_Model.QZData(2).TSID}' relationship='{l_Curve.ID}'/></FlowRegime>"
+        Dim l_Doc As XmlDocument = Output(l_Model)
+        Dim l_Sums As String = "/output/finalresults/TSrelationship[@name='Eco']/dataset"
+        Assert.Equal(0.225 + 0.25 + 0.25 * 4.2 / 5.2, Attr(l_Doc, l_Sums & "[@name='Base']/@summation"), 4)
+        Assert.Equal(0.45 + 0.75, Attr(l_Doc, l_Sums & "[@name='Alt']/@summation"), 4)
+        Assert.Null(l_Doc.SelectSingleNode("/output/finalresults/TSrelationship[@name='Curve']/dataset/@summation"))
+        Assert.Null(l_Doc.SelectSingleNode("//dataset/@paired"))
+
+        Dim l_Sheet As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "EFMbasicSummation.xsl")
+        Using l_Html As New StreamReader(EFM.TransformXML2(New XPath.XPathDocument(Path.Combine(mFolder, "out", "efmoutput.xml")), l_Sheet))
+            Assert.Matches("summation: Eco</th>\s*<td>0.677</td>\s*<td>1.2</td>", l_Html.ReadToEnd)
+        End Using
+    End Sub
+
+    ' Alt paired with Base's Eco in M0 to M3, one a numerical method: its parts are its own eco value
+    ' 0.75 and Base's 0.225. M0 writes their total and the parts, M1 the total alone.
+    <Fact>
+    Public Sub PairedDatasetsCombineByTheNumericalMethod()
+        Dim l_Model As ModelData = BuildProject(WriteInput())
+        For l_Method As Integer = 0 To 3
+            Dim l_Crit As Criterion = LookupWithCurve(l_Model, "M" & l_Method)
+            l_Crit.Options(Criterion.Processing.Summations) = True
+            l_Crit.ApplyPairedDataset = True
+            l_Crit.OutputTotalsForWholeFlowRegime = l_Method < 2
+            l_Crit.ReportParts = l_Method = 0
+            Dim l_Analysis As New MultivariateAnalysis With {.NumricalMethod = l_Method}
+            l_Analysis.Pairings.FlowRegimes.Add(l_Model.QZData(1).TSID, New Dictionary(Of Integer, Integer) From {{l_Model.QZData(2).TSID, l_Model.Criterion("Eco").ID}})
+            l_Crit.EcoValueSummation = l_Analysis.ToXml(New XmlDocument)
+        Next
+        Dim l_Doc As XmlDocument = Output(l_Model)
+        Dim l_Alt As String = "/output/finalresults/TSrelationship[@name='M{0}']/dataset[@name='Alt']/"
+        Dim l_Expected() As Double = {0.75 * 0.225, Math.Sqrt(0.75 * 0.225), (0.75 + 0.225) / 2, 0.225}
+        For l_Method As Integer = 0 To 3
+            Assert.Equal(l_Expected(l_Method), Attr(l_Doc, String.Format(l_Alt, l_Method) & "@paired"), 4)
+        Next
+        Assert.Null(l_Doc.SelectSingleNode("//dataset[@name='Base']/@paired"))
+        Assert.Equal(0.975, Attr(l_Doc, String.Format(l_Alt, 0) & "@total"), 4)
+        Assert.Equal(0.975, Attr(l_Doc, String.Format(l_Alt, 1) & "@total"), 4)
+        Assert.Null(l_Doc.SelectSingleNode(String.Format(l_Alt, 2) & "@total"))
+        Assert.Equal(0.225, Attr(l_Doc, String.Format(l_Alt, 0) & "part[@flowregime='Base'][@relationship='Eco']/@ecovalue"), 4)
+        Assert.Equal(2, l_Doc.SelectNodes(String.Format(l_Alt, 0) & "part").Count)
+        Assert.Null(l_Doc.SelectSingleNode(String.Format(l_Alt, 1) & "part"))
     End Sub
 End Class
