@@ -5,8 +5,8 @@
 ''' the end of the model with every setting. A relationship whose name the model already uses comes
 ''' in under a numbered name. What points into the other project is matched by name: the
 ''' relationship giving the water year (when it comes along), the geo tags (the model's tags of the
-''' same name) and the summation pairings (regimes and relationships of the same name); what has no
-''' match is dropped. Must be shown with the main window as owner.
+''' same name, with their values) and the summation pairings (regimes and relationships of the
+''' same name); what has no match is dropped. Must be shown with the main window as owner.
 ''' </summary>
 Public Class frmImportRelationship
     Inherits frmImportFlowRegimes
@@ -66,12 +66,17 @@ Public Class frmImportRelationship
                     .Wanted(3) = False
                 End If
             End With
-            ' Geo tags: the model's project tag of the same name.
+            ' Geo tags: the model's project tag of the same name, with the tag's values.
             Dim tags As New GeoQueryTags
+            Dim nodeGeo As XmlNode = objModel.GeoEFMData.GeoEFMNode
             For i As Integer = 1 To critSource.GeoQueryTags.Count
-                Dim intTagID As Integer = objModel.FindProjectTagID(critSource.GeoQueryTags(i).Name)
+                Dim strTag As String = critSource.GeoQueryTags(i).Name
+                Dim intTagID As Integer = objModel.FindProjectTagID(strTag)
                 If intTagID > 0 Then
-                    tags.Add(New GeoQueryTag With {.ID = intTagID, .Name = critSource.GeoQueryTags(i).Name})
+                    tags.Add(New GeoQueryTag With {.ID = intTagID, .Name = strTag})
+                    For Each elt As XmlElement In mSourceModel.GeoEFMData.GeoEFMNode.SelectNodes(String.Format("Tag[@relationship='{0}']", critSource.ID))
+                        If elt.InnerText = strTag Then CType(nodeGeo.AppendChild(nodeGeo.OwnerDocument.ImportNode(elt, True)), XmlElement).SetAttribute("relationship", CStr(critNew.ID))
+                    Next
                 End If
             Next
             critNew.GeoQueryTagsUpdate(tags)

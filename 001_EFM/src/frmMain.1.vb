@@ -491,12 +491,15 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Status line: shows the message, flashing it while Flash is True.
+    ''' Status line: shows the message, flashing it while Flash is True; the flash keeps its beat
+    ''' while the messages of a run follow each other.
     ''' </summary>
     Public Sub SetMessage(ByVal Message As String, ByVal Flash As Boolean)
         msg.Text = Message
-        msg.BackColor = System.Drawing.SystemColors.Control
-        msg.ForeColor = System.Drawing.SystemColors.ControlText
+        If Not Flash Then
+            msg.BackColor = System.Drawing.SystemColors.Control
+            msg.ForeColor = System.Drawing.SystemColors.ControlText
+        End If
         tmrFlashCancel.Enabled = Flash
         StatusBar1.Refresh()
     End Sub

@@ -464,17 +464,27 @@ Partial Public Class frmMain
         Return objLanguage
     End Function
 
-    ''' <summary>Opens a file of the language with the system's opener; a missing file is told.</summary>
+    ''' <summary>
+    ''' Opens a file of the language with the system's opener: a program is run, a document goes to
+    ''' the viewer (xdg-open on Linux, where Mono hands no document over); a missing file or viewer
+    ''' is told.
+    ''' </summary>
     Private Sub OpenLanguageFile(ByVal strFile As String)
         If Len(strFile) = 0 OrElse Not File.Exists(strFile) Then
             '<ID = 00546/>File not found
             MessageBox.Show(String.Format("{0}: {1}", EFM_RM.GetString("00546"), strFile), EFM_RM.GetString("00029"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
         End If
+        Dim psi As New ProcessStartInfo(strFile) With {.UseShellExecute = True}
+        If Environment.OSVersion.Platform = PlatformID.Unix AndAlso Not strFile.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then
+            psi = New ProcessStartInfo("xdg-open", String.Format("""{0}""", strFile)) With {.UseShellExecute = False}
+        End If
         Try
-            Process.Start(New ProcessStartInfo(strFile) With {.UseShellExecute = True})
+            Process.Start(psi)
         Catch ex As Exception When TypeOf ex Is System.ComponentModel.Win32Exception OrElse TypeOf ex Is InvalidOperationException
-            MessageBox.Show(String.Format("{0}{1}{2}", strFile, vbCrLf, ex.Message), EFM_RM.GetString("00029"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            '<ID = 01504/>No program to open this file was found
+            Dim strWhy As String = If(psi.UseShellExecute, ex.Message, String.Format("{0} ({1}).", EFM_RM.GetString("01504"), psi.FileName))
+            MessageBox.Show(String.Format("{0}{1}{2}", strFile, vbCrLf, strWhy), EFM_RM.GetString("00029"), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 #End Region

@@ -68,8 +68,9 @@ Partial Public Class EFMCompute
         Raise(Sub() RaiseEvent LatelyDoing(message))
     End Sub
 
-    Private Sub Status(ByVal message As String)
-        Raise(Sub() RaiseEvent StatusMessage(message, False))
+    ''' <summary>The status of a running step flashes, so that a click on it cancels the run.</summary>
+    Private Sub Status(ByVal message As String, Optional ByVal flash As Boolean = True)
+        Raise(Sub() RaiseEvent StatusMessage(message, flash))
     End Sub
 
     Private Sub Percent(ByVal value As Single)
@@ -95,19 +96,20 @@ Partial Public Class EFMCompute
             EvaluateAll()
             If mblnCancelRequested Then
                 Doing("User chose to cancel")
+                Status("Computation cancelled", False)
             Else
                 Summations()
                 PostProcess()
                 mblnAllOK = True
                 Percent(100)
-                Status("Completed")
+                Status("Completed", False)
                 Raise(Sub() RaiseEvent YoImDone())
                 Doing("")
             End If
         Catch ex As Exception
             mstrErrorMessage = ex.Message & " (" & mDoing & ")"
             Log(mstrErrorMessage)
-            Status(mstrErrorMessage)
+            Status(mstrErrorMessage, False)
         Finally
             For Each regime As QZData In mRegimes
                 regime.ReleaseData()

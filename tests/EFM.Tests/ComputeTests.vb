@@ -1,4 +1,5 @@
 Imports System.Globalization
+Imports System.Threading
 Imports EFMEngine
 
 Public Class ComputeTests
@@ -201,6 +202,27 @@ Public Class ComputeTests
         Assert.False(l_Compute.AllOK)
         Assert.Contains(Path.Combine(mFolder, "nowhere.dss"), l_Compute.ErrorMessage)
         Assert.False(File.Exists(Path.Combine(mFolder, "out", "efmoutput.xml")))
+    End Sub
+
+    ' A running step's status flashes, the call to cancel; the cancel ends the run and says so. Without a
+    ' window's context the run goes on within Init_Now, so the cancel comes at its next step.
+    <Fact>
+    Public Sub TheStatusOfARunFlashesAndACancelSaysSo()
+        Dim l_Compute As New EFMCompute With {.BackgroundImageFileName = "", .OutputDSSFile = "", .ProjectName = "Test", .ModelData = BuildProject(WriteInput())}
+        Dim l_Statuses As New List(Of String)
+        AddHandler l_Compute.StatusMessage, Sub(message As String, flash As Boolean)
+                                                 l_Statuses.Add(message & If(flash, " (flashing)", ""))
+                                                 If flash Then l_Compute.Cancel()
+                                             End Sub
+        Dim l_Context As SynchronizationContext = SynchronizationContext.Current
+        SynchronizationContext.SetSynchronizationContext(Nothing)
+        Try
+            l_Compute.Init_Now()
+        Finally
+            SynchronizationContext.SetSynchronizationContext(l_Context)
+        End Try
+        Assert.Equal({"Reading from time series record ""Base"" (flashing)", "Computation cancelled"}, l_Statuses)
+        Assert.False(l_Compute.AllOK)
     End Sub
 
     ' A day holding the project's own missing code is missing before the flow is turned into SI units.

@@ -34,13 +34,6 @@ Public Class MainFileTests
         Return MenuEntry(mMain, strName)
     End Function
 
-    ' A file dialog: the file name typed in its name box, then Open or Save.
-    Private Shared Sub ChooseFile(frm As Form, strFile As String)
-        AllControls(frm).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
-        Dim cmd As Button = If(ButtonCaptioned(frm, "Save"), ButtonCaptioned(frm, "Open"))
-        cmd.PerformClick()
-    End Sub
-
     Private Sub ClickMenu(strMenu As String, fill As Action(Of Form))
         ClickWithDialogs(mMain, Sub() MenuItem(strMenu).PerformClick(), fill)
     End Sub

@@ -160,6 +160,37 @@ Public Class RelationshipTests
     End Sub
 
     <Fact>
+    Public Sub AnImportedRelationshipKeepsItsTagValues()
+        Dim objOther As New ModelData
+        objOther.ProjectTags.Add("Depth", New ProjectTag With {.ID = 1, .Name = "Depth"})
+        objOther.CriterionByIndex(objOther.AddCriterion("Riffle")).GeoQueryTags.Add(New GeoQueryTag With {.ID = 1, .Name = "Depth"})
+        Dim eltTag As XmlElement = CType(objOther.GeoEFMData.GeoEFMNode.AppendChild(objOther.GeoEFMData.GeoEFMNode.OwnerDocument.CreateElement("Tag")), XmlElement)
+        eltTag.SetAttribute("relationship", CStr(objOther.CriterionByIndex(1).ID))
+        eltTag.SetAttribute("description", "upper reach")
+        eltTag.InnerText = "Depth"
+        Dim strOther As String = Path.Combine(mFolder, "other.efm")
+        objOther.WriteTo(strOther)
+        Model.ProjectTags.Add("Depth", New ProjectTag With {.ID = 1, .Name = "Depth"})
+
+        ClickWithDialogs(mMain, Sub() MenuItem("mnuEditRelationshipImport").PerformClick(),
+                                Sub(frm)
+                                    If TypeOf frm IsNot frmImportRelationship Then
+                                        ChooseFile(frm, strOther)
+                                        Exit Sub
+                                    End If
+                                    frm.BeginInvoke(Sub()
+                                                        Find(Of Button)(frm, "cmdBrowse").PerformClick()
+                                                        Find(Of ListBox)(frm, "lstSource").SelectedIndex = 0
+                                                        Find(Of Button)(frm, "cmdAdd").PerformClick()
+                                                        Find(Of Button)(frm, "cmdOK").PerformClick()
+                                                    End Sub)
+                                End Sub)
+        Ctl(Of ComboBox)("cmbCriterionSelector").SelectedIndex = 2
+        Assert.Equal("Riffle", mMain.mobjEFM.CurrentCriterion.CriterionName)
+        Assert.Equal("upper reach", mMain.txtTagLabel(0).Text)
+    End Sub
+
+    <Fact>
     Public Sub DuplicateCopiesEverySetting()
         Ctl(Of TextBox)("txtCriterionDescription").Text = "Original"
         Ctl(Of CheckBox)("chkSeasonWanted").Checked = True

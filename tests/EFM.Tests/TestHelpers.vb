@@ -38,6 +38,13 @@ Module TestHelpers
         Return AllControls(ctl).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = strText)
     End Function
 
+    ' A file dialog: the file name typed in its name box, then Open or Save.
+    Public Sub ChooseFile(frm As Form, strFile As String)
+        AllControls(frm).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
+        Dim cmd As Button = If(ButtonCaptioned(frm, "Save"), ButtonCaptioned(frm, "Open"))
+        cmd.PerformClick()
+    End Sub
+
     ' The menu entry of that name at any depth, or Nothing. Mono's Items.Find looks below an entry
     ' only when the entry itself has the name.
     Public Function MenuEntry(frm As Form, strName As String) As ToolStripItem
