@@ -257,7 +257,7 @@ Partial Public Class EFMCompute
                 dataset.SetAttribute("diagnostic", errmsg)
                 dataset.SetAttribute("hypothesis", "n/a")
                 ' A lookup outside the data gives its exceedance in percent as the diagnostic.
-                If crit.TimeSeriesSpec.HandleOutOfRange0Or100 AndAlso IsNumeric(errmsg) Then
+                If track AndAlso crit.TimeSeriesSpec.HandleOutOfRange0Or100 AndAlso IsNumeric(errmsg) Then
                     regime.EcoValue = CSng(crit.GetEcoValue(CSng(CDbl(errmsg) / 100), regime, True))
                     dataset.SetAttribute("ecovalue", Txt(regime.EcoValue))
                     If mRefEco.ContainsKey(crit) AndAlso Not regime.IsReference Then

@@ -129,11 +129,12 @@ Public Class ModelData
         Return mRecords.Count
     End Function
 
-    ''' <summary>Removes regime i and its membership of every group.</summary>
+    ''' <summary>Removes regime i, its membership of every group and the pairings that name it.</summary>
     Public Sub RemoveTimeSeriesRecord(ByVal i As Integer)
         Dim id As Integer = mRecords(i - 1).TSID
         mRecords.RemoveAt(i - 1)
         RemoveGroupMember(FlowRegimeGroups, BaseEnums.GroupKind.FlowRegimes, id)
+        RemovePairings($"FlowRegime[@id='{id}'] | FlowRegime/Pairing[@flowregime='{id}']")
     End Sub
 
     Public Sub RenameTimeSeriesRecord(ByVal i As Integer, ByVal newName As String)
@@ -216,14 +217,15 @@ Public Class ModelData
         Return mCriteria.Count
     End Function
 
-    ''' <summary>Removes relationship i and its group memberships; a relationship whose water year
-    ''' came from it no longer has one.</summary>
+    ''' <summary>Removes relationship i, its group memberships and the pairings that name it; a
+    ''' relationship whose water year came from it no longer has one.</summary>
     Public Sub RemoveCriterion(ByVal i As Integer)
         Dim priors = PriorCriteria()
         Dim removed = mCriteria(i - 1)
         mCriteria.RemoveAt(i - 1)
         RestorePriorCriteria(priors)
         RemoveGroupMember(RelationshipGroups, BaseEnums.GroupKind.Relationships, removed.ID)
+        RemovePairings($"FlowRegime/Pairing[@relationship='{removed.ID}']")
     End Sub
 
     Public Sub RenameCriterion(ByVal i As Integer, ByVal newName As String)
@@ -267,6 +269,16 @@ Public Class ModelData
         Next
         Return priors
     End Function
+
+    ''' <summary>Drops the nodes of every relationship's summation settings (its pairings) that the
+    ''' XPath selects.</summary>
+    Private Sub RemovePairings(ByVal xpath As String)
+        For Each c In mCriteria.Where(Function(q) q.EcoValueSummation IsNot Nothing)
+            For Each node As XmlNode In c.EcoValueSummation.SelectNodes(xpath).Cast(Of XmlNode).ToList
+                node.ParentNode.RemoveChild(node)
+            Next
+        Next
+    End Sub
 
     Private Sub RestorePriorCriteria(ByVal priors As Dictionary(Of EFMEngine.Criterion, EFMEngine.Criterion))
         For Each pair In priors

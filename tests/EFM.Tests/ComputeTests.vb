@@ -249,13 +249,19 @@ Public Class ComputeTests
     End Sub
 
     ' The exceedances of Base, 0.25 + 0.25 × 4.2 / 5.2, and Alt, 0.75, read on the curve in percent.
+    ' A lookup of flow 1000, above all data, handled as 0 or 100 but tracking no eco value, has none.
     <Fact>
-    Public Sub ALookupReadsItsCurveInPercent()
+    Public Sub ALookupReadsItsCurveInPercentAndOneThatTracksNoneHasNoEcoValue()
         Dim l_Model As ModelData = BuildProject(WriteInput())
         LookupWithCurve(l_Model, "Curve")
+        With LookupWithCurve(l_Model, "Above")
+            .Options(Criterion.Processing.EcoValue) = False
+            .TimeSeriesSpec.LookupValue = 1000 : .TimeSeriesSpec.HandleOutOfRange0Or100 = True
+        End With
         Dim l_Doc As XmlDocument = Output(l_Model)
         Assert.Equal(0.25 + 0.25 * 4.2 / 5.2, Attr(l_Doc, "/output/finalresults/TSrelationship[@name='Curve']/dataset[@name='Base']/@ecovalue"), 4)
         Assert.Equal(0.75, Attr(l_Doc, "/output/finalresults/TSrelationship[@name='Curve']/dataset[@name='Alt']/@ecovalue"), 4)
+        Assert.Equal(2, l_Doc.SelectNodes("/output/finalresults/TSrelationship[@name='Above']/dataset[@diagnostic='0'][@hypothesis='n/a'][not(@ecovalue)]").Count)
     End Sub
 
     ' Eco, summation on, sums each regime's eco values of Eco and Curve; Curve, summation off,

@@ -139,9 +139,15 @@ Public Class ModelDataTests
         l_Relationships.AddMember(GroupKind.Relationships, l_Model.GetCriterionID("RB"))
         l_Model.RelationshipGroups.Add("r", l_Relationships)
         l_Model.CriterionByIndex(3).TimeSeriesSpec.PriorCriterionNumber = 2
+        ' RA pairs regime A with B through RC and C through RB, and C with A through RC.
+        Dim l_Summation As XmlElement = l_Model.Criterion("RA").EcoValueSummation
+        l_Summation.InnerXml = "<FlowRegime id='1'><Pairing flowregime='2' relationship='3'/><Pairing flowregime='3' relationship='2'/></FlowRegime>" &
+            "<FlowRegime id='2'><Pairing flowregime='1' relationship='3'/></FlowRegime><FlowRegime id='3'><Pairing flowregime='1' relationship='3'/></FlowRegime>"
+        Dim l_Pairings = Function() MultivariateAnalysis.FromXml(l_Summation).Pairings.FlowRegimes.SelectMany(Function(r) r.Value.Select(Function(p) $"{r.Key}:{p.Key}-{p.Value}"))
 
         l_Model.RemoveTimeSeriesRecord(2)
         Assert.Equal({3}, l_Regimes.GroupMembers(GroupKind.FlowRegimes).Values.Cast(Of GroupMember).Select(Function(m) m.MemberID))
+        Assert.Equal({"1:3-2", "3:1-3"}, l_Pairings())
         Assert.Equal(4, l_Model.TimeSeriesID(l_Model.AddTimeSeriesRecord("D")))
         Assert.Throws(Of ArgumentException)(Sub() l_Model.RenameTimeSeriesRecord(2, "a"))
         l_Model.RenameTimeSeriesRecord(2, "C2")
@@ -156,6 +162,7 @@ Public Class ModelDataTests
         l_Model.RemoveCriterion(1)
         Assert.Equal(0, l_Model.CriterionByIndex(2).TimeSeriesSpec.PriorCriterionNumber)
         Assert.Equal(0, l_Relationships.GroupMembers(GroupKind.Relationships).Count)
+        Assert.Equal({"3:1-3"}, l_Pairings())
         Assert.Equal(4, l_Model.CriterionByIndex(l_Model.DuplicateCriterion(1, "RA copy")).ID)
         Assert.Equal({"RA", "RC", "RA copy"}, l_Model.CriterionNames.Values.Cast(Of String))
     End Sub
