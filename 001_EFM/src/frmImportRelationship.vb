@@ -66,16 +66,21 @@ Public Class frmImportRelationship
                     .Wanted(3) = False
                 End If
             End With
-            ' Geo tags: the model's project tag of the same name, with the tag's values.
+            ' Geo tags: the model's project tag of the same name (any case), with the tag's values
+            ' under the model's spelling of it.
             Dim tags As New GeoQueryTags
             Dim nodeGeo As XmlNode = objModel.GeoEFMData.GeoEFMNode
             For i As Integer = 1 To critSource.GeoQueryTags.Count
                 Dim strTag As String = critSource.GeoQueryTags(i).Name
                 Dim intTagID As Integer = objModel.FindProjectTagID(strTag)
                 If intTagID > 0 Then
-                    tags.Add(New GeoQueryTag With {.ID = intTagID, .Name = strTag})
+                    Dim strModelTag As String = objModel.ProjectTags.Values.Cast(Of ProjectTag).First(Function(t) t.ID = intTagID).Name
+                    tags.Add(New GeoQueryTag With {.ID = intTagID, .Name = strModelTag})
                     For Each elt As XmlElement In mSourceModel.GeoEFMData.GeoEFMNode.SelectNodes(String.Format("Tag[@relationship='{0}']", critSource.ID))
-                        If elt.InnerText = strTag Then CType(nodeGeo.AppendChild(nodeGeo.OwnerDocument.ImportNode(elt, True)), XmlElement).SetAttribute("relationship", CStr(critNew.ID))
+                        If elt.InnerText <> strTag Then Continue For
+                        Dim eltNew As XmlElement = CType(nodeGeo.AppendChild(nodeGeo.OwnerDocument.ImportNode(elt, True)), XmlElement)
+                        eltNew.SetAttribute("relationship", CStr(critNew.ID))
+                        eltNew.InnerText = strModelTag
                     Next
                 End If
             Next

@@ -49,7 +49,7 @@ Module Program
             .StatisticalQueryWanted(Criterion.QueryOptions.AsInteger) = True : .DurationDays = 7 : .DurationType = 0 : .DurationCompute = 0
             .TimeSeriesSpec.Wanted(0) = True : .TimeSeriesSpec.ExceedancePct = 80
         End With
-        With AddRelationship(model, "Spawning recession", "The fastest fall of flow in a day while fish spawn", "05/15", "06/30")
+        With AddRelationship(model, "Spawning recession", "The mean fall of flow in a day while fish spawn, and the share of days it falls 10 cfs or more", "05/15", "06/30")
             .StatisticalQueryWanted(Criterion.QueryOptions.Detailed) = True
             .RateOfChangeDays = 1 : .RateOfChangeValue = 10 : .RateOfChangeParam = 1 : .RateOfChangeCalcType = 1
         End With

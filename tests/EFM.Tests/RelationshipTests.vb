@@ -170,7 +170,7 @@ Public Class RelationshipTests
         eltTag.InnerText = "Depth"
         Dim strOther As String = Path.Combine(mFolder, "other.efm")
         objOther.WriteTo(strOther)
-        Model.ProjectTags.Add("Depth", New ProjectTag With {.ID = 1, .Name = "Depth"})
+        Model.ProjectTags.Add("depth", New ProjectTag With {.ID = 1, .Name = "depth"})
 
         ClickWithDialogs(mMain, Sub() MenuItem("mnuEditRelationshipImport").PerformClick(),
                                 Sub(frm)
@@ -188,6 +188,20 @@ Public Class RelationshipTests
         Ctl(Of ComboBox)("cmbCriterionSelector").SelectedIndex = 2
         Assert.Equal("Riffle", mMain.mobjEFM.CurrentCriterion.CriterionName)
         Assert.Equal("upper reach", mMain.txtTagLabel(0).Text)
+
+        ' The model's tag renamed in the Geoquery tags window takes the imported value along.
+        ClickWithDialogs(mMain, Sub() MenuItem("mnuEditGeoqueryTags").PerformClick(),
+                                Sub(frm)
+                                    If frm.Name = "frmRename" Then
+                                        TypeName(frm, "Pools")
+                                        Exit Sub
+                                    End If
+                                    frm.BeginInvoke(Sub()
+                                                        Find(Of Button)(frm, "cmdRename").PerformClick()
+                                                        Find(Of Button)(frm, "cmdOK").PerformClick()
+                                                    End Sub)
+                                End Sub)
+        Assert.Equal({"Pools", "upper reach"}, {mMain.txtTag(0).Text, mMain.txtTagLabel(0).Text})
     End Sub
 
     <Fact>
