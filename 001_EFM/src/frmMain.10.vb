@@ -217,10 +217,15 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' A click on the status line stops its flashing; a flashing message of a running
-    ''' recalculation is the call to cancel it, so the click cancels the run.
+    ''' recalculation is the call to cancel it, so the click cancels the run, this window's own or
+    ''' a host's, whose FrmCancellerNew this window owns.
     ''' </summary>
     Private Sub msg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles msg.Click
-        If tmrFlashCancel.Enabled AndAlso Not IsNothing(mfrmCanceller) AndAlso mfrmCanceller.Visible Then mfrmCanceller.Cancel()
+        If tmrFlashCancel.Enabled Then
+            For Each frm As FrmCancellerNew In OwnedForms.OfType(Of FrmCancellerNew)()
+                If frm.Visible Then frm.Cancel()
+            Next
+        End If
         SetMessage(msg.Text, False)
     End Sub
 #End Region

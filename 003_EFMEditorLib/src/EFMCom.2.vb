@@ -15,6 +15,10 @@ Partial Public Class EFMCom
     Private Sub TransFormSeries1Day(ByRef InputDSSFile As String, ByRef pn As clsDom2Dss.typPathname, ByRef datStarting As Date, ByRef datEnding As Date, ByRef sngValues() As Single, ByRef strUnits As String, ByRef strType As String)
         Dim lngInterval As Integer = Interval(pn.E)
         Dim lngDays As Integer = DateDiff("d", datStarting, datEnding)
+        ' A reading counts for the interval that ends at its stamp, so a day is made of the
+        ' readings after its 00:00 up to the next day's 00:00; a daily series holds a day at its
+        ' own 00:00.
+        Dim datFirst As Date = If(lngInterval < 1440, datStarting.AddMinutes(lngInterval), datStarting)
         Dim sngRead(DateDiff("n", datStarting, datEnding) \ lngInterval - 1) As Single
         Dim objTS As New TransformTS
         Dim i As Integer
@@ -23,14 +27,15 @@ Partial Public Class EFMCom
         For i = 0 To sngRead.Length - 1
             sngRead(i) = -901
         Next
-        RTSRead(InputDSSFile, pn, datStarting, sngRead, strUnits, strType)
+        RTSRead(InputDSSFile, pn, datFirst, sngRead, strUnits, strType)
 
         ' TransformTS averages into each new value the readings after the one before it, and its
         ' Value(0) has none before it; so the readings go in from Value(1), one interval after a
-        ' start of datStarting less one interval, and each day averages the readings of that day.
+        ' start one interval before the first reading, and each day averages the readings that
+        ' close in it.
         With objTS
             .Aggregation = TransformTS.AggregationTypes.atUseAverage
-            .SetStarting(datStarting.AddMinutes(-lngInterval), lngInterval)
+            .SetStarting(datFirst.AddMinutes(-lngInterval), lngInterval)
             .ValueCount = sngRead.Length + 1
             .Value(0) = -901
             For i = 0 To sngRead.Length - 1

@@ -90,6 +90,31 @@ Public Class EFMComTests
         Assert.NotNull(Results().SelectSingleNode("/output/finalresults/FQrelationship[@name='Median']/dataset[@name='Base']/QZ"))
     End Sub
 
+    ' A visible compute flashes the status line of the main window that owns it, and a click on it
+    ' cancels the run, which the status then tells. Without a window's context, which its window
+    ' would install, the run goes on within that window's Shown, so the cancel comes at its next
+    ' step.
+    <Fact>
+    Public Sub AClickOnTheFlashingStatusLineCancelsAVisibleCompute()
+        mEFM.openProject(WriteProject())
+        mMessages.Clear()
+        Dim frm As frmMain = frmMain.DefInstance
+        AddHandler mEFM.StatusMessage, Sub(message As String, flash As Boolean) If frm.tmrFlashCancel.Enabled Then frm.msg.PerformClick()
+        WindowsFormsSynchronizationContext.AutoInstall = False
+        Try
+            SynchronizationContext.SetSynchronizationContext(Nothing)
+            mEFM.Compute(False)
+            Assert.True(WaitFor(Function() mMessages.Count >= 2))
+        Finally
+            WindowsFormsSynchronizationContext.AutoInstall = True
+        End Try
+        Assert.Equal({"Reading from time series record ""Base""", "Computation cancelled"}, mMessages)
+        Assert.Equal("Computation cancelled", frm.msg.Text)
+        Assert.False(mComplete)
+        Assert.False(File.Exists(Path.Combine(mEFM.WorkingPath, "efmoutput.xml")))
+        frm.Dispose()
+    End Sub
+
     <Fact>
     Public Sub ComputeWATPlanPutsTheDailySeriesInTheOutputFileAndComputesIt()
         WriteProject()
@@ -122,10 +147,11 @@ Public Class EFMComTests
         WriteProject()
         Dim strPlan As String = Path.Combine(mFolder, "plan.dss")
         Dim strOutput As String = Path.Combine(mFolder, "output.dss")
-        ' 1-5 March 2000, hour h of day d flowing 10 (d + 1) + h: the days' means are 21.5 to 61.5.
+        ' 1-5 March 2000, the reading closing hour h of day d flowing 10 (d + 1) + h: the days'
+        ' means are 21.5 to 61.5, a day's last reading stamped 00:00 of the next.
         Dim sngHourly() As Single = Enumerable.Range(0, 5 * 24).Select(Function(i) CSng(10 * (i \ 24 + 1) + i Mod 24)).ToArray
-        WriteDss(strPlan, "/R/LOC/FLOW//1HOUR/PLAN/", #3/1/2000#, sngHourly)
-        WriteDss(strPlan, "/R/LOC/STAGE//1HOUR/PLAN/", #3/1/2000#, sngHourly.Select(Function(v) v / 10).ToArray, "FT", "INST-VAL")
+        WriteDss(strPlan, "/R/LOC/FLOW//1HOUR/PLAN/", #3/1/2000 1:00:00 AM#, sngHourly)
+        WriteDss(strPlan, "/R/LOC/STAGE//1HOUR/PLAN/", #3/1/2000 1:00:00 AM#, sngHourly.Select(Function(v) v / 10).ToArray, "FT", "INST-VAL")
         mEFM.Compute_WATPlan(mFolder, "River.efm", #3/1/2000#, "3/6/2000", "Plan", strPlan, strOutput, "/R/LOC/FLOW//1HOUR/PLAN/", "/R/LOC/STAGE//1HOUR/PLAN/", True)
         WaitForCompute()
         frmMain.DefInstance.Dispose()
