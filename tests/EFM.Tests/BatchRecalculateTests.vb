@@ -49,6 +49,8 @@ Public Class BatchRecalculateTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' The batch's progress window made the default main window; it goes with the test.
+        DisposeDefaultMainWindow()
         SynchronizationContext.SetSynchronizationContext(mContext)
         Directory.Delete(mFolder, True)
     End Sub
@@ -86,8 +88,6 @@ Public Class BatchRecalculateTests
             Find(Of TextBox)(frm, "txtOutputFolder").Text = strOut
             Find(Of Button)(frm, "cmdApply").PerformClick()
         End Using
-        ' The batch's progress window made the default main window; it goes with the test.
-        frmMain.DefInstance.Dispose()
 
         Dim strRun As String = Path.Combine(strOut, "BatchRun")
         Dim lstResults As New List(Of String())

@@ -26,6 +26,7 @@ Public Class EFMComTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        DisposeDefaultMainWindow()
         SynchronizationContext.SetSynchronizationContext(mContext)
         Thread.CurrentThread.CurrentUICulture = mUICulture
         Directory.Delete(mFolder, True)

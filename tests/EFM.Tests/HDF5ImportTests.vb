@@ -20,6 +20,7 @@ Public Class HDF5ImportTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        DisposeDefaultMainWindow()
         Directory.Delete(mFolder, True)
     End Sub
 

@@ -1,10 +1,26 @@
+Imports System.Runtime.InteropServices
 Imports System.Threading
 Imports System.Windows.Forms
+Imports EFM
 Imports EFMEngine
 
 ' What the test classes share: the shipped language, a temp folder, DSS input, the controls, menu
 ' entries and dialogs of a window, and the wait for a run.
 Module TestHelpers
+    ' Xvfb resets when its last client leaves. GDI+ opens and closes the display as it starts, just
+    ' before Windows Forms opens its own, which then may find the server resetting and fail for the
+    ' whole run; a connection held from the first test on keeps the server up.
+    <DllImport("libX11.so.6")>
+    Private Function XOpenDisplay(display As IntPtr) As IntPtr
+    End Function
+
+    Sub New()
+        For i As Integer = 1 To 50
+            If XOpenDisplay(IntPtr.Zero) <> IntPtr.Zero Then Exit For
+            Thread.Sleep(100)
+        Next
+    End Sub
+
     ' The language file the program ships, as its default language.
     Public Function DefaultLanguage() As clsLanguage
         Return New clsLanguage With {.Name = "English (GARNEMEX)", .LanguageCulture = "en-US", .IsAssociated = True, .IsDefault = True,
@@ -82,13 +98,27 @@ Module TestHelpers
         Return condition()
     End Function
 
-    ' Starts the run as FrmCancellerNew starts it and waits for its Close. The run posts its events
-    ' to the thread's window context where it has one, so the wait lets them through.
+    ' Disposes the hidden main window that a dialog or EFMCom made through frmMain.DefInstance, if
+    ' one was made, so that a later class's own main window becomes the default one.
+    Public Sub DisposeDefaultMainWindow()
+        Dim frm As frmMain = CType(GetType(frmMain).GetField("m_vb6FormDefInstance", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), frmMain)
+        If frm IsNot Nothing Then frm.Dispose()
+    End Sub
+
+    ' Starts the run as FrmCancellerNew starts it, in a window's context, and waits for its Close.
+    ' The run posts its events to that context, in order, so the wait lets them through; xunit's
+    ' own context would hand each to the thread pool, where Close may come before YoImDone.
     Public Function RunCompute(objCompute As EFMCompute) As EFMCompute
         Dim blnClosed As Boolean = False
         AddHandler objCompute.Close, Sub() blnClosed = True
-        objCompute.Init_Now()
-        Assert.True(WaitFor(Function() blnClosed))
+        Dim context As SynchronizationContext = SynchronizationContext.Current
+        SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+        Try
+            objCompute.Init_Now()
+            Assert.True(WaitFor(Function() blnClosed))
+        Finally
+            SynchronizationContext.SetSynchronizationContext(context)
+        End Try
         Return objCompute
     End Function
 End Module
