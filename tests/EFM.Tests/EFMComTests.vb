@@ -113,7 +113,6 @@ Public Class EFMComTests
         Assert.Equal("Computation cancelled", frm.msg.Text)
         Assert.False(mComplete)
         Assert.False(File.Exists(Path.Combine(mEFM.WorkingPath, "efmoutput.xml")))
-        frm.Dispose()
     End Sub
 
     <Fact>
@@ -140,7 +139,6 @@ Public Class EFMComTests
         ' The editor opens on the results as the program's main window.
         Assert.True(frmMain.DefInstance.Visible)
         Assert.Equal(2, frmMain.DefInstance.SSTab1.SelectedIndex)
-        frmMain.DefInstance.Dispose()
     End Sub
 
     <Fact>
@@ -155,7 +153,6 @@ Public Class EFMComTests
         WriteDss(strPlan, "/R/LOC/STAGE//1HOUR/PLAN/", #3/1/2000 1:00:00 AM#, sngHourly.Select(Function(v) v / 10).ToArray, "FT", "INST-VAL")
         mEFM.Compute_WATPlan(mFolder, "River.efm", #3/1/2000#, "3/6/2000", "Plan", strPlan, strOutput, "/R/LOC/FLOW//1HOUR/PLAN/", "/R/LOC/STAGE//1HOUR/PLAN/", True)
         WaitForCompute()
-        frmMain.DefInstance.Dispose()
 
         Dim sngRead(4) As Single
         Dim intStatus As Integer
