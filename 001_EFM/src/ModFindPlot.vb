@@ -136,8 +136,9 @@ Module ModFindPlot
             subkey_name = subkey_name.Substring(0, Math.Min(subkey_name.IndexOf(Chr(0).ToString), subkey_name.Length))
 
             ' Each subkey name maps to the ordered dictionary of its values.
-            Dim colUninstaller As OrderedDictionary = EnumRegistryValuesEx(HKEY_LOCAL_MACHINE, key_name & "\" & subkey_name)
-            colout.Add(subkey_name, colUninstaller)
+            Dim colUninstaller As OrderedDictionary = Nothing
+            colUninstaller = EnumRegistryValuesEx(HKEY_LOCAL_MACHINE, key_name & "\" & subkey_name)
+            If colUninstaller IsNot Nothing Then colout.Add(subkey_name, colUninstaller)
         Loop
 
         ' Close the key.
@@ -185,6 +186,7 @@ Module ModFindPlot
 
         Index = 0
 
+        Try
         'loop through enumeration
         Do
             ' Set sizes to maximum allowable values
@@ -221,8 +223,8 @@ Module ModFindPlot
                 Case REG_SZ, REG_EXPAND_SZ ' If the data is a REG_SZ (String).
                     ' DataLen counts the terminating null, so one less keeps it out of the
                     ' string.
-                    DataVals = New String(" "c, DataLen - 1)       ' Set string equal to the true length minus the Null terminator.
-                    kernel32.CopyMemory(DataVals, DataBuff, DataLen - 1)
+                    DataVals = New String(" "c, Math.Max(DataLen - 1, 0))       ' Set string equal to the true length minus the Null terminator.
+                    kernel32.CopyMemory(DataVals, DataBuff, Math.Max(DataLen - 1, 0))
                     DataInfo(1) = DataVals
                     DataInfo(2) = VariantType.String
                 Case REG_BINARY
@@ -239,9 +241,10 @@ Module ModFindPlot
                         DataInfo(1) = DataVals
                         DataInfo(2) = VariantType.String
                     Else
-                        ' An empty multi-string value ends the whole enumeration, so later
-                        ' values of this key are not returned.
-                        GoTo EndEnumeration
+                        ' An empty multi-string value is returned as empty text, and
+                        ' enumeration continues with the later values of this key.
+                        DataInfo(1) = ""
+                        DataInfo(2) = VariantType.String
                     End If
             End Select
 
@@ -250,10 +253,11 @@ Module ModFindPlot
             Index = Index + 1
         Loop
 
-
-EndEnumeration:
+        Finally
         ' Only a subkey opened here is closed. The caller's hKey is left open.
         If hSubKey Then advapi32.RegCloseKey(hSubKey)
+        End Try
+
         Return retval
     End Function
 
