@@ -170,8 +170,9 @@ Module ModLanguage
         Dim plLanguageIDList As New List(Of String)
         Dim strDefaultLanguageFileFullPath As String = String.Format("{0}\{1}", plStartupString, strDefaultLanguageFile)
         Dim fileListReader As New StreamReader(TemplateFile)
-        Dim fileListLanguage As New StreamReader(strDefaultLanguageFileFullPath)
+        Dim fileListLanguage As StreamReader = Nothing
         Try
+            fileListLanguage = New StreamReader(strDefaultLanguageFileFullPath)
             While fileListLanguage.Peek <> -1
                 Lines = Trim(fileListLanguage.ReadLine)
                 ' Lines are trimmed first. Lines starting with "#" or ";" and lines without "="
@@ -207,7 +208,7 @@ Module ModLanguage
         Catch ex As Exception
             Throw ex
         Finally
-            fileListLanguage.Close()
+            If Not IsNothing(fileListLanguage) Then fileListLanguage.Close()
             fileListLanguage = Nothing
             fileListReader.Close()
             fileListReader = Nothing
@@ -228,8 +229,9 @@ Module ModLanguage
         Dim plMissingIDDict As New Dictionary(Of String, String)
         Dim strDefaultLanguageFileFullPath As String = String.Format("{0}\{1}", plStartupString, strDefaultLanguageFile)
         Dim fileListReader As New StreamReader(TemplateFile)
-        Dim fileListLanguage As New StreamReader(strDefaultLanguageFileFullPath)
+        Dim fileListLanguage As StreamReader = Nothing
         Try
+            fileListLanguage = New StreamReader(strDefaultLanguageFileFullPath)
             While fileListLanguage.Peek <> -1
                 Lines = Trim(fileListLanguage.ReadLine)
                 If Left(Lines, 1) <> "#" AndAlso Left(Lines, 1) <> ";" AndAlso Lines.Contains("=") Then
@@ -287,7 +289,7 @@ Module ModLanguage
         Catch ex As Exception
             Throw ex
         Finally
-            fileListLanguage.Close()
+            If Not IsNothing(fileListLanguage) Then fileListLanguage.Close()
             fileListLanguage = Nothing
             fileListReader.Close()
             fileListReader = Nothing
@@ -309,8 +311,9 @@ Module ModLanguage
             EFM_RM.ReleaseAllResources()
         End If
 
+        Dim writer As System.Resources.IResourceWriter = Nothing
         Try
-            Dim writer As System.Resources.IResourceWriter = New ResourceWriter(strResourceFileFullPath)
+            writer = New ResourceWriter(strResourceFileFullPath)
             While fileListReader.Peek <> -1
                 Dim Lines As String = Trim(fileListReader.ReadLine)
                 If Left(Lines, 1) <> "#" AndAlso Left(Lines, 1) <> ";" AndAlso Lines.Contains("=") Then
@@ -322,6 +325,7 @@ Module ModLanguage
         Catch ex As Exception
             Throw ex
         Finally
+            If Not IsNothing(writer) Then writer.Close()
             fileListReader.Close()
             fileListReader = Nothing
         End Try
