@@ -8,6 +8,7 @@ Public Class MyComboBox
     Private ClickCount As Integer = 0
 
     Protected Overrides Sub OnMouseClick(ByVal e As System.Windows.Forms.MouseEventArgs)
+        MyBase.OnMouseClick(e)
         Tmr.Start()
         ClickCount += 1
         ' Clicks after the first, before the tick, count as double clicks.
