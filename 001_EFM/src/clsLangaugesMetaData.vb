@@ -39,6 +39,7 @@ Public Class clsLangaugesMetaData
         oCopy.Changed = Changed
         oCopy.Enabled = Enabled
         oCopy.IsReference = IsReference
+        oCopy.HasMissing = HasMissing
         oCopy.Language = Language.Clone()
         ' The keys come from a SortedDictionary and are therefore unique, so Add on the new
         ' dictionary cannot hit a duplicate.
