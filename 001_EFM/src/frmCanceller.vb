@@ -293,9 +293,9 @@ Public Class frmCanceller
                         ' the dataset is written out as failed, with errmsg as its diagnostic.
                         On Error Resume Next
 
-                        ' Clearing first makes sure a failed call never leaves the previous
-                        ' dataset's results in the list.
-                        llistQZsGenerated.Clear()
+                        ' Starting from a new empty list makes sure a failed call never leaves the
+                        ' previous dataset's results in the list.
+                        llistQZsGenerated = New List(Of EFMEngine.QZ)
 
                         llistQZsGenerated = CalcCrit(criterion, objQZ)
                         errmsg = Err.Description
@@ -368,7 +368,7 @@ Public Class frmCanceller
                                         Else
                                             .Q = Math.Abs(llistQZsGenerated(0).Q - llistQZsGenerated(1).Q)
                                         End If
-                                        If llistQZsGenerated(0).Q = -901 OrElse llistQZsGenerated(1).Q = -901 Then
+                                        If llistQZsGenerated(0).Freq = -901 OrElse llistQZsGenerated(1).Freq = -901 Then
                                             .Freq = -901
                                         Else
                                             .Freq = Math.Abs(llistQZsGenerated(0).Freq - llistQZsGenerated(1).Freq)
@@ -484,7 +484,7 @@ Public Class frmCanceller
                                                 hypothesis = criterion.ComputeEcoHealthIndexFromEcovalue(objQZ.EcoValue, sourceQZData.EcoValue, percentdelta)
                                             ElseIf criterion.TimeSeriesSpec.mblnLookup Then
                                                 Dim freq As Single = llistQZsGenerated(0).Freq
-                                                If objQZ.IsRangeLookup Then
+                                                If objQZ.IsRangeLookup AndAlso llistQZsGenerated.Count > 1 Then
                                                     freq = Math.Abs(llistQZsGenerated(0).Freq - llistQZsGenerated(1).Freq)
                                                 End If
                                                 hypothesis = criterion.EcoHealthResult(freq, sourceQZ.Freq, objQZ, percentdelta, True)
@@ -555,9 +555,9 @@ Public Class frmCanceller
 
             intCriterionCount += 1
 
-            ' For example with Maximum 20, step 5 and Value 5 after the first criterion, this
-            ' reports 10.
-            RaiseEvent ComputeStatus((Me.ProgressBar1.Value + sngProgressStep) Mod Me.ProgressBar1.Maximum)
+            ' For example with Maximum 20 and Value 5 after the first criterion, this
+            ' reports 25.
+            RaiseEvent ComputeStatus(CSng(Me.ProgressBar1.Value * 100 / Me.ProgressBar1.Maximum))
         Next entry
         ' Prior results only live for the length of one evaluation run.
         mdictPriorResults = Nothing
@@ -650,7 +650,7 @@ Public Class frmCanceller
             priorCrit = mModelData.CriterionByIndex(Crit.TimeSeriesSpec.PriorCriterionNumber)
             If mdictPriorResults.Contains(priorCrit) Then
                 dictNonprimary = CType(mdictPriorResults.Item(priorCrit), IDictionary)
-                priorcu = CType(dictNonprimary.Item(sourceQZData), EFMEngine.QZ)
+                priorcu = CType(dictNonprimary.Item(sourceQZData), List(Of EFMEngine.QZ))(0)
                 Crit.PriorCritResultWaterYear = priorcu.WY
             End If
         End If
@@ -740,6 +740,7 @@ Public Class frmCanceller
             While meltRawOutput.HasChildNodes
                 raw_xml_elt.AppendChild(meltRawOutput.ChildNodes(0))
             End While
+            Dim raw_unsorted_clone As XmlNode = raw_xml_elt.CloneNode(True)
 
             Dim nllistTSRelationships As XmlNodeList
             Dim nllistFQRelationships As XmlNodeList
@@ -802,7 +803,7 @@ Public Class frmCanceller
             Next
 
             Dim raw_xml_elt_clone As XmlNode = raw_xml_elt.CloneNode(True)
-            Dim rawresultstext As String = raw_xml_elt_clone.InnerText
+            Dim rawresultstext As String = raw_unsorted_clone.InnerText
             Dim nodeChild As XmlNode
             raw_xml_elt = mModelData.NewResultOutputElt("finalresults", IsNetworkDrive(mModelData.WorkingFolder), "EFMstats.xsl")
             raw_xml_elt = CType(meltRawOutput.OwnerDocument.ImportNode(raw_xml_elt, True), XmlElement)
@@ -812,10 +813,11 @@ Public Class frmCanceller
 
             meltRawOutput.AppendChild(raw_xml_elt)
             ' The unsorted copy is kept only when its text differs from finalresults.
-            If raw_xml_elt.InnerText <> rawresultstext Then meltRawOutput.AppendChild(meltRawOutput.OwnerDocument.ImportNode(raw_xml_elt_clone, True))
+            If raw_xml_elt.InnerText <> rawresultstext Then meltRawOutput.AppendChild(meltRawOutput.OwnerDocument.ImportNode(raw_unsorted_clone, True))
 
             xout = meltRawOutput
         Catch ex As System.Exception
+            Throw
         End Try
         SetIndexes(CType(xout.SelectSingleNode("finalresults"), XmlElement))
         Summarize = xout
@@ -925,9 +927,9 @@ Err_Renamed:
         'Parse the conf tracking item string.
         Dim strTrackingDesc As String
 
-        xn_tlist = confObj.GetElementsByTagName("item")
+        If confObj IsNot Nothing Then xn_tlist = confObj.GetElementsByTagName("item")
         ' With no configured tracking items, the indexes default to A through E.
-        If xn_tlist.Count = 0 Then
+        If xn_tlist Is Nothing OrElse xn_tlist.Count = 0 Then
             ReDim index(4)
             index(0) = "A"
             index(1) = "B"
