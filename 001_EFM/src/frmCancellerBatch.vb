@@ -18,6 +18,7 @@ Public Class frmCancellerBatch
     Private mComputeComplete As Boolean = False
     Private mYoImDone As Boolean = False
     Private mindexCurrent As Long = 0
+    Private mComputeRunning As Boolean = False
 
     Private mBatchDSSCat As DataTable = Nothing
     ''' <summary>
@@ -127,6 +128,7 @@ Public Class frmCancellerBatch
             ' uses it for every run.
             Dim BatchDSSCatalog As String = RefreshCatalog(BatchDSSPath)
             Me.mBatchDSSCat = CatalogAsDataSet(BatchDSSCatalog, False).Tables(0)
+            IO.File.Delete(BatchDSSCatalog)
             If IO.File.Exists(BatchDSSPath) Then IO.File.Delete(BatchDSSPath)
         End If
 
@@ -330,12 +332,14 @@ Public Class frmCancellerBatch
         End If
 
         Me.mobjEFMCompute.Init_Now() ' Go for it...
+        Me.mComputeRunning = True
         ' DoEvents keeps the window painting and lets Cancel be clicked. Only the Close event ends
         ' this wait.
         Do Until Me.mComputeComplete
             System.Threading.Thread.Sleep(250)
             Application.DoEvents()
         Loop
+        Me.mComputeRunning = False
 
         ' Close is raised on every finish. YoImDone marks a successful finish only.
         If Me.mYoImDone Then
@@ -437,6 +441,12 @@ Public Class frmCancellerBatch
     End Sub
 
     Private Sub frmCancellerBatch_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' While a compute is running, closing cancels the batch; Init_Now closes the form afterwards.
+        If Me.mComputeRunning Then
+            eventArgs.Cancel = True
+            If Not Me.mBatchCanceled Then cmdCancel_Click(Me.cmdCancel, System.EventArgs.Empty)
+            Exit Sub
+        End If
         mobjModelData = Nothing
     End Sub
 
