@@ -221,6 +221,7 @@ Public Class frmCancellerPreProcess
                     ' below before the next chunk opens it again. A cancel inside the row loop
                     ' exits with Exit For, so this dispose still runs.
                     Dim w5 As New H5Assist.H5Writer(OutputPath, True, False)
+                    Try
                     If My.Settings.UseCompressOnHDFPreProcessor = False Then
                         w5.UseCompression = False
                     End If
@@ -249,10 +250,12 @@ Public Class frmCancellerPreProcess
 
                     Next lngRowCol
 
+                    Finally
                     If Not IsNothing(w5) Then
                         w5.Dispose()
                         w5 = Nothing
                     End If
+                    End Try
 
                     If Not IsNothing(pdhdf) Then
                         pdhdf.Clear()
@@ -412,6 +415,10 @@ Public Class frmCancellerPreProcess
 
         End Try
 
+        If Not IsNothing(recs) AndAlso recs.Count = 0 Then
+            Throw New Exception(EFM_RM.GetString("01390"))
+        End If
+
         Dim arrDsPath As String() = Split(strOuputDSPath, "/")
         Dim tpath As String = String.Format("Time Date Stamp")
 
@@ -505,10 +512,6 @@ Public Class frmCancellerPreProcess
         End If
 
         If Not IsNothing(recs) Then
-            ' An empty daily series is reported as an error after the cleanup above.
-            If recs.Count = 0 Then
-                Throw New Exception(EFM_RM.GetString("01390"))
-            End If
             recs.Clear()
             recs = Nothing
         End If
