@@ -132,8 +132,8 @@ Friend Class frmGeoQueries
         End If
         ' The form is kept at least 7000 by 4400 twips. At 15 twips per pixel that is about 467 by
         ' 293 pixels.
-        If VB6.PixelsToTwipsX(Me.Width) < VB6.TwipsToPixelsX(7000) Then Me.Width = VB6.TwipsToPixelsX(7000)
-        If VB6.PixelsToTwipsY(Me.Height) < VB6.TwipsToPixelsY(4400) Then Me.Height = VB6.TwipsToPixelsY(4400)
+        If VB6.PixelsToTwipsX(Me.Width) < 7000 Then Me.Width = VB6.TwipsToPixelsX(7000)
+        If VB6.PixelsToTwipsY(Me.Height) < 4400 Then Me.Height = VB6.TwipsToPixelsY(4400)
 
         ' The buttons stay a fixed distance from the right and bottom edges. For example, a width
         ' of 9000 twips puts OK at 6365 twips.
