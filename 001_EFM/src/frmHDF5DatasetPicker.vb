@@ -108,7 +108,7 @@ Public Class frmHDF5DatasetPicker
                 ' Each non-blank line is read as "date,value". Only the first two fields are used.
                 listOfLineItems = listOfDataLines(i).Split(",")
                 dates.Add(Date.Parse(listOfLineItems(0)))
-                flows.Add(Convert.ToSingle(listOfLineItems(1)))
+                flows.Add(Convert.ToDouble(listOfLineItems(1)))
             End If
         Next
         'DO THE TRANSFORMATION
