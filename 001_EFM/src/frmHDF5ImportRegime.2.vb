@@ -275,24 +275,23 @@ Partial Public Class frmHDF5ImportRegime
         ' Only the first file is consulted. If the list is empty or that file is missing, the
         ' table fields and selections are reset and the count is 0.
         If MlstFilesHDF1.Count > 0 AndAlso File.Exists(MlstFilesHDF1.Item(0)) Then
-            Dim h As New H5Assist.H5Reader(MlstFilesHDF1.Item(0))
-            If Not IsNothing(txtTimeSeriesTableName1.Tag) AndAlso h.ExistsAsDataset(CType(txtTimeSeriesTableName1.Tag, EFMEngine.HDF5Dataset).Path) Then
-                ' The last argument is true for rows. The path-based helpers pass Not isColumns
-                ' for the same flag.
-                rowcol = ModHDF5.GetRowOrColCount(h, CType(txtTimeSeriesTableName1.Tag, EFMEngine.HDF5Dataset).Path, optTSVRows.Checked)
-            Else
-                ResetFields()
-                rowcol = 0
-            End If
-            ' This check is separate from the time-series check. The date/time table is cleared
-            ' whenever its dataset is absent from the first file, even if the time-series table
-            ' was found.
-            If IsNothing(txtDateTimeTableName.Tag) OrElse Not h.ExistsAsDataset(CType(txtDateTimeTableName.Tag, EFMEngine.HDF5Dataset).Path) Then
-                Me.txtDateTimeTableName.Text = ""
-                Me.txtDateTimeTableName.Tag = Nothing
-            End If
-            h.Dispose()
-            h = Nothing
+            Using h As New H5Assist.H5Reader(MlstFilesHDF1.Item(0))
+                If Not IsNothing(txtTimeSeriesTableName1.Tag) AndAlso h.ExistsAsDataset(CType(txtTimeSeriesTableName1.Tag, EFMEngine.HDF5Dataset).Path) Then
+                    ' The last argument is true for rows. The path-based helpers pass Not isColumns
+                    ' for the same flag.
+                    rowcol = ModHDF5.GetRowOrColCount(h, CType(txtTimeSeriesTableName1.Tag, EFMEngine.HDF5Dataset).Path, optTSVRows.Checked)
+                Else
+                    ResetFields()
+                    rowcol = 0
+                End If
+                ' This check is separate from the time-series check. The date/time table is cleared
+                ' whenever its dataset is absent from the first file, even if the time-series table
+                ' was found.
+                If IsNothing(txtDateTimeTableName.Tag) OrElse Not h.ExistsAsDataset(CType(txtDateTimeTableName.Tag, EFMEngine.HDF5Dataset).Path) Then
+                    Me.txtDateTimeTableName.Text = ""
+                    Me.txtDateTimeTableName.Tag = Nothing
+                End If
+            End Using
         Else
             rowcol = 0
             ResetFields()
@@ -326,18 +325,17 @@ Partial Public Class frmHDF5ImportRegime
     Private Function GetRowColCountFromPath(ByVal strDatasetPath As String, ByVal isColumns As Boolean) As Long
         Dim rowcol As Long = 0
         If File.Exists(MlstFilesHDF1.Item(0)) Then
-            Dim h As New H5Assist.H5Reader(MlstFilesHDF1.Item(0))
-            If h.ExistsAsDataset(strDatasetPath) Then
-                rowcol = ModHDF5.GetRowOrColCount(h, strDatasetPath, Not isColumns)
-            Else
-                If isColumns Then
-                    rowcol = CType(txtTimeSeriesTableName1.Tag, EFMEngine.HDF5Dataset).Cols
+            Using h As New H5Assist.H5Reader(MlstFilesHDF1.Item(0))
+                If h.ExistsAsDataset(strDatasetPath) Then
+                    rowcol = ModHDF5.GetRowOrColCount(h, strDatasetPath, Not isColumns)
                 Else
-                    rowcol = CType(txtTimeSeriesTableName1.Tag, EFMEngine.HDF5Dataset).Rows
+                    If isColumns Then
+                        rowcol = CType(txtTimeSeriesTableName1.Tag, EFMEngine.HDF5Dataset).Cols
+                    Else
+                        rowcol = CType(txtTimeSeriesTableName1.Tag, EFMEngine.HDF5Dataset).Rows
+                    End If
                 End If
-            End If
-            h.Dispose()
-            h = Nothing
+            End Using
         Else
             If isColumns Then
                 rowcol = CType(txtTimeSeriesTableName1.Tag, EFMEngine.HDF5Dataset).Cols
@@ -354,18 +352,17 @@ Partial Public Class frmHDF5ImportRegime
     Private Function GetRowColCountFromPathDate(ByVal strDatasetPath As String, ByVal isColumns As Boolean) As Long
         Dim rowcol As Long = 0
         If File.Exists(MlstFilesHDF1.Item(0)) Then
-            Dim h As New H5Assist.H5Reader(MlstFilesHDF1.Item(0))
-            If h.ExistsAsDataset(strDatasetPath) Then
-                rowcol = ModHDF5.GetRowOrColCount(h, strDatasetPath, Not isColumns)
-            Else
-                If isColumns Then
-                    rowcol = CType(txtDateTimeTableName.Tag, EFMEngine.HDF5Dataset).Cols
+            Using h As New H5Assist.H5Reader(MlstFilesHDF1.Item(0))
+                If h.ExistsAsDataset(strDatasetPath) Then
+                    rowcol = ModHDF5.GetRowOrColCount(h, strDatasetPath, Not isColumns)
                 Else
-                    rowcol = CType(txtDateTimeTableName.Tag, EFMEngine.HDF5Dataset).Rows
+                    If isColumns Then
+                        rowcol = CType(txtDateTimeTableName.Tag, EFMEngine.HDF5Dataset).Cols
+                    Else
+                        rowcol = CType(txtDateTimeTableName.Tag, EFMEngine.HDF5Dataset).Rows
+                    End If
                 End If
-            End If
-            h.Dispose()
-            h = Nothing
+            End Using
         Else
             If isColumns Then
                 rowcol = CType(txtDateTimeTableName.Tag, EFMEngine.HDF5Dataset).Cols
