@@ -240,9 +240,10 @@ Partial Public Class frmHDF5ProcessData
         ' Presumably they are all for the same output file, but we
         ' just assume they know enough to only select files that 
         ' go with the same general output file.
+        mlstFilesHDF.Clear()
         For Each fileName As String In CommonDialog1Open.FileNames
-            ' The list is not cleared here. New picks are appended, duplicates are skipped, and
-            ' the first file ever added stays at index 0 as the displayed file.
+            ' The new picks replace the list; duplicates are skipped and the first file picked is
+            ' the one shown.
             If mlstFilesHDF.Contains(fileName) = False Then
                 mlstFilesHDF.Add(fileName)
             End If
@@ -292,6 +293,7 @@ Partial Public Class frmHDF5ProcessData
         ' decides the first file and whether any files remain.
         Dim HDFFileManagerForm As New frmHDF5FileManager(mlstFilesHDF, mInitDir)
         HDFFileManagerForm.ShowDialog(Me)
+        HDFFileManagerForm.Dispose()
         If mlstFilesHDF.Count > 0 Then
             mInitDir = System.IO.Path.GetDirectoryName(mlstFilesHDF(0))
             EnableGroupBoxes(True)
@@ -370,6 +372,7 @@ Partial Public Class frmHDF5ProcessData
 
         Dim f As New frmHDF5MissingDataIdentifiers
         f.ShowDialog(Me)
+        f.Dispose()
         ButtonsEnabled()
 
     End Sub
@@ -434,6 +437,10 @@ Partial Public Class frmHDF5ProcessData
             Dim TimeString As String = txt.Text.Replace(":", String.Empty).Trim()
 
             If TimeString = String.Empty Then
+                Exit Sub
+            End If
+            If TimeString.Length <> 4 Then
+                e.Cancel = True
                 Exit Sub
             End If
             Dim Hour As Int32
@@ -605,6 +612,9 @@ Partial Public Class frmHDF5ProcessData
             Dim TimeString As String = strTime.Replace(":", String.Empty).Trim()
 
             If TimeString = String.Empty Then
+                Return False
+            End If
+            If TimeString.Length <> 4 Then
                 Return False
             End If
             Dim Hour As Int32

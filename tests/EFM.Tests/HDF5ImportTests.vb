@@ -139,6 +139,23 @@ Public Class HDF5ImportTests
         Next
     End Sub
 
+    ' A second browse replaces the file chosen before.
+    <Fact>
+    Public Sub PreProcessingBrowsedAgainTakesTheNewFile()
+        WriteInput()
+        Dim strOther As String = Path.Combine(mFolder, "other.hdf")
+        File.Copy(mFile, strOther)
+        Using frm As New frmHDF5ProcessData(mFolder)
+            frm.Show()
+            Application.DoEvents()
+            For Each strFile As String In {mFile, strOther}
+                ClickWithDialogs(frm, Sub() Find(Of Button)(frm, "cmdHDFbrowse").PerformClick(), Sub(dlg) ChooseFile(dlg, strFile))
+            Next
+            Assert.Equal({strOther}, frm.FilesHDF)
+            Assert.Equal("other.hdf", Find(Of TextBox)(frm, "txtFlowRegimeInputFileName").Text)
+        End Using
+    End Sub
+
     ' Period averages: 1 Jan means hours 1-24 (c * 100 + 12.5), 2 Jan hours 25-48 (c * 100 + 36.5).
     ' The season of those days in water year 2001, the only one, is its own 50 % exceedance
     ' (Weibull 1 / 2): c * 100 + 24.5. The arrays are limited to column 1.
