@@ -129,11 +129,10 @@ Partial Public Class frmHDF5ProcessData
                 ButtonsEnabled(True)
                 Exit Sub
             End If
-            ' WriteConfiguration runs before the output table names are checked. A duplicate or
-            ' blank name raised in GetDataSetsAndOuputTableNames therefore comes after it has
-            ' already run.
-            WriteConfiguration(CType(txtOutputFolder.Tag, String), Path.GetFileNameWithoutExtension(strOutputFileName), Now)
+            ' The output table names are checked first, so a duplicate or blank name stops the run
+            ' before any configuration file is written.
             Call GetDataSetsAndOuputTableNames(dicDSOutputName, objSelectDS)
+            WriteConfiguration(CType(txtOutputFolder.Tag, String), Path.GetFileNameWithoutExtension(strOutputFileName), Now)
 
             ' The form stays disabled while the canceller runs. The Finally block re-enables it on
             ' every path, including exceptions.
