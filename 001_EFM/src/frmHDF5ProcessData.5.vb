@@ -212,11 +212,13 @@ Partial Public Class frmHDF5ProcessData
                 frmResult.Show()
             Else
                 ButtonsEnabled(False)
-                frmResult.ShowInTaskbar = False 'model , dont' allow in taskbar
+                Dim blnNewDialog As Boolean = IsNothing(frmresultsTmp)
+                If blnNewDialog Then frmresultsTmp = New frmResult
+                frmresultsTmp.ShowInTaskbar = False 'model , dont' allow in taskbar
                 frmresultsTmp.Text = strCaption
                 frmresultsTmp.gbLableForTextBox.Text = strTitle
                 frmresultsTmp.txtMessage.Text = Join(mstrStatus.ToArray(), vbCrLf)
-                frmresultsTmp.StartPosition = Windows.Forms.FormStartPosition.CenterParent
+                If blnNewDialog Then frmresultsTmp.StartPosition = Windows.Forms.FormStartPosition.CenterParent
                 frmresultsTmp.ShowDialog(Me)
             End If
         Else
