@@ -45,7 +45,6 @@ Partial Public Class frmMain
         PrintPreviewToolStripMenuItemBrowser.Text = EFM_RM.GetString("01402")
         PrintToolStripMenuItemBrowser.Text = EFM_RM.GetString("01401")
         RefreshResultsToolStripMenuItemBrowser.Text = EFM_RM.GetString("01403")
-        RefreshResultsToolStripMenuItemBrowser.Text = EFM_RM.GetString("01395")
 
         mnuFileOpenArray.Text = EFM_RM.GetString("00055")
         mnuFileSelectStyleSheets.Text = EFM_RM.GetString("00056")
