@@ -207,12 +207,12 @@ Friend Class frmManageGeoQueries
             If Not IsNothing(.SelectedTags) Then
                 If .SelectedTags.Count > 0 Then
                     ' Adds each selected name the relationship lacks. Its ID is looked up by name
-                    ' in the loaded model data.
+                    ' in this dialog's working copy of the project tags.
                     For I = 1 To .SelectedTags.Count
                         mGeoQueryTag = mRelationship.GeoQueryTags.GetByName(CStr(.SelectedTags.Item(I - 1)))
                         If IsNothing(mGeoQueryTag) Then
                             mGeoQueryTag = New EFMEngine.GeoQueryTag
-                            mGeoQueryTag.ID = frmMain.DefInstance.mobjEFM.LoadedModelData.FindProjectTagID(CStr(.SelectedTags.Item(I - 1)))
+                            mGeoQueryTag.ID = mProjectTags.Item(FindTag(CStr(.SelectedTags.Item(I - 1)), mProjectTags) - 1).ID
                             mGeoQueryTag.Name = CStr(.SelectedTags.Item(I - 1))
                             mRelationship.GeoQueryTags.Add(mGeoQueryTag.Clone)
                         End If
@@ -322,15 +322,18 @@ Friend Class frmManageGeoQueries
         Dim strWarningMessage As String = String.Format("{0}?", EFM_RM.GetString("00894"))
         Dim intIdx As Integer
         Do
-            With New FrmAddNew
-                .Text = EFM_RM.GetString("00896")
-                With .txtName
-                    .Text = ""
-                    .SelectionStart = 0
-                    .SelectionLength = Len(.Text)
+            Using frmNewAdd As New FrmAddNew
+                With frmNewAdd
+                    .Text = EFM_RM.GetString("00896")
+                    With .txtName
+                        .Text = ""
+                        .SelectionStart = 0
+                        .SelectionLength = Len(.Text)
+                    End With
+                    newTagName = ""
+                    If .ShowDialog(Me) = DialogResult.OK Then newTagName = .NewName
                 End With
-                If .ShowDialog(Me) = DialogResult.OK Then newTagName = .NewName
-            End With
+            End Using
 
             ' An empty name ends the command without enabling Apply.
             If newTagName.Length = 0 Then Exit Sub
