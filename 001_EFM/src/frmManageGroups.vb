@@ -375,11 +375,12 @@ Partial Friend Class frmManageGroups
 			frmAdd = New FrmAddNew
             frmAdd.Text = modMain.EFM_RM.GetString("00928")
             frmAdd.txtName.Text = ""
+            mName = ""
             If frmAdd.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 mName = frmAdd.NewName
             End If
 
-			frmAdd = Nothing
+			frmAdd.Dispose()
 			' An empty name ends the handler with no change.
 			If mName.Length = 0 Then
 				Exit Sub
