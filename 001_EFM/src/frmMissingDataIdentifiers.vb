@@ -141,7 +141,7 @@ Friend Class frmMissingDataIdentifiers
     If (frm.ShowDialog(Me) = Windows.Forms.DialogResult.OK) Then
       strNewName = frm.NewName
     End If
-    frm = Nothing
+    frm.Dispose()
     If (strNewName.Length = 0) Then
       Return
     ElseIf (Not Double.TryParse(strNewName, Globalization.NumberStyles.Number, _
@@ -267,13 +267,13 @@ Friend Class frmMissingDataIdentifiers
         .txtName.SelectionLength = Len(.cboExisting.Text)
 
         VB6.Support.ShowForm(frmRename.DefInstance, VB6.FormShowConstants.Modal, Me)
-        Double.TryParse(.NewName, strNewName)
-        Double.TryParse(.OldName, dblOldName)
+        strNewName = .NewName
+        Double.TryParse(.OldName, Globalization.NumberStyles.Float Or Globalization.NumberStyles.AllowThousands, getCulture, dblOldName)
 
       End With
     End Using
 
-    If (strNewName = 0) Then
+    If (String.IsNullOrEmpty(strNewName)) Then
       Return
 
     ElseIf (Not Double.TryParse(strNewName, Globalization.NumberStyles.Number, _
@@ -283,13 +283,13 @@ Friend Class frmMissingDataIdentifiers
                       MessageBoxButtons.OK, MessageBoxIcon.Error)
       Return
     Else
-      strOldName = FindValue(strNewName, mdictMDI)
+      strOldName = FindValue(value.ToString(getCulture), mdictMDI)
       If (strOldName.Length > 0) Then
         MessageBox.Show(strBlank, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Return
       Else
-        mdictMDI.Remove(dblOldName.ToString)
-        mdictMDI.Add(strNewName, Val(strNewName))
+        mdictMDI.Remove(dblOldName.ToString(getCulture))
+        mdictMDI.Add(value.ToString(getCulture), value.ToString(getCulture))
         Me.lblMissingData.Text = FormValueString(mdictMDI)
         Me.cmdApply.Enabled = True
         Me.cmdOK.Enabled = True

@@ -124,6 +124,24 @@ Public Class FlowRegimeTests
         Assert.Equal(3, mMain.fgTSGrid.Rows)
     End Sub
 
+    ' A missing-data identifier renamed through its dialog reaches the model as the text typed,
+    ' as an added one does.
+    <Fact>
+    Public Sub ARenamedMissingDataIdentifierReachesTheModelAsTyped()
+        mModel.MissingDataIdentifiers.Add("-999", "-999")
+        Run(Sub() MenuItem("mnuEditMissingDataIdentifiers").PerformClick(),
+            Function(f) PressOn(f, "frmMissingDataIdentifiers", "Change Identifier..."),
+            Function(f)
+                If f.Name <> "frmRename" Then Return False
+                Find(Of TextBox)(f, "txtName").Text = "-901.5"
+                Press(f, "OK")
+                Return True
+            End Function,
+            Function(f) PressOn(f, "frmMissingDataIdentifiers"))
+        Assert.Equal(1, mModel.MissingDataIdentifiers.Count)
+        Assert.True(mModel.MissingDataIdentifiers.Contains("-901.5"))
+    End Sub
+
     ' A new regime may not take a name in use, in any case; the grid takes no empty name.
     <Fact>
     Public Sub ADuplicateOrEmptyNameIsRefused()
