@@ -370,7 +370,7 @@ Partial Class frmPathPicker
         '
         'frmPathPicker
         '
-        Me.AcceptButton = Me.cmdCancel
+        Me.AcceptButton = Me.cmdOK
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.SystemColors.Control
