@@ -96,9 +96,12 @@ Public Class frmPathPickerBatchAdd
         If substate = 0 OrElse strCatFileName = "" OrElse Not File.Exists(strCatFileName) Then
             Mess = String.Format("{0}...", EFM_RM.GetString("01045")) '"Getting Catalog"
             If IsNothing(mHecDssFile) Then mHecDssFile = New EFMEngine.HecDssFile
-            ' GetTempFileName creates an empty temp file, and the suffix makes a second, distinct
-            ' name for the catalog, e.g. "tmpA1.tmp" becomes "tmpA1.tmp.EFM.dsc".
-            strCatFileName = Path.GetTempFileName & ".EFM.dsc"
+            ' GetTempFileName reserves a unique name; its empty file is deleted at once and the
+            ' catalog goes to that name plus ".EFM.dsc", e.g. "tmpA1.tmp.EFM.dsc".
+            If strCatFileName <> "" Then File.Delete(strCatFileName)
+            Dim strTempName As String = Path.GetTempFileName
+            strCatFileName = strTempName & ".EFM.dsc"
+            File.Delete(strTempName)
             ' Using disposes mHecDssFile at End Using, so the next refresh needs a new instance.
             Using mHecDssFile
                 If mHecDssFile.ZOPEN(mstrDSSfilename) <> 0 Then
@@ -111,7 +114,11 @@ Public Class frmPathPickerBatchAdd
             End Using
         Else
             Mess = String.Format("{0}...", EFM_RM.GetString("01046")) '"Loading Catalog"
-            CatalogAsDataTable(strCatFileName)
+            Try
+                CatalogAsDataTable(strCatFileName)
+            Finally
+                File.Delete(strCatFileName)
+            End Try
             If mDatTable.Rows.Count = 0 Then
                 Mess = String.Format("{0}", EFM_RM.GetString("01047")) '"No Catalog Pathnames"
             End If
@@ -221,7 +228,7 @@ Public Class frmPathPickerBatchAdd
             Dim strErrorMess As String = "CatAsDataSet"
             Try
                 Dim W As Short = 80 'W for Width i.e.no of columns in Catalog File
-                Dim sr As TextReader
+                Dim sr As TextReader = Nothing
                 ' ===========================================================
                 With mDatTable.Columns
                     .Add("RecNum", System.Type.GetType("System.Int32"))
@@ -252,9 +259,9 @@ Public Class frmPathPickerBatchAdd
                         ' "F" and a trailing "". A line with fewer slashes throws, and any read
                         ' error becomes one generic exception.
                         ExpectedParts = Split(sr.ReadLine(), "/")
-                        PartB = Trim(Mid(ExpectedParts(0), 8))
+                        PartB = Trim(Mid(ExpectedParts(0), 9))
                         ' The first eight characters must be numeric or CLng throws and the whole
-                        ' load fails; Tag takes the text from the eighth character on.
+                        ' load fails; Tag takes the text from the ninth character on.
                         lngBpartInt = CLng(ExpectedParts(0).Substring(0, 8).Trim())
                         With Pn
                             .a = ExpectedParts(1)
@@ -278,6 +285,8 @@ Public Class frmPathPickerBatchAdd
                     sr.Close()
                 Catch exRead As Exception
                     Throw New Exception("Error vbObjectError + DSSErrors.dssCatalogIssue  in " & strErrorMess)
+                Finally
+                    If sr IsNot Nothing Then sr.Close()
                 End Try
             Catch ex As Exception
                 Throw ex
@@ -396,6 +405,8 @@ Public Class frmPathPickerBatchAdd
                                     Me.lblPathnameStage.Text = "/" & Join(vv, "/") & "/"
                                     Me.optFlow.Checked = True
                                     Me.optStage.Text = EFM_RM.GetString("01058")
+                                    datFirst = Nothing
+                                    datLast = Nothing
                                     SetMinMaxDatesFromDataTable(dictPathname, datFirst, datLast)
                                     Me.datFirstStage = datFirst
                                     Me.datLastStage = datLast
