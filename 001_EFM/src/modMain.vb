@@ -375,7 +375,7 @@ Public Module modMain
         ' ModLanguage writes the compiled resources here, and SetLanguage then reads them from
         ' strResourcePath, so both must point at the same folder.
         ModLanguage.LanguageResoucePath = strResourcePath
-        If objLanguage.Name <> ModLanguage.GetDefaultLanguage.Name OrElse (objLanguage.Name = ModLanguage.GetDefaultLanguage.Name AndAlso ModLanguage.GetDefaultLanguage.LanguageFile.ToUpper <> ModLanguage.GetDefaultLanguage.LanguageFile.ToUpper) Then
+        If objLanguage.Name <> ModLanguage.GetDefaultLanguage.Name OrElse (objLanguage.Name = ModLanguage.GetDefaultLanguage.Name AndAlso objLanguage.LanguageFile.ToUpper <> ModLanguage.GetDefaultLanguage.LanguageFile.ToUpper) Then
             ModLanguage.CreateResourcesFileWithBlanksIfMissingID(objLanguage.LanguageFile, currentCulture, "EFM_Language")
         Else
             ModLanguage.CreateResourcesFile(objLanguage.LanguageFile, currentCulture, "EFM_Language")
@@ -1236,10 +1236,11 @@ Public Module modMain
 
         If strDssFilename.Length > 0 Then
             Try
-                ' GetTempFileName creates an empty .tmp file itself. The catalog goes to that
-                ' name plus ".dsc", which is a separate file, and the caller deletes only that
-                ' one.
-                l_strCatalogFilePath = System.IO.Path.GetTempFileName & ".dsc"
+                ' GetTempFileName reserves a unique name; its empty file is deleted at once and
+                ' the catalog goes to that name plus ".dsc", which the caller deletes.
+                l_strCatalogFilePath = System.IO.Path.GetTempFileName
+                System.IO.File.Delete(l_strCatalogFilePath)
+                l_strCatalogFilePath &= ".dsc"
                 Using _dss
                     _dss.ZSET("PROGRAM", "EFM")
                     If (_dss.ZOPEN(strDssFilename) <> 0) Then
@@ -1427,7 +1428,7 @@ Public Module modMain
 
             Dim pnbase As clsDom2Dss.typPathname = clsDom2Dss.typPathname.CreateInstance
 
-            Dim rawTextLine As IO.TextReader
+            Dim rawTextLine As IO.TextReader = Nothing
 
             Try
                 rawTextLine = New IO.StreamReader(strCatFileName)
@@ -1442,7 +1443,7 @@ Public Module modMain
                 myNewDataTable.BeginLoadData()
                 Do Until rawTextLine.Peek() = -1
                     Dim strSplit() As String = VB.Split(rawTextLine.ReadLine, "/")
-                    strTag = VB.Trim(Mid(strSplit(0), 8))
+                    strTag = VB.Trim(Mid(strSplit(0), 9))
                     lngRecnum = CLng(strSplit(0).Substring(0, 8).Trim)
                     pnbase.A = strSplit(1)
                     pnbase.B = strSplit(2)
@@ -1473,6 +1474,7 @@ Public Module modMain
                 rawTextLine.Close()
 
             Catch ex As Exception
+                If rawTextLine IsNot Nothing Then rawTextLine.Close()
                 Throw New Exception("Error vbObjectError + DSSErrors.dssCatalogIssue  in " & FNName)
             End Try
             Return myNewDataSet
@@ -1641,16 +1643,16 @@ Public Module modMain
 
         If lMemory < 1024 Then
             res = lMemory
-        ElseIf lMemory > 1024 AndAlso lMemory < 1048576 Then
+        ElseIf lMemory >= 1024 AndAlso lMemory < 1048576 Then
             res = Math.Round(lMemory / 1024.0, 2)
             suffix = "KB"
-        ElseIf lMemory > 1048576 AndAlso lMemory < 1073741824 Then
+        ElseIf lMemory >= 1048576 AndAlso lMemory < 1073741824 Then
             res = Math.Round(lMemory / 1048576.0, 2)
             suffix = "MB"
-        ElseIf lMemory > 1073741824 AndAlso lMemory < 1099511627776 Then
+        ElseIf lMemory >= 1073741824 AndAlso lMemory < 1099511627776 Then
             res = Math.Round(lMemory / 1073741824.0, 2)
             suffix = "GB"
-        ElseIf lMemory > 1099511627776 Then
+        ElseIf lMemory >= 1099511627776 Then
             res = Math.Round(lMemory / 1099511627776.0, 2)
             suffix = "TB"
         End If
@@ -1969,7 +1971,7 @@ Public Module modMain
             'files combined together.
 
             retStreamResult = New IO.MemoryStream()
-            Dim memstrmSource As New IO.MemoryStream(System.Text.Encoding.ASCII.GetBytes(strXsl))
+            Dim memstrmSource As New IO.MemoryStream(System.Text.Encoding.UTF8.GetBytes(strXsl))
             Dim xmlRead As New XmlTextReader(xlsFilePath, memstrmSource) ' create an XML reader for this file
             xslt.Load(xmlRead)
 
@@ -2017,7 +2019,7 @@ Public Module modMain
                 Dim MetaData() As String = strDecimalFormat.Split(" ")
                 For k As Integer = 0 To MetaData.Length - 1
                     Dim KeyValuePair() As String = Split(MetaData(k), "=")
-                    If IsArray(KeyValuePair) AndAlso Not dict.ContainsKey(KeyValuePair(0)) Then
+                    If IsArray(KeyValuePair) AndAlso KeyValuePair.Length > 1 AndAlso Not dict.ContainsKey(KeyValuePair(0)) Then
                         dict.Add(KeyValuePair(0).ToLower, KeyValuePair(1))
                     End If
 

@@ -286,6 +286,18 @@ Public Class ComputeTests
         End Using
     End Sub
 
+    ' A style sheet's own accented text reaches the report as written.
+    <Fact>
+    Public Sub AStyleSheetsAccentedTextReachesTheReport()
+        Dim l_Sheet As String = Path.Combine(mFolder, "accent.xsl")
+        File.WriteAllText(l_Sheet, "<?xml version=""1.0""?><xsl:stylesheet version=""1.0"" xmlns:xsl=""http://www.w3.org/1999/XSL/Transform""><xsl:template match=""/""><p>Débit</p></xsl:template></xsl:stylesheet>")
+        Dim l_Xml As String = Path.Combine(mFolder, "in.xml")
+        File.WriteAllText(l_Xml, "<a/>")
+        Using l_Html As New StreamReader(EFM.TransformXML2(New XPath.XPathDocument(l_Xml), l_Sheet))
+            Assert.Contains("Débit", l_Html.ReadToEnd)
+        End Using
+    End Sub
+
     ' Alt paired with Base's Eco in M0 to M3, one a numerical method: its parts are its own eco value
     ' 0.75 and Base's 0.225. M0 writes their total and the parts, M1 the total alone.
     <Fact>

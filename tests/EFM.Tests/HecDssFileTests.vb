@@ -27,7 +27,7 @@ Public Class HecDssFileTests
         For Each l_Line As String In l_Lines.Skip(10)
             Dim l_Split() As String = l_Line.Split("/"c)
             Dim l_RecNum As Integer = CInt(l_Split(0).Substring(0, 8).Trim())
-            Dim l_Tag As String = Mid(l_Split(0), 8).Trim()
+            Dim l_Tag As String = Mid(l_Split(0), 9).Trim()
             l_Rows.Add($"{l_RecNum} {l_Tag} {l_Split(1)}|{l_Split(2)}|{l_Split(3)}|{l_Split(4)}|{l_Split(5)}|{l_Split(6)}")
         Next
         Return l_Rows
