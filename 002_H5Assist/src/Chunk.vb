@@ -150,6 +150,7 @@ Public Class Chunk1D(Of T As Structure)
             Throw New IndexOutOfRangeException()
         End If
 
+        _dateLastAccessed = Date.Now.Ticks
         Return _data(idx - StartIndex)
     End Function
 End Class
