@@ -227,7 +227,7 @@ Public Class H5Reader
             Dim dsID As H5DataSetId = H5D.open(FileId, SetOrGroupName)
             ' H5A.exists returns 0 for a missing attribute. Checking before openByName gives this
             ' message instead of a library failure.
-            If H5A.exists(dsID, attributeName) = 0 Then Throw New Exception("Attribute " & attributeName & " DNE.")
+            If H5A.exists(dsID, attributeName) = 0 Then H5D.close(dsID) : Throw New Exception("Attribute " & attributeName & " DNE.")
 
             attributeID = H5A.openByName(dsID, ".", attributeName)
             type1 = H5A.getType(attributeID)
@@ -239,7 +239,7 @@ Public Class H5Reader
             H5D.close(dsID)
         ElseIf ExistsAsGroup(SetOrGroupName) Then
             Dim groupID As H5GroupId = H5G.open(FileId, SetOrGroupName)
-            If H5A.exists(groupID, attributeName) = 0 Then Throw New Exception("Attribute " & attributeName & " DNE.")
+            If H5A.exists(groupID, attributeName) = 0 Then H5G.close(groupID) : Throw New Exception("Attribute " & attributeName & " DNE.")
 
             attributeID = H5A.openByName(groupID, ".", attributeName)
             type1 = H5A.getType(attributeID)
@@ -457,6 +457,7 @@ Public Class H5Reader
             End If
         Else
             groupID = H5G.open(FileId, "/")
+            absolutePath = "/"
         End If
 
         Dim grInfo As H5GInfo = H5G.getInfo(groupID)
@@ -496,6 +497,7 @@ Public Class H5Reader
             End If
         Else
             groupID = H5G.open(FileId, "/")
+            absolutePath = "/"
         End If
 
         Dim grInfo As H5GInfo = H5G.getInfo(groupID)
@@ -1341,6 +1343,7 @@ Public Class H5Reader
         Dim currentDsetDimensions() As Int64 = H5S.getSimpleExtentDims(oldSpaceID)
 
         If Not TypeMatch(Of T)(type1) Then Clean(datasetID, type1, oldSpaceID, New Exception("Incorrect Type in " & dsetName & "."))
+        If currentDsetDimensions.Length <> 2 Then Clean(datasetID, type1, oldSpaceID, New Exception("Incorrect rank in ReadColumns for " & dsetName))
         If startCol + 1 > currentDsetDimensions(1) Then Clean(datasetID, type1, oldSpaceID, New Exception("Start Column is beyond extent of dataset: " & dsetName))
         If numCols > currentDsetDimensions(1) - startCol Then Clean(datasetID, type1, oldSpaceID, New Exception("Start column + number of cols goes beyond extent of dataset: " & dsetName))
 
@@ -1412,11 +1415,11 @@ Public Class H5Reader
         If Not TypeMatch(Of T)(type1) Then Clean(datasetID, type1, oldSpaceID, New Exception("Incorrect Type in " & DatasetName & "."))
 
         Dim currentDsetDimensions() As Int64 = H5S.getSimpleExtentDims(oldSpaceID)
-        Dim numRows As Int64 = currentDsetDimensions(0)
-        Dim numCols As Int64 = currentDsetDimensions(1)
 
         'Assumes that there is a both an x and y value
-        If currentDsetDimensions.Length <> 2 Then Throw New Exception("Incorrect rank in MultiReadColumns for " & DatasetName)
+        If currentDsetDimensions.Length <> 2 Then Clean(datasetID, type1, oldSpaceID, New Exception("Incorrect rank in MultiReadColumns for " & DatasetName))
+
+        Dim numRows As Int64 = currentDsetDimensions(0)
 
         ' Clearing the selection lets the loop build the union from nothing. The first range uses
         ' SET and every later range uses B_OR.
@@ -1489,7 +1492,7 @@ Public Class H5Reader
         Dim currentDsetDimensions() As Int64 = H5S.getSimpleExtentDims(oldSpaceID)
 
         '1d dataset check
-        If currentDsetDimensions.Length <> 1 Then Throw New Exception("Incorrect rank in ReadElements for dataset " & DatasetName & ". (It's not 1-dimensional)")
+        If currentDsetDimensions.Length <> 1 Then Clean(datasetID, type1, oldSpaceID, New Exception("Incorrect rank in ReadElements for dataset " & DatasetName & ". (It's not 1-dimensional)"))
 
         If Not TypeMatch(Of T)(type1) Then Clean(datasetID, type1, oldSpaceID, New Exception("Incorrect Type in " & DatasetName & "."))
 
@@ -1595,7 +1598,7 @@ Public Class H5Reader
         Dim currentDsetDimensions() As Int64 = H5S.getSimpleExtentDims(oldSpaceID)
 
         '1d dataset check
-        If currentDsetDimensions.Length <> 1 Then Throw New Exception("Incorrect rank in ReadElements for dataset " & dsetName & ". (It's not 1-dimensional)")
+        If currentDsetDimensions.Length <> 1 Then Clean(datasetID, type1, oldSpaceID, New Exception("Incorrect rank in ReadElements for dataset " & dsetName & ". (It's not 1-dimensional)"))
 
         If Not TypeMatch(Of T)(type1) Then Clean(datasetID, type1, oldSpaceID, New Exception("Incorrect Type in " & dsetName & "."))
 
@@ -1686,16 +1689,16 @@ Public Class H5Reader
             ' H5T.equal compares the whole type, including size and byte order. A stored type that
             ' differs from the native one in either fails the match, even when it holds the same
             ' kind of value.
-            If Not H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_FLOAT)) Then Return False
+            If Not IsNativeType(typeId, H5T.H5Type.NATIVE_FLOAT) Then Return False
         ElseIf requestedType Is GetType(Double) Then
-            If Not H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_DOUBLE)) Then Return False
+            If Not IsNativeType(typeId, H5T.H5Type.NATIVE_DOUBLE) Then Return False
         ElseIf requestedType Is GetType(Int32) Then
-            If Not H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_INT)) Then Return False
+            If Not IsNativeType(typeId, H5T.H5Type.NATIVE_INT) Then Return False
         ElseIf requestedType Is GetType(Int64) Then
-            If Not H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_LLONG)) Then Return False
+            If Not IsNativeType(typeId, H5T.H5Type.NATIVE_LLONG) Then Return False
         ElseIf requestedType Is GetType(Byte) Then
             ' Byte reads need the stored type to be exactly native unsigned char.
-            If Not H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_UCHAR)) Then Return False
+            If Not IsNativeType(typeId, H5T.H5Type.NATIVE_UCHAR) Then Return False
         ElseIf requestedType Is GetType(String) Then
             'Some extra flexibility here
         Else
@@ -1808,47 +1811,62 @@ Public Class H5Reader
     ''' </summary>
     Protected Shared Function TypeConvert(ByVal typeId As H5DataTypeId, ByVal ndims As Integer) As Type
         If ndims = 0 Then
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_FLOAT)) Then Return GetType(Single)
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_DOUBLE)) Then Return GetType(Double)
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_INT)) Then Return GetType(Int32)
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_LLONG)) Then Return GetType(Int64)
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_FLOAT) Then Return GetType(Single)
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_DOUBLE) Then Return GetType(Double)
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_INT) Then Return GetType(Int32)
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_LLONG) Then Return GetType(Int64)
 
             ' The stored size is copied onto a C_S1 type so that a fixed-length string of any
             ' width can compare equal. The other string properties must still match C_S1.
             Dim strTypeId As H5DataTypeId = H5T.copy(H5T.H5Type.C_S1)
             H5T.setSize(strTypeId, H5T.getSize(typeId))
 
-            If H5T.equal(typeId, strTypeId) Then Return GetType(String)
+            Dim isString As Boolean = H5T.equal(typeId, strTypeId)
+            H5T.close(strTypeId)
+            If isString Then Return GetType(String)
         ElseIf ndims = 1 Then
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_FLOAT)) Then Return GetType(Single())
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_DOUBLE)) Then Return GetType(Double())
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_INT)) Then Return GetType(Int32())
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_LLONG)) Then Return GetType(Int64())
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_FLOAT) Then Return GetType(Single())
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_DOUBLE) Then Return GetType(Double())
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_INT) Then Return GetType(Int32())
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_LLONG) Then Return GetType(Int64())
 
             Dim strTypeId As H5DataTypeId = H5T.copy(H5T.H5Type.C_S1)
             H5T.setSize(strTypeId, H5T.getSize(typeId))
-            If H5T.equal(typeId, strTypeId) Then Return GetType(String())
+            Dim isString As Boolean = H5T.equal(typeId, strTypeId)
+            H5T.close(strTypeId)
+            If isString Then Return GetType(String())
         ElseIf ndims = 2 Then
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_FLOAT)) Then Return GetType(Single(,))
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_DOUBLE)) Then Return GetType(Double(,))
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_INT)) Then Return GetType(Int32(,))
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_LLONG)) Then Return GetType(Int64(,))
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_FLOAT) Then Return GetType(Single(,))
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_DOUBLE) Then Return GetType(Double(,))
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_INT) Then Return GetType(Int32(,))
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_LLONG) Then Return GetType(Int64(,))
 
             Dim strTypeId As H5DataTypeId = H5T.copy(H5T.H5Type.C_S1)
             H5T.setSize(strTypeId, H5T.getSize(typeId))
-            If H5T.equal(typeId, strTypeId) Then Return GetType(String(,))
+            Dim isString As Boolean = H5T.equal(typeId, strTypeId)
+            H5T.close(strTypeId)
+            If isString Then Return GetType(String(,))
         ElseIf ndims = 3 Then
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_FLOAT)) Then Return GetType(Single(,,))
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_DOUBLE)) Then Return GetType(Double(,,))
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_INT)) Then Return GetType(Int32(,,))
-            If H5T.equal(typeId, H5T.copy(H5T.H5Type.NATIVE_LLONG)) Then Return GetType(Int64(,,))
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_FLOAT) Then Return GetType(Single(,,))
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_DOUBLE) Then Return GetType(Double(,,))
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_INT) Then Return GetType(Int32(,,))
+            If IsNativeType(typeId, H5T.H5Type.NATIVE_LLONG) Then Return GetType(Int64(,,))
 
             Dim strTypeId As H5DataTypeId = H5T.copy(H5T.H5Type.C_S1)
             H5T.setSize(strTypeId, H5T.getSize(typeId))
-            If H5T.equal(typeId, strTypeId) Then Return GetType(String(,,))
+            Dim isString As Boolean = H5T.equal(typeId, strTypeId)
+            H5T.close(strTypeId)
+            If isString Then Return GetType(String(,,))
         End If
 
         Return Nothing
+    End Function
+
+    Private Shared Function IsNativeType(ByVal typeId As H5DataTypeId, ByVal nativeType As H5T.H5Type) As Boolean
+        Dim nativeId As H5DataTypeId = H5T.copy(nativeType)
+        Dim ret As Boolean = H5T.equal(typeId, nativeId)
+        H5T.close(nativeId)
+        Return ret
     End Function
 
     ''' <summary>
