@@ -37,7 +37,7 @@ Public Class H5RowCache(Of T As Structure)
             ' in chunk 2.
             Dim rowCount As Integer = Math.Min(numRowsInDataset - rowStart, numRowsPerChunk)
 
-            Dim chunkData As T(,) = New T(rowCount, numColumnsInDataset) {}
+            Dim chunkData As T(,) = New T(rowCount - 1, numColumnsInDataset - 1) {}
             If _openFileOnDemand Then
                 Using r As New H5Reader(_filename)
                     r.ReadRows(dsetName, rowStart, rowCount, chunkData)
