@@ -124,15 +124,15 @@ Public Class H5Synch(Of T As Structure)
 
         End If
 
-        Dim idxBase As Integer = Math.Floor(colIdx / X)
+        Dim idxBase As Integer = Math.Floor(colIdx / X) * X
 
         readColumnCount = Math.Min(layerDims(1) - idxBase, X)
 
-        ReDim lineBuffer(Y, readColumnCount)
+        ReDim lineBuffer(Y - 1, readColumnCount - 1)
 
         ' The reader is only touched under the shared lock.
         SyncLock _h5Lock
-            _h5r.ReadColumns(dset, idxBase, lineBuffer)
+            _h5r.ReadColumns(dset, idxBase, readColumnCount, lineBuffer)
         End SyncLock
 
         Dim col2D As New List(Of T())
