@@ -1862,7 +1862,7 @@ Public Class H5Reader
         Return Nothing
     End Function
 
-    Private Shared Function IsNativeType(ByVal typeId As H5DataTypeId, ByVal nativeType As H5T.H5Type) As Boolean
+    Protected Shared Function IsNativeType(ByVal typeId As H5DataTypeId, ByVal nativeType As H5T.H5Type) As Boolean
         Dim nativeId As H5DataTypeId = H5T.copy(nativeType)
         Dim ret As Boolean = H5T.equal(typeId, nativeId)
         H5T.close(nativeId)

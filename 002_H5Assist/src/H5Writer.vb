@@ -1163,22 +1163,22 @@ Public Class H5Writer
         Dim dspace As H5DataSpaceId = H5D.getSpace(dataset)
         Dim dimsT() As Long = H5S.getSimpleExtentDims(dspace)
 
-        If dimsT.Rank <> 1 Then
-            Throw New Exception("Incorrect rank for " + dsetName + " in AddElements, only 1D allowed")
+        If dimsT.Length <> 1 Then
+            Clean(dataset, dtype, dspace, New Exception("Incorrect rank for " + dsetName + " in AddElements, only 1D allowed"))
         End If
 
         ' The dataset's stored type must match T exactly. Byte() has no case here and throws.
         Select Case values.GetType
             Case GetType(Single())
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_FLOAT)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_FLOAT) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Double())
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_DOUBLE)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_DOUBLE) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Integer())
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_INT)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_INT) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Long())
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_LLONG)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_LLONG) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case Else
-                Throw New Exception("Type not supported.")
+                Clean(dataset, dtype, dspace, New Exception("Type not supported."))
         End Select
 
         Dim rank As Integer = values.Rank
@@ -1227,22 +1227,22 @@ Public Class H5Writer
         Dim dspace As H5DataSpaceId = H5D.getSpace(dataset)
         Dim dimsT() As Long = H5S.getSimpleExtentDims(dspace)
 
-        If dimsT.Rank <> 1 Then
-            Throw New Exception("Incorrect rank for " + dsetName + " in AddColumns, only 2D allowed")
+        If dimsT.Length <> 2 Then
+            Clean(dataset, dtype, dspace, New Exception("Incorrect rank for " + dsetName + " in AddColumns, only 2D allowed"))
         End If
 
         ' Byte(,) has no case here and throws.
         Select Case values.GetType
             Case GetType(Single(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_FLOAT)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_FLOAT) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Double(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_DOUBLE)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_DOUBLE) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Integer(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_INT)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_INT) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Long(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_LLONG)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_LLONG) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case Else
-                Throw New Exception("Type not supported.")
+                Clean(dataset, dtype, dspace, New Exception("Type not supported."))
         End Select
 
         Dim rank As Integer = values.Rank
@@ -1289,23 +1289,23 @@ Public Class H5Writer
         Dim dspace As H5DataSpaceId = H5D.getSpace(dataset)
         Dim dimsT() As Long = H5S.getSimpleExtentDims(dspace)
 
-        If Not (dimsT.Rank = 1) Then
-            Throw New Exception("Incorrect rank for " + dsetName + " in AddRows, only 2d allowed at the moment")
+        If Not (dimsT.Length = 2) Then
+            Clean(dataset, dtype, dspace, New Exception("Incorrect rank for " + dsetName + " in AddRows, only 2d allowed at the moment"))
         End If
 
         Select Case values.GetType
             Case GetType(Single(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_FLOAT)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_FLOAT) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Double(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_DOUBLE)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_DOUBLE) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Integer(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_INT)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_INT) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Long(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_LLONG)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_LLONG) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Byte(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_UCHAR)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_UCHAR) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case Else
-                Throw New Exception("Type not supported.")
+                Clean(dataset, dtype, dspace, New Exception("Type not supported."))
         End Select
 
         Dim rank As Integer = values.Rank
@@ -1356,17 +1356,17 @@ Public Class H5Writer
 
         Select Case values.GetType
             Case GetType(Single(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_FLOAT)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_FLOAT) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Double(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_DOUBLE)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_DOUBLE) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Integer(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_INT)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_INT) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Long(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_LLONG)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_LLONG) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case GetType(Byte(,))
-                If Not H5T.equal(dtype, H5T.copy(H5T.H5Type.NATIVE_UCHAR)) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
+                If Not IsNativeType(dtype, H5T.H5Type.NATIVE_UCHAR) Then Clean(dataset, dtype, dspace, New Exception("Incorrect Type in " & dsetName & "."))
             Case Else
-                Throw New Exception("Type not supported.")
+                Clean(dataset, dtype, dspace, New Exception("Type not supported."))
         End Select
 
         Dim rank As Integer = values.Rank
