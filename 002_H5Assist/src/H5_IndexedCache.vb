@@ -16,6 +16,7 @@ Public Class H5_IndexedCacheV2(Of T As Structure)
 
     Public Sub New(ByVal filename As String)
         _filename = filename
+        _filedate = File.GetLastWriteTime(_filename)
         _info = New H5RowCache(Of Integer)(filename)
         _values = New H5Cache1D(Of T)(filename)
         _infoValueMap = New Dictionary(Of String, String)
@@ -47,6 +48,9 @@ Public Class H5_IndexedCacheV2(Of T As Structure)
     End Sub
 
     Public Sub AddDataset(ByVal infoDataset As String, ByVal valueDataset As String)
+        Using r As New H5Reader(_filename)
+            If Not r.ExistsAsDataset(valueDataset) Then Throw New Exception(valueDataset & " does not exist.")
+        End Using
         _info.AddDataset(infoDataset)
         _values.AddDataset(valueDataset)
         ' Dictionary.Add throws on a duplicate info dataset name, but only after both inner caches
@@ -71,6 +75,7 @@ Public Class H5_IndexedCacheV2(Of T As Structure)
 
         Dim startRow As Integer = infoRow(0)
         Dim numRows As Integer = infoRow(1)
+        If numRows = 0 Then Return New T(-1) {}
         ' Example: start 95 and count 10 give endRow 104.
         Dim endRow As Integer = startRow + numRows - 1
 
@@ -199,7 +204,6 @@ Public Class H5_IndexedCache(Of T As Structure)
     End Sub
 
     Public Sub AddDataset(ByVal infoDataset As String, ByVal valueDataset As String)
-        _info.AddDataset(infoDataset)
         Using r As New H5Reader(_filename)
             If Not r.ExistsAsDataset(infoDataset) Then Throw New Exception(infoDataset & " does not exist.")
             If Not r.ExistsAsDataset(valueDataset) Then Throw New Exception(valueDataset & " does not exist.")
@@ -221,6 +225,7 @@ Public Class H5_IndexedCache(Of T As Structure)
             ' Counts 4 bytes per element, e.g. 1000-element chunks give 4000 bytes.
             param.BytesPerChunk = param.ChunkDimensions(0) * 4
 
+            _info.AddDataset(infoDataset)
             DatasetParameters.Add(param)
 
             'save the whole data set
@@ -257,9 +262,9 @@ Public Class H5_IndexedCache(Of T As Structure)
         Dim [stop] As Integer = start + count - 1
 
         Dim data(count - 1) As T
-        ' Offsets assume 4-byte elements, as in AddDataset. Example: start 10 and count 3 copy
-        ' bytes 40 to 51.
-        Const itemBytes As Integer = 4
+        ' Offsets are scaled by the element size. Example: with 4-byte elements, start 10 and
+        ' count 3 copy bytes 40 to 51.
+        Dim itemBytes As Integer = Marshal.SizeOf(Activator.CreateInstance(Of T))
         Buffer.BlockCopy(_valuesData(dsetIndex), start * itemBytes, data, 0, count * itemBytes)
 
         Return data
