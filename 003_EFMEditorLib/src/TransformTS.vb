@@ -167,7 +167,7 @@ Friend Class TransformTS
                 Select Case lngNewInt
                     Case 2 To 1440
                         lngStep = lngNewInt \ lngOldInt
-                        lngStop = Math.Max(lngTotExist \ lngStep, 1)
+                        lngStop = lngTotExist \ lngStep
                         ' A new interval that is not a whole multiple of the old one leaves the
                         ' series unchanged.
                         If (lngNewInt Mod lngOldInt) <> 0 Then Exit Sub
@@ -176,6 +176,8 @@ Friend Class TransformTS
                     Case Else
                         Err.Raise(131, , "Nonstandard time interval specified: " & lngNewInt)
                 End Select
+            Case Else
+                Exit Sub
         End Select
 
         'set data array
@@ -195,7 +197,7 @@ Friend Class TransformTS
         If Not mblnSnapToInterval Then
             mvarStartDateTime = datNew
         Else
-            mvarStartDateTime = Date.FromOADate(Math.Floor(datNew.ToOADate) + (DatePart("n", datNew) + lngInterval) / 24 / 60)
+            mvarStartDateTime = Date.FromOADate(Math.Floor(datNew.ToOADate) + (DatePart("h", datNew) * 60 + DatePart("n", datNew) + lngInterval) / 24 / 60)
         End If
 
     End Sub
