@@ -223,10 +223,10 @@ Friend Class frmNewGridEditor
         If isInitializingComponent Then
             Exit Sub
         End If
-        If VB6.PixelsToTwipsX(Me.Width) < VB6.TwipsToPixelsX(4500) Then
+        If VB6.PixelsToTwipsX(Me.Width) < 4500 Then
             Me.Width = VB6.TwipsToPixelsX(4500)
         End If
-        If VB6.PixelsToTwipsY(Me.Height) < VB6.TwipsToPixelsY(4320) Then
+        If VB6.PixelsToTwipsY(Me.Height) < 4320 Then
             Me.Height = VB6.TwipsToPixelsY(4320)
         End If
         ' Both buttons sit 1500 twips in from the form's right edge.
