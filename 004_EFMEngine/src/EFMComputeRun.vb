@@ -343,7 +343,7 @@ Partial Public Class EFMCompute
         Dim a As QZ = results(0), b As QZ = results(1)
         span.Z = If(a.Z = -901 OrElse b.Z = -901, -901, Math.Abs(a.Z - b.Z))
         span.Q = If(a.Q = -901 OrElse b.Q = -901, -901, Math.Abs(a.Q - b.Q))
-        span.Freq = If(a.Q = -901 OrElse b.Q = -901, -901, Math.Abs(a.Freq - b.Freq))
+        span.Freq = If(a.Freq = -901 OrElse b.Freq = -901, -901, Math.Abs(a.Freq - b.Freq))
         Return span
     End Function
 
