@@ -562,7 +562,8 @@ Partial Public Class frmHDF5ImportRegime
             .FileName = ""
             If .ShowDialog(Me) = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
         End With
-        ' New picks are added after the files already chosen; the first one stays the file shown.
+        ' The new picks replace the files chosen before; the first one is the file shown.
+        MlstFilesHDF1.Clear()
         For Each fileName As String In CommonDialog1Open.FileNames
             If Not MlstFilesHDF1.Contains(fileName) Then MlstFilesHDF1.Add(fileName)
         Next
