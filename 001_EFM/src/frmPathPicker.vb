@@ -175,7 +175,9 @@ Friend Class frmPathPicker
             If Information.IsNothing(mHecDssFile) Then mHecDssFile = New EFMEngine.HecDssFile
 
             ' Every catalog written here ends in .EFM.dsc, the pattern DeleteTempFiles removes.
-            strTempCat = System.IO.Path.GetTempFileName & ".EFM.dsc"
+            strTempCat = System.IO.Path.GetTempFileName
+            File.Delete(strTempCat)
+            strTempCat &= ".EFM.dsc"
             'mstrDSSfilename comes from the dataentry table
             Using mHecDssFile
                 lngErr = mHecDssFile.ZOPEN(mstrDSSfilename)
@@ -347,49 +349,48 @@ Friend Class frmPathPicker
 
             Try
                 'assume a delimited strDSSfilename
-                Dim FromFile As TextReader = New StreamReader(strCatFileName)
+                Using FromFile As TextReader = New StreamReader(strCatFileName)
 
-                'skip the header records
-                If FromFile.Peek <> -1 Then
-                    ' The first ten lines are header. A shorter file just reads Nothing.
-                    For lngRecNum = 1 To 10
+                    'skip the header records
+                    If FromFile.Peek <> -1 Then
+                        ' The first ten lines are header. A shorter file just reads Nothing.
+                        For lngRecNum = 1 To 10
+                            rline = FromFile.ReadLine()
+                        Next
+                    End If
+                    'read all records
+                    While FromFile.Peek <> -1
                         rline = FromFile.ReadLine()
-                    Next
-                End If
-                'read all records
-                While FromFile.Peek <> -1
-                    rline = FromFile.ReadLine()
-                    ' Each line needs at least seven slash-separated fields. For example, "     12
-                    ' T1 /A/B/C/D/E/F/" gives RecNum 12 from the first eight characters, Tag "T1",
-                    ' and parts A to F. A shorter line raises and is reported as a catalog error.
-                    arrCatStrings = Split(rline, "/")
-                    'make a new row now that we have a valid recnum
+                        ' Each line needs at least seven slash-separated fields. For example, "     12
+                        ' T1 /A/B/C/D/E/F/" gives RecNum 12 from the first eight characters, Tag "T1",
+                        ' and parts A to F. A shorter line raises and is reported as a catalog error.
+                        arrCatStrings = Split(rline, "/")
+                        'make a new row now that we have a valid recnum
 
-                    strTempString = Mid(arrCatStrings(0), 8)
-                    strTagName = Trim(strTempString)
-                    lngRecNum = CLng(arrCatStrings(0).Substring(0, 8).Trim())
+                        strTempString = Mid(arrCatStrings(0), 9)
+                        strTagName = Trim(strTempString)
+                        lngRecNum = CLng(arrCatStrings(0).Substring(0, 8).Trim())
 
-                    rtn.a = arrCatStrings(1)
-                    rtn.b = arrCatStrings(2)
-                    rtn.c = arrCatStrings(3)
-                    rtn.d = arrCatStrings(4)
-                    rtn.e = arrCatStrings(5)
-                    rtn.f = arrCatStrings(6)
-                    dr = mDatTable.NewRow()
+                        rtn.a = arrCatStrings(1)
+                        rtn.b = arrCatStrings(2)
+                        rtn.c = arrCatStrings(3)
+                        rtn.d = arrCatStrings(4)
+                        rtn.e = arrCatStrings(5)
+                        rtn.f = arrCatStrings(6)
+                        dr = mDatTable.NewRow()
 
-                    dr("RecNum") = lngRecNum
-                    dr("Tag") = Trim(strTagName)
-                    dr("A") = rtn.a
-                    dr("B") = rtn.b
-                    dr("C") = rtn.c
-                    dr("D") = rtn.d
-                    dr("E") = rtn.e
-                    dr("F") = rtn.f
+                        dr("RecNum") = lngRecNum
+                        dr("Tag") = Trim(strTagName)
+                        dr("A") = rtn.a
+                        dr("B") = rtn.b
+                        dr("C") = rtn.c
+                        dr("D") = rtn.d
+                        dr("E") = rtn.e
+                        dr("F") = rtn.f
 
-                    mDatTable.Rows.Add(dr)
-                End While
-                'close the from file
-                FromFile.Close()
+                        mDatTable.Rows.Add(dr)
+                    End While
+                End Using
 
             Catch Ex As Exception
                 Throw New Exception("Error vbObjectError + DSSErrors.dssCatalogIssue  in " & strFunct)
@@ -547,6 +548,8 @@ Friend Class frmPathPicker
                             optFlow.Checked = True
 
                             optStage.Text = EFM_RM.GetString("01023")
+                            dateFirst = Nothing
+                            dateLast = Nothing
                             SetMinMaxDatesFromDataTable(dictPathname, dateFirst, dateLast)
 
                             datFirstStage = dateFirst
