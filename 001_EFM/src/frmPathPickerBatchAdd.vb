@@ -216,8 +216,8 @@ Public Class frmPathPickerBatchAdd
     End Sub
 
     Public Sub CatalogAsDataTable(ByVal strCatFileName As String)
-        Dim lngBpartInt As Integer
-        Dim PartB As String = ""
+        Dim lngRecNum As Integer
+        Dim strTag As String = ""
         Dim PathName As String = ""
         Dim ExpectedParts() As String
         Dim drNew As DataRow
@@ -259,10 +259,10 @@ Public Class frmPathPickerBatchAdd
                         ' "F" and a trailing "". A line with fewer slashes throws, and any read
                         ' error becomes one generic exception.
                         ExpectedParts = Split(sr.ReadLine(), "/")
-                        PartB = Trim(Mid(ExpectedParts(0), 9))
+                        strTag = Trim(Mid(ExpectedParts(0), 9))
                         ' The first eight characters must be numeric or CLng throws and the whole
                         ' load fails; Tag takes the text from the ninth character on.
-                        lngBpartInt = CLng(ExpectedParts(0).Substring(0, 8).Trim())
+                        lngRecNum = CLng(ExpectedParts(0).Substring(0, 8).Trim())
                         With Pn
                             .a = ExpectedParts(1)
                             .b = ExpectedParts(2)
@@ -272,8 +272,8 @@ Public Class frmPathPickerBatchAdd
                             .f = ExpectedParts(6)
                         End With
                         drNew = mDatTable.NewRow
-                        drNew("RecNum") = lngBpartInt
-                        drNew("Tag") = Trim(PartB)
+                        drNew("RecNum") = lngRecNum
+                        drNew("Tag") = Trim(strTag)
                         drNew("A") = Pn.a
                         drNew("B") = Pn.b
                         drNew("C") = Pn.c

@@ -250,7 +250,7 @@ Partial Public Class EFMCompute
                 regime.CloseArrayDump(wf, crit.AnalysisCode, mModel.ArraysFormat, OutputDSSFile, Nothing)
             End If
 
-            regime.EcoValue = -901
+            regime.EcoValue = QZData.Missing
             If results.Count = 0 Then
                 If regime.IsReference Then mRefResult.Remove(crit)
                 dataset.SetAttribute("ok", "false")
@@ -305,7 +305,7 @@ Partial Public Class EFMCompute
             If results.Count = 0 OrElse reference Is Nothing Then Continue For
             Dim dataset As XmlElement = item.Dataset
             ' Deltas need flow and stage of both; otherwise they are written as 0.
-            If results(0).Q = -901 OrElse reference.Q = -901 OrElse results(0).Z = -901 OrElse reference.Z = -901 Then
+            If results(0).Q = QZData.Missing OrElse reference.Q = QZData.Missing OrElse results(0).Z = QZData.Missing OrElse reference.Z = QZData.Missing Then
                 dataset.SetAttribute("deltafactor", "0")
                 dataset.SetAttribute("deltapercent", "0")
             ElseIf Not track Then
@@ -341,9 +341,9 @@ Partial Public Class EFMCompute
     Private Shared Function RangeSpan(ByVal results As List(Of QZ)) As QZ
         Dim span As QZ = results(0).Clone
         Dim a As QZ = results(0), b As QZ = results(1)
-        span.Z = If(a.Z = -901 OrElse b.Z = -901, -901, Math.Abs(a.Z - b.Z))
-        span.Q = If(a.Q = -901 OrElse b.Q = -901, -901, Math.Abs(a.Q - b.Q))
-        span.Freq = If(a.Freq = -901 OrElse b.Freq = -901, -901, Math.Abs(a.Freq - b.Freq))
+        span.Z = If(a.Z = QZData.Missing OrElse b.Z = QZData.Missing, QZData.Missing, Math.Abs(a.Z - b.Z))
+        span.Q = If(a.Q = QZData.Missing OrElse b.Q = QZData.Missing, QZData.Missing, Math.Abs(a.Q - b.Q))
+        span.Freq = If(a.Freq = QZData.Missing OrElse b.Freq = QZData.Missing, QZData.Missing, Math.Abs(a.Freq - b.Freq))
         Return span
     End Function
 
@@ -397,7 +397,7 @@ Partial Public Class EFMCompute
             For Each dataset As XmlElement In mShells(crit).SelectNodes("dataset")
                 Dim id As String = dataset.GetAttribute("id")
                 Dim values As List(Of Single) = EcoValues(mRawOutput.SelectNodes($"*[Options]/dataset[@id='{id}']"))
-                dataset.SetAttribute("summation", Txt(If(values.Count = 0, -901, values.Sum)))
+                dataset.SetAttribute("summation", Txt(If(values.Count = 0, QZData.Missing, values.Sum)))
                 Dim pairs As Dictionary(Of Integer, Integer) = Nothing
                 If Not analysis.Pairings.FlowRegimes.TryGetValue(CInt(id), pairs) OrElse pairs.Count = 0 Then Continue For
                 Dim parts As New List(Of XmlElement) From {dataset}
@@ -408,7 +408,7 @@ Partial Public Class EFMCompute
                 values = EcoValues(parts)
                 If crit.ApplyPairedDataset Then dataset.SetAttribute("paired", Txt(Combine(values, analysis.NumricalMethod)))
                 If Not crit.OutputTotalsForWholeFlowRegime Then Continue For
-                dataset.SetAttribute("total", Txt(If(values.Count = 0, -901, values.Sum)))
+                dataset.SetAttribute("total", Txt(If(values.Count = 0, QZData.Missing, values.Sum)))
                 If Not crit.ReportParts Then Continue For
                 For Each part As XmlElement In parts
                     Dim elt As XmlElement = AppendNew(dataset, "part")
@@ -422,13 +422,13 @@ Partial Public Class EFMCompute
 
     ''' <summary>The eco values of the datasets, those without one (or -901) left out.</summary>
     Private Shared Function EcoValues(ByVal datasets As IEnumerable) As List(Of Single)
-        Return datasets.Cast(Of XmlElement).Where(Function(d) d.HasAttribute("ecovalue")).Select(Function(d) Single.Parse(d.GetAttribute("ecovalue"), Inv)).Where(Function(v) v <> -901).ToList
+        Return datasets.Cast(Of XmlElement).Where(Function(d) d.HasAttribute("ecovalue")).Select(Function(d) Single.Parse(d.GetAttribute("ecovalue"), Inv)).Where(Function(v) v <> QZData.Missing).ToList
     End Function
 
     ''' <summary>The parts' eco values e1..en combined by the numerical method: 0 product Πe,
     ''' 1 product to the nth root (Πe)^(1/n), 2 mean Σe/n, 3 minimum; -901 for none.</summary>
     Private Shared Function Combine(ByVal values As List(Of Single), ByVal method As Integer) As Single
-        If values.Count = 0 Then Return -901
+        If values.Count = 0 Then Return QZData.Missing
         Dim product As Double = values.Aggregate(1.0, Function(p, v) p * v)
         Select Case method
             Case 1 : Return CSng(product ^ (1 / values.Count))

@@ -238,7 +238,7 @@ Public Class HDF5Transform
     End Function
 
     Friend Shared Function IsMissing(value As Double) As Boolean
-        Return value = -901 OrElse value = -902 OrElse Double.IsNaN(value)
+        Return value = Missing OrElse value = -902 OrElse Double.IsNaN(value)
     End Function
 
     Private Shared Function Min(a As Date, b As Date) As Date
