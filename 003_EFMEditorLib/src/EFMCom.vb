@@ -567,8 +567,6 @@ Partial Public Class EFMCom
         Dim intResponse As Integer
 
         frm = New frmMain
-        ' Builds the same question that is passed to MessageBox.Show below.
-        Dim resultStringApplication As String = String.Format("{0} {1}? {0} {2}.", My.Application.Info.ProductName, EFM_RM.GetString("01190"), EFM_RM.GetString("01191"))
 
         ' If EFM is already running ask whether to close it.
         If GetWindow(mHwndEFMeditor, 0) Then
