@@ -187,75 +187,75 @@ Module ModFindPlot
         Index = 0
 
         Try
-        'loop through enumeration
-        Do
-            ' Set sizes to maximum allowable values
-            ValueNameLen = ValueNameMaxLen
+            'loop through enumeration
+            Do
+                ' Set sizes to maximum allowable values
+                ValueNameLen = ValueNameMaxLen
 
-            'setup data and value name buffers
-            ValueName = New String(" "c, ValueNameLen)
-            ' RegEnumValue replaces both lengths with the sizes it actually used, so they are
-            ' restored before each index.
-            DataLen = DataMaxLen
-            ReDim DataBuff(DataLen - 1)
-            Ret = advapi32.RegEnumValue(hKey, Index, ValueName, ValueNameLen, 0, DataType, DataBuff(0), DataLen)
-
-            ' On ERROR_MORE_DATA, DataLen holds the required size, so the buffer is grown and
-            ' the same index is read once more.
-            If Ret = ERROR_MORE_DATA Then
-                'resize buffer and repeat
+                'setup data and value name buffers
+                ValueName = New String(" "c, ValueNameLen)
+                ' RegEnumValue replaces both lengths with the sizes it actually used, so they are
+                ' restored before each index.
+                DataLen = DataMaxLen
                 ReDim DataBuff(DataLen - 1)
                 Ret = advapi32.RegEnumValue(hKey, Index, ValueName, ValueNameLen, 0, DataType, DataBuff(0), DataLen)
-            End If
-            ' Any nonzero result, including the end of the value list, ends enumeration.
-            If Ret Then Exit Do
 
-            'setup value name return array
-            ReDim DataInfo(2)
-            ' ValueNameLen now holds the characters written, without the null terminator.
-            DataInfo(0) = ValueName.Substring(0, Math.Min(ValueNameLen, ValueName.Length))
+                ' On ERROR_MORE_DATA, DataLen holds the required size, so the buffer is grown and
+                ' the same index is read once more.
+                If Ret = ERROR_MORE_DATA Then
+                    'resize buffer and repeat
+                    ReDim DataBuff(DataLen - 1)
+                    Ret = advapi32.RegEnumValue(hKey, Index, ValueName, ValueNameLen, 0, DataType, DataBuff(0), DataLen)
+                End If
+                ' Any nonzero result, including the end of the value list, ends enumeration.
+                If Ret Then Exit Do
 
-            Select Case DataType
-                Case REG_DWORD ' If the data is a DWORD.
-                    kernel32.CopyMemory(DataVal, DataBuff(0), 4) ' Convert the binary to a DWORD value.
-                    DataInfo(1) = DataVal                       ' Return it.
-                    DataInfo(2) = VariantType.Integer
-                Case REG_SZ, REG_EXPAND_SZ ' If the data is a REG_SZ (String).
-                    ' DataLen counts the terminating null, so one less keeps it out of the
-                    ' string.
-                    DataVals = New String(" "c, Math.Max(DataLen - 1, 0))       ' Set string equal to the true length minus the Null terminator.
-                    kernel32.CopyMemory(DataVals, DataBuff, Math.Max(DataLen - 1, 0))
-                    DataInfo(1) = DataVals
-                    DataInfo(2) = VariantType.String
-                Case REG_BINARY
-                    ' Trims the buffer to the bytes actually returned.
-                    If DataLen < DataBuff.GetUpperBound(0) + 1 Then ReDim Preserve DataBuff(0 To DataLen - 1)
-                    DataInfo(1) = DataBuff
-                    DataInfo(2) = CInt(VariantType.Array Or VariantType.Byte)
-                Case REG_MULTI_SZ
-                    If DataLen Then
-                        ' A multi-string ends in two nulls, and both are dropped. The nulls
-                        ' between the strings stay in the text.
-                        DataVals = New String(" "c, DataLen - 2)
-                        kernel32.CopyMemory(DataVals, DataBuff, DataLen - 2)
+                'setup value name return array
+                ReDim DataInfo(2)
+                ' ValueNameLen now holds the characters written, without the null terminator.
+                DataInfo(0) = ValueName.Substring(0, Math.Min(ValueNameLen, ValueName.Length))
+
+                Select Case DataType
+                    Case REG_DWORD ' If the data is a DWORD.
+                        kernel32.CopyMemory(DataVal, DataBuff(0), 4) ' Convert the binary to a DWORD value.
+                        DataInfo(1) = DataVal                       ' Return it.
+                        DataInfo(2) = VariantType.Integer
+                    Case REG_SZ, REG_EXPAND_SZ ' If the data is a REG_SZ (String).
+                        ' DataLen counts the terminating null, so one less keeps it out of the
+                        ' string.
+                        DataVals = New String(" "c, Math.Max(DataLen - 1, 0))       ' Set string equal to the true length minus the Null terminator.
+                        kernel32.CopyMemory(DataVals, DataBuff, Math.Max(DataLen - 1, 0))
                         DataInfo(1) = DataVals
                         DataInfo(2) = VariantType.String
-                    Else
-                        ' An empty multi-string value is returned as empty text, and
-                        ' enumeration continues with the later values of this key.
-                        DataInfo(1) = ""
-                        DataInfo(2) = VariantType.String
-                    End If
-            End Select
+                    Case REG_BINARY
+                        ' Trims the buffer to the bytes actually returned.
+                        If DataLen < DataBuff.GetUpperBound(0) + 1 Then ReDim Preserve DataBuff(0 To DataLen - 1)
+                        DataInfo(1) = DataBuff
+                        DataInfo(2) = CInt(VariantType.Array Or VariantType.Byte)
+                    Case REG_MULTI_SZ
+                        If DataLen Then
+                            ' A multi-string ends in two nulls, and both are dropped. The nulls
+                            ' between the strings stay in the text.
+                            DataVals = New String(" "c, DataLen - 2)
+                            kernel32.CopyMemory(DataVals, DataBuff, DataLen - 2)
+                            DataInfo(1) = DataVals
+                            DataInfo(2) = VariantType.String
+                        Else
+                            ' An empty multi-string value is returned as empty text, and
+                            ' enumeration continues with the later values of this key.
+                            DataInfo(1) = ""
+                            DataInfo(2) = VariantType.String
+                        End If
+                End Select
 
-            ' Keys are stored lowercased, and each maps to the three-element DataInfo array.
-            retval.Add(CStr(DataInfo(0)).ToLower, DataInfo)
-            Index = Index + 1
-        Loop
+                ' Keys are stored lowercased, and each maps to the three-element DataInfo array.
+                retval.Add(CStr(DataInfo(0)).ToLower, DataInfo)
+                Index = Index + 1
+            Loop
 
         Finally
-        ' Only a subkey opened here is closed. The caller's hKey is left open.
-        If hSubKey Then advapi32.RegCloseKey(hSubKey)
+            ' Only a subkey opened here is closed. The caller's hKey is left open.
+            If hSubKey Then advapi32.RegCloseKey(hSubKey)
         End Try
 
         Return retval

@@ -220,41 +220,41 @@ Public Class frmCancellerPreProcess
                     ' A new writer is opened on the same output file for every chunk and disposed
                     ' below before the next chunk opens it again. A cancel inside the row loop
                     ' exits with Exit For, so this dispose still runs.
-                    Dim w5 As New H5Assist.H5Writer(OutputPath, True, False)
+                    Dim h5Writer As New H5Assist.H5Writer(OutputPath, True, False)
                     Try
-                    If My.Settings.UseCompressOnHDFPreProcessor = False Then
-                        w5.UseCompression = False
-                    End If
-
-                    For Each lngRowCol In dictSplitColumns(key)
-
-                        If mBatchCanceled Then
-                            Cancel = True
-                            Exit For
+                        If My.Settings.UseCompressOnHDFPreProcessor = False Then
+                            h5Writer.UseCompression = False
                         End If
 
-                        PopulateFromHDF5(w5, mdictOutputPaths(inputGuid), hdfimp, lngRowCol, pdhdf, dictatt, lstDates)
+                        For Each lngRowCol In dictSplitColumns(key)
 
-                        lblLatelyDoing.Text = String.Format("{0} {1}",
-                                                            EFM_RM.GetString("01384"),
-                                                            lngRowCol)
+                            If mBatchCanceled Then
+                                Cancel = True
+                                Exit For
+                            End If
 
-                        'UPGRADE_WARNING: DoEvents has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
-                        System.Windows.Forms.Application.DoEvents()
+                            PopulateFromHDF5(h5Writer, mdictOutputPaths(inputGuid), hdfimp, lngRowCol, pdhdf, dictatt, lstDates)
 
-                        ctr += 1
-                        ProgressBarCurrentElement.Value = ctr
+                            lblLatelyDoing.Text = String.Format("{0} {1}",
+                                                                EFM_RM.GetString("01384"),
+                                                                lngRowCol)
 
-                        'UPGRADE_WARNING: DoEvents has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
-                        System.Windows.Forms.Application.DoEvents()
+                            'UPGRADE_WARNING: DoEvents has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
+                            System.Windows.Forms.Application.DoEvents()
 
-                    Next lngRowCol
+                            ctr += 1
+                            ProgressBarCurrentElement.Value = ctr
+
+                            'UPGRADE_WARNING: DoEvents has a new behavior. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
+                            System.Windows.Forms.Application.DoEvents()
+
+                        Next lngRowCol
 
                     Finally
-                    If Not IsNothing(w5) Then
-                        w5.Dispose()
-                        w5 = Nothing
-                    End If
+                        If Not IsNothing(h5Writer) Then
+                            h5Writer.Dispose()
+                            h5Writer = Nothing
+                        End If
                     End Try
 
                     If Not IsNothing(pdhdf) Then
@@ -314,18 +314,18 @@ Public Class frmCancellerPreProcess
         ' Fixing en-US keeps English month names and a fixed width. "ddMMMyyyy HH:mm:ss" always
         ' gives 18 characters, e.g. 05Jan2001 00:00:00, so the width taken from the first entry
         ' fits all entries.
-        Dim us As Globalization.CultureInfo = Globalization.CultureInfo.CreateSpecificCulture("en-US")
+        Dim enUS As Globalization.CultureInfo = Globalization.CultureInfo.CreateSpecificCulture("en-US")
 
         Dim HDF5Trans As New EFMEngine.HDF5Transform
         Dim hdfvalues As New List(Of Double) ' holds ALL values in the hdf5 file from the read method below. The value set read is in a List format.
 
-        Dim mi As IDictionary = Nothing
+        Dim missingIdentifiers As IDictionary = Nothing
 
         If HDF5ImportObj.InputTimeSeriesValues.UseMissingDataIdentifiers Then
             If HDF5ImportObj.InputTimeSeriesValues.MissingDataIdentifiers.Count > 0 Then
                 ' Each identifier is keyed to itself for lookup, so a repeated identifier makes
                 ' ToDictionary throw.
-                mi = HDF5ImportObj.InputTimeSeriesValues.MissingDataIdentifiers.ToDictionary(Function(p) p, Function(p) p)
+                missingIdentifiers = HDF5ImportObj.InputTimeSeriesValues.MissingDataIdentifiers.ToDictionary(Function(p) p, Function(p) p)
             End If
         End If
 
@@ -373,7 +373,7 @@ Public Class frmCancellerPreProcess
                 ' read the value of each row
                 For indx As Integer = firstindex To lastindex
                     If HDF5ImportObj.InputTimeSeriesValues.UseMissingDataIdentifiers Then
-                        recs.Add(lstDatesForWindow(indx), CheckSetMissingValue(hdfvalues(indx), mi))
+                        recs.Add(lstDatesForWindow(indx), CheckSetMissingValue(hdfvalues(indx), missingIdentifiers))
                     Else
                         recs.Add(lstDatesForWindow(indx), hdfvalues(indx))
                     End If
@@ -428,13 +428,13 @@ Public Class frmCancellerPreProcess
         ' processed. Every later series is stored against these same stamps.
         If Not hw.ExistsAsDataset(tpath) Then
             If HDF5ImportObj.InputTimeSeriesValues.ColumnRowsUseRows Then
-                Dim twe As Integer = 0
+                Dim intCol As Integer = 0
                 ' In row layout the stamps form a 1 x n two-dimensional dataset. In column layout
                 ' they form a one-dimensional one.
                 Dim strDates As String(,) = New String(0, recs.Values.Count - 1) {}
-                For Each itt In recs.Keys
-                    strDates(0, twe) = itt.ToString("ddMMMyyyy HH:mm:ss", us)
-                    twe += 1
+                For Each datStamp In recs.Keys
+                    strDates(0, intCol) = datStamp.ToString("ddMMMyyyy HH:mm:ss", enUS)
+                    intCol += 1
                 Next
 
                 hw.Create2dExtendibleStringDataset(tpath, 1, recs.Keys.Count, strDates(0, 0).Length)
@@ -444,8 +444,8 @@ Public Class frmCancellerPreProcess
                 strDates = Nothing
             Else
                 Dim s As New List(Of String)
-                For Each itt In recs.Keys
-                    s.Add(itt.ToString("ddMMMyyyy HH:mm:ss", us))
+                For Each datStamp In recs.Keys
+                    s.Add(datStamp.ToString("ddMMMyyyy HH:mm:ss", enUS))
                 Next
                 hw.Create1dExtendibleStringDataset(tpath, recs.Keys.Count, s(0).Length)
                 hw.WriteArray(tpath, s.ToArray)
@@ -501,9 +501,9 @@ Public Class frmCancellerPreProcess
             arr = Nothing
         End If
 
-        If Not IsNothing(mi) Then
-            mi.Clear()
-            mi = Nothing
+        If Not IsNothing(missingIdentifiers) Then
+            missingIdentifiers.Clear()
+            missingIdentifiers = Nothing
         End If
 
         If Not IsNothing(hdfvalues) Then
