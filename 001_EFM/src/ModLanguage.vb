@@ -321,7 +321,6 @@ Module ModLanguage
                     writer.AddResource(Parts(0), Parts(1))
                 End If
             End While
-            writer.Close()
         Catch ex As Exception
             Throw ex
         Finally

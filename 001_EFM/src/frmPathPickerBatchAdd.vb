@@ -282,7 +282,6 @@ Public Class frmPathPickerBatchAdd
                         drNew("F") = Pn.f
                         mDatTable.Rows.Add(drNew)
                     Loop
-                    sr.Close()
                 Catch exRead As Exception
                     Throw New Exception("Error vbObjectError + DSSErrors.dssCatalogIssue  in " & strErrorMess)
                 Finally
