@@ -296,8 +296,8 @@ Module ModLanguage
         End Try
     End Function
     ''' <summary>
-    ''' Every entry in the template is written as is, with no comparison against the default file
-    ''' and no removal of repeated keys.
+    ''' Every entry in the template is written as is, with no comparison against the default file.
+    ''' A repeated key keeps its first text, as in CreateResourcesFileWithBlanksIfMissingID.
     ''' </summary>
     Public Function CreateResourcesFile(TemplateFile As String, culture As System.Globalization.CultureInfo, strOutputName As String) As String
         Dim strResourceFileFullPath As String = String.Format("{0}\{1}.{2}.resources", strResourcesPath, strOutputName, culture.Name)
@@ -312,13 +312,15 @@ Module ModLanguage
         End If
 
         Dim writer As System.Resources.IResourceWriter = Nothing
+        ' The writer refuses a name it already holds, in any case.
+        Dim keysWritten As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
         Try
             writer = New ResourceWriter(strResourceFileFullPath)
             While fileListReader.Peek <> -1
                 Dim Lines As String = Trim(fileListReader.ReadLine)
                 If Left(Lines, 1) <> "#" AndAlso Left(Lines, 1) <> ";" AndAlso Lines.Contains("=") Then
                     Dim Parts() As String = Split(Lines, "=", 2)
-                    writer.AddResource(Parts(0), Parts(1))
+                    If keysWritten.Add(Parts(0)) Then writer.AddResource(Parts(0), Parts(1))
                 End If
             End While
         Catch ex As Exception

@@ -120,6 +120,21 @@ Public Class LanguageTests
         Assert.False(CType(MenuItem("Global_SHORT"), ToolStripMenuItem).Checked)
     End Sub
 
+    ' The shipped language file with a key repeated: the start still makes its resources, and the
+    ' key keeps its first text.
+    <Fact>
+    Public Sub ADefaultFileRepeatingAKeyStillStarts()
+        Dim strDefault As String = DefaultLanguage().LanguageFile
+        Dim bytKept() As Byte = File.ReadAllBytes(strDefault)
+        Try
+            File.AppendAllLines(strDefault, {"00047=&Project"})
+            SetGUILanguage(DefaultLanguage())
+            Assert.Equal("&File", EFM_RM.GetString("00047"))
+        Finally
+            File.WriteAllBytes(strDefault, bytKept)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub RemovedLanguageLeavesTheMenuAndTheRegistry()
         AddToRegistry("Spare", WriteLanguageFile("Spare", New Dictionary(Of String, String)))
