@@ -401,7 +401,7 @@ Public Class RegistryAccess
                     If Not IsNothing(ProgramLanguagesKey) Then
                         For Each strLanguageName As String In ProgramLanguagesKey.GetSubKeyNames().ToList()
                             If strLanguageName <> LASTACTIVEPROGRAMLANGUAGE Then
-                                languagesKey.DeleteSubKey(strLanguageName, False)
+                                ProgramLanguagesKey.DeleteSubKeyTree(strLanguageName, False)
                             End If
                         Next
                     End If
@@ -426,8 +426,9 @@ Public Class RegistryAccess
                 If Not (program.Id.ToString() = MyProcessID) Then ProcessIDsRemove.Add(program.Id.ToString())
             Next
 
+            ' An entry of neither another running program nor this one is stale.
             For Each CurrentProcessID In CurrentProcessIDs
-                If Not CurrentProcessID.Contains(CurrentProcessID) Then
+                If Not ProcessIDsRemove.Contains(CurrentProcessID) AndAlso CurrentProcessID <> MyProcessID.ToString() Then
                     DeleteCurrentLangaugeRegistry(Convert.ToInt32(CurrentProcessID))
                 End If
             Next
