@@ -322,11 +322,12 @@ Partial Public Class frmMain
                                 Next
                                 ' The fallback is the default language. When LastLanguage was
                                 ' cleared, the registry's current language is used instead, but
-                                ' only if its file exists and the edit had no missing IDs.
+                                ' only if one is stored, its file exists and the edit had no
+                                ' missing IDs.
                                 Dim useLang As clsLanguage = GetDefaultLanguage()
                                 If ForceDefault Then
                                     useLang = RegistryAccess.GetCurrentLanguage
-                                    If IsNothing(useLang.LanguageFile) = False AndAlso File.Exists(useLang.LanguageFile) Then
+                                    If IsNothing(useLang) = False AndAlso IsNothing(useLang.LanguageFile) = False AndAlso File.Exists(useLang.LanguageFile) Then
                                         If frmAdd.IsMissingIDs Then
                                             useLang = GetDefaultLanguage()
                                         End If
