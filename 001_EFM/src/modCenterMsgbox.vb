@@ -14,6 +14,8 @@ Module modCenterMsgbox
 	Private Const WH_CBT As Integer = 5
 	Private plMsgHook As Integer
 	Private mHwnd As Integer
+	' Held here so that the callback is not collected while the hook is set.
+	Private mCallBack As UpgradeSupport.SafeNative.user32.HookProc = AddressOf CenterMsgCallBack
     Public Function CenterMessageBox(ByRef frmHwnd As Integer) As Object
         mHwnd = frmHwnd
         Dim lHook, lThread As Integer
@@ -23,7 +25,7 @@ Module modCenterMsgbox
 
 		' The hook is limited to this thread, so only windows this thread activates reach the
 		' callback.
-		plMsgHook = UpgradeSupport.SafeNative.user32.SetWindowsHookEx(WH_CBT, AddressOf CenterMsgCallBack, lHook, lThread)
+		plMsgHook = UpgradeSupport.SafeNative.user32.SetWindowsHookEx(WH_CBT, mCallBack, lHook, lThread)
 	End Function
 	
 	Private Function CenterMsgCallBack(ByVal lMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
