@@ -324,8 +324,8 @@ Friend Class frmNewGridEditor
                            Globalization.CultureInfo.CurrentCulture.NumberFormat, tmpSngTest1) And _
                    Double.TryParse(Me.FlexGrid1.Cell(col, 2).Text, Globalization.NumberStyles.Number, _
                            Globalization.CultureInfo.CurrentCulture.NumberFormat, tmpSngTest2) Then
-                    elt.SetAttribute("flowfreq", CStr(Val(Me.FlexGrid1.Cell(col, 1).Text)))
-                    elt.SetAttribute("value", CStr(Val(Me.FlexGrid1.Cell(col, 2).Text)))
+                    elt.SetAttribute("flowfreq", CStr(tmpSngTest1))
+                    elt.SetAttribute("value", CStr(tmpSngTest2))
                 Else
                     eltBoundData.RemoveChild(elt)
                 End If

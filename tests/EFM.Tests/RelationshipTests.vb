@@ -239,12 +239,12 @@ Public Class RelationshipTests
                                     Dim grd As FlexCell.Grid = Find(Of FlexCell.Grid)(frm, "FlexGrid1")
                                     strHeader = grd.Cell(0, 1).Text
                                     grd.Cell(1, 1).Text = "10" : grd.Cell(1, 2).Text = "0.5"
-                                    grd.Cell(2, 1).Text = "40" : grd.Cell(2, 2).Text = "1"
+                                    grd.Cell(2, 1).Text = "1,040" : grd.Cell(2, 2).Text = "1"
                                     Find(Of Button)(frm, "OKButton").PerformClick()
                                 End Sub)
         Assert.Equal("Flow", strHeader)
         Dim lstItems As XmlNodeList = Model.CriterionByIndex(1).HypoCurve.SelectNodes("item")
-        Assert.Equal({"10", "40"}, lstItems.Cast(Of XmlElement).Select(Function(e) e.GetAttribute("flowfreq")))
+        Assert.Equal({"10", "1040"}, lstItems.Cast(Of XmlElement).Select(Function(e) e.GetAttribute("flowfreq")))
         Assert.Equal({"0.5", "1"}, lstItems.Cast(Of XmlElement).Select(Function(e) e.GetAttribute("value")))
     End Sub
 
