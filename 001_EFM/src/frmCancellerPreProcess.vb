@@ -155,6 +155,9 @@ Public Class frmCancellerPreProcess
                     For indx As Long = rowStart To rowEnd
                         mResultSeriesRowColData.Add(indx)
                     Next
+                Else
+                    ' Without use-all the series is the one row or column given.
+                    mResultSeriesRowColData = New List(Of Long) From {hdfimp.InputTimeSeriesValues.ColumnRowsStartOnColumnRowValue}
                 End If
 
                 ' get them all
