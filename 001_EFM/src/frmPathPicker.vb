@@ -1037,7 +1037,8 @@ Friend Class frmPathPicker
                     fraSelection.Enabled = True
                     SetNextState()
                     ' With no file the states still advance; RefreshCatalog returns at once when
-                    ' the name is empty.
+                    ' the name is empty, so the tree is filled from an empty table.
+                    mDatTable = New DataTable
                     Exit Sub
                 End If
 

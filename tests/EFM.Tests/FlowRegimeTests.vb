@@ -211,6 +211,31 @@ Public Class FlowRegimeTests
         Assert.Equal("ALT3", mMain.fgTSGrid.Cell(2, cColF).Text)
     End Sub
 
+    ' Down from Regulated, whose catalog is shown, to a regime with no record file: no pathname is
+    ' offered there.
+    <Fact>
+    Public Sub APickerRowWithoutARecordFileOffersNoPathnames()
+        mModel.AddTimeSeriesRecord("Future")
+        mMain.TSGridUpdate(False)
+        mMain.fgTSGrid.Cell(2, cColName).SetFocus()
+        Dim intNodes As Integer
+        Run(Sub() mMain.cmdOpenDSS.PerformClick(),
+            Function(f)
+                If f.Name <> "frmPathPicker" OrElse Not AllNodes(Find(Of TreeView)(f, "tvCatalog").Nodes).Any(Function(n) n.Text = "FLOW") Then Return False
+                f.BeginInvoke(New Action(AddressOf Find(Of Button)(f, "cmdDown").PerformClick))
+                Return True
+            End Function,
+            Function(f)
+                Dim tv As TreeView = Find(Of TreeView)(f, "tvCatalog")
+                If tv.Nodes.Count = 0 OrElse tv.Nodes(0).Text <> "" OrElse Not ButtonCaptioned(f, "OK").Enabled Then Return False
+                intNodes = AllNodes(tv.Nodes).Count()
+                Press(f, "Cancel")
+                Return True
+            End Function)
+
+        Assert.Equal(1, intNodes)
+    End Sub
+
     ' Once the picker's catalog is in its tree, the flow record of that F part is selected.
     Private Shared Function PickFlow(frm As Form, strForm As String, strF As String) As Boolean
         If frm.Name <> strForm Then Return False
